@@ -363,7 +363,7 @@ Public Class CDBMySQL
     ''' <summary>
     ''' schreibt einen sql-Befehl - endet der Befehl auf der Serverseite
     ''' </summary>
-    Public Sub db_schreib(ByVal sql_befehl As String)
+    Public Overridable Sub db_schreib(ByVal sql_befehl As String)
         ' A local connection keeps the fields used by db_oeffnen and int_einlesen untouched.
         Dim _dbconnect2 As OdbcConnection = Nothing
         Dim _dbcommand2 As OdbcCommand = Nothing

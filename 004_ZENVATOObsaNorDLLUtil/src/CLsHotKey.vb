@@ -70,6 +70,14 @@ Public Class CLsHotKey
         MOD_CONTROL = &H2
         MOD_SHIFT = &H4
         MOD_WIN = &H8
+        MOD_NONE = 0
+        NONE = 0
+        CTRL_NONE = 0
+        SHIFT = MOD_SHIFT
+        ALT = MOD_ALT
+        CONTROL = MOD_CONTROL
+        CTRL = MOD_CONTROL
+        MOD_CTRL = MOD_CONTROL
     End Enum
 
 

@@ -279,9 +279,9 @@ Partial Public Class CPDFDruck
         ' pages.
         _gesamt = New PdfDocument()
         _gesamt.Info.Title = "ZENVATO CoSOFT 2.1.6.6"
-        _font_ueberschrift = New XFont("Verdana", 14, XFontStyle.Bold)
-        _font_gross = New XFont("Verdana", 11, XFontStyle.Bold)
-        _font_sonder = New XFont("Wingdings", 12, XFontStyle.Bold)
+        _font_ueberschrift = New XFont("Verdana", 14, XFontStyleEx.Bold)
+        _font_gross = New XFont("Verdana", 11, XFontStyleEx.Bold)
+        _font_sonder = New XFont("Wingdings", 12, XFontStyleEx.Bold)
         _font_normal = New XFont("Verdana", 9)
         _font_klein = New XFont("Verdana", 8)
         _font_mini = New XFont("Verdana", 6)

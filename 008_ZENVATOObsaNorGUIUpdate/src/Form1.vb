@@ -147,7 +147,7 @@ Public Class Form1
                 Shell(Mid(anweisungen(zae2), 4), AppWinStyle.Hide)
             End If
             If Mid(anweisungen(zae2), 1, 4) = "#anz" Then
-                MsgBox(ueberSetz.GetString(Mid(anweisungen(zae2), 4)), MsgBoxStyle.Information)
+                MsgBox(ueberSetz.GetString(Mid(anweisungen(zae2), 5)), MsgBoxStyle.Information)
             End If
 
             If Mid(anweisungen(zae2), 1, 4) = "#was" Then

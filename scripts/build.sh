@@ -1,0 +1,6 @@
+#!/usr/bin/env bash
+# Builds the suite into bin/: the parts (dotnet, net48) and the native stand-ins of stubs/.
+set -euo pipefail
+cd "$(dirname "$0")/.."
+dotnet build ObsaNor.slnx -nologo -v q -clp:ErrorsOnly
+gcc -shared -fPIC -O2 -o bin/libobsanorwin32.so stubs/win32/win32.c

@@ -1,0 +1,12 @@
+#!/usr/bin/env bash
+# Configures this host for the suite (as root): the ODBC driver name 007 writes, MariaDB with
+# lower_case_table_names=1 (before the obsanor database exists).
+set -euo pipefail
+grep -q '^\[MySQL ODBC 5.3 ANSI Driver\]' /etc/odbcinst.ini 2>/dev/null || cat >> /etc/odbcinst.ini <<'INI'
+
+[MySQL ODBC 5.3 ANSI Driver]
+Description=MariaDB Connector/ODBC under the name the suite writes
+Driver=libmaodbc.so
+INI
+mkdir -p /etc/mysql/mariadb.conf.d
+printf '[mysqld]\nlower_case_table_names=1\n' > /etc/mysql/mariadb.conf.d/99-obsanor.cnf

@@ -1,0 +1,83 @@
+Imports System.IO
+Imports Xunit
+Imports ZENVATO.ObsaNor.DLL.DB
+Imports ZENVATO.ObsaNor.DLL.Util
+
+<Collection("Datenwurzel")>
+Public Class DatenbankTests
+    <Fact>
+    Public Sub MySQL_legt_an_liest_und_schreibt()
+        NeueWurzel()
+        Dim db As CDB = NeueMySQLDatenbank()
+        Assert.Equal(1, db.Zustand)
+        Assert.Equal("2.1.6.6", Wert(db, "select version from einstellungen"))
+        db.db_schreib("insert into kunden (guid, kundennummer) values ('k1', '4711')")
+        Assert.Equal(1, db.betroffeneSaetze)
+        db.int_einlesen("select * from Kunden")
+        Assert.Equal("daten", db.Ergebnis.Tables(0).TableName)
+        Assert.Equal(11, db.Ergebnis.Tables(0).Columns.Count)
+        Assert.Equal("4711", db.Ergebnis.Tables(0).Rows(0).Item(1))
+        Assert.Equal(" ", db.Ergebnis.Tables(0).Rows(0).Item(2))
+        db.db_schreib("insert into kunden (guid) values ('k1')")
+        Assert.Equal(-1, db.betroffeneSaetze)
+        Assert.Contains("Duplicate", db.Meldung)
+    End Sub
+
+    <Fact>
+    Public Sub XMLDatei_legt_beim_ersten_Oeffnen_an()
+        NeueWurzel()
+        Dim db As New CDB("", 4)
+        db.db_oeffnen()
+        Assert.Equal(1, db.Zustand)
+        Assert.Equal("2.1.6.6", Wert(db, "select version from einstellungen"))
+        db.db_schreib("insert into buchungen (guid, datumuhrzeit, verbuchkz) values ('b1', '2026-03-01 10:30', 0)")
+        db.db_schreib("insert into buchungen (guid, datumuhrzeit, verbuchkz) values ('b2', '2026-04-01 10:30', 0)")
+        db.int_einlesen("select guid from buchungen where datumuhrzeit < " & "'2026-03-15 00:00'")
+        Assert.Equal(1, db.Ergebnis.Tables(0).Rows.Count)
+        Assert.Equal("b1", db.Ergebnis.Tables(0).Rows(0).Item(0))
+        db.db_schreib("select nichts from keinetabelle")
+        Assert.NotEqual("", db.Meldung)
+        ' zweites Öffnen legt nicht noch einmal an
+        Dim wieder As New CDB("", 4)
+        wieder.db_oeffnen()
+        Assert.Equal("1", Wert(wieder, "select count(*) from einstellungen"))
+    End Sub
+End Class
+
+<Collection("Datenwurzel")>
+Public Class HistorieTests
+    <Fact>
+    Public Sub Eintrag_haengt_an_und_alte_Monate_gehen()
+        NeueWurzel()
+        Dim alt As String = Wurzel & "HIST/histTest_" & Format(Now.AddMonths(-7), "yyyyMM") & ".txt"
+        Dim fremd As String = Wurzel & "HIST/histAnders_" & Format(Now.AddMonths(-7), "yyyyMM") & ".txt"
+        File.WriteAllText(alt, "alt")
+        File.WriteAllText(fremd, "alt")
+        Dim h As New CHistorie With {.Anwendung = "Test", .AusgabePfad = "\ZENVATO.ObsaNor\HIST\", .Dauer = 6, .Version = "2.1.6.6"}
+        h.Eintrag("eins")
+        h.Eintrag("zwei")
+        Dim zeilen = File.ReadAllLines(Wurzel & "HIST/histTest_" & Format(Now, "yyyyMM") & ".txt")
+        Assert.Equal(2, zeilen.Length)
+        Assert.EndsWith("zwei", zeilen(1))
+        Assert.False(File.Exists(alt))
+        Assert.True(File.Exists(fremd))
+        Dim nie As New CHistorie With {.AusgabePfad = "/proc/nicht/da/"}
+        nie.Eintrag("wirft nicht")
+    End Sub
+End Class
+
+<Collection("Datenwurzel")>
+Public Class BerichtTests
+    <Fact>
+    Public Sub SMAListe_schreibt_PDF_in_den_Berichtsordner()
+        NeueWurzel()
+        Dim db As CDB = NeueMySQLDatenbank()
+        db.db_schreib("insert into sma values ('s1', 'Muster', 'Max', '7', 'CHIP7', '2026-01-01', '2026-12-31')")
+        db.int_einlesen("select * from sma")
+        Dim druck As New CPDFDruck("", "tester")
+        druck.ausgabeSMAListe(db.Ergebnis, "Chip", "A", "Z", True)
+        Dim pdf = Directory.GetFiles(Wurzel & "Report", "*.pdf")
+        Assert.Single(pdf)
+        Assert.StartsWith("%PDF", File.ReadAllText(pdf(0)).Substring(0, 4))
+    End Sub
+End Class

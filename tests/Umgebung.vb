@@ -1,0 +1,53 @@
+Imports System.IO
+Imports ZENVATO.ObsaNor.DLL.All
+Imports ZENVATO.ObsaNor.DLL.DB
+
+''' <summary>
+''' Die Testumgebung: Datenwurzel (mit MONO_IOMAP=all /ZENVATO.ObsaNor), Einstellungen, Datenbank
+''' auf dem MariaDB-Server (OBSANOR_DB_SERVER, sonst localhost; Benutzer obsanor/obsanor).
+''' </summary>
+Public Module Umgebung
+    Public Const Wurzel As String = "/ZENVATO.ObsaNor/"
+    Public ReadOnly Ausgabe As String = Path.GetDirectoryName(GetType(Umgebung).Assembly.Location)
+
+    Public Function MySQLVerbindung(Optional mitDatenbank As Boolean = True) As String
+        Return "driver={MySQL ODBC 5.3 ANSI Driver};server=" & If(Environment.GetEnvironmentVariable("OBSANOR_DB_SERVER"), "localhost") &
+            If(mitDatenbank, ";database=obsanor", "") & ";uid=obsanor;pwd=obsanor"
+    End Function
+
+    ''' <summary>leert die Datenwurzel und legt die ausgelieferten Dateien nach DATA</summary>
+    Public Sub NeueWurzel()
+        If Directory.Exists(Wurzel) Then Directory.Delete(Wurzel, True)
+        For Each ordner As String In {"DATA/ORG", "HIST", "DBXML", "Report", "Pic"}
+            Directory.CreateDirectory(Wurzel & ordner)
+        Next
+        For Each datei As String In Directory.GetFiles(Path.Combine(Ausgabe, "..", "data"))
+            File.Copy(datei, Wurzel & "DATA/" & Path.GetFileName(datei))
+        Next
+    End Sub
+
+    ''' <summary>schreibt die Einstellungszeile (BEL.XML), wie vorSchaltUni und CustomizingDB sie anlegen</summary>
+    Public Sub Einstellungen(datenbankArt As String, verbindung As String, Optional passwort As String = "")
+        Dim bel As New CXMLHandling(0, "ZENVATO.ObsaNor.BEL.XML", True)
+        bel.Ergebnis.Tables("Einstellungen").Rows.Clear()
+        bel.Ergebnis.Tables("Einstellungen").Rows.Add("de-DE (Deutsch - Deutschland)", passwort, "", "", datenbankArt, verbindung)
+        bel.schreiben()
+    End Sub
+
+    ''' <summary>legt die Datenbank obsanor neu an, mit den Tabellen aus DB.XML; gibt sie geöffnet zurück</summary>
+    Public Function NeueMySQLDatenbank() As CDB
+        Dim server As New CDB(MySQLVerbindung(False), 3)
+        server.db_schreib("drop database if exists obsanor")
+        server.db_schreib("create database obsanor")
+        server.Ergebnis = New CXMLHandling(0, "ZENVATO.ObsaNor.DB.XML").Ergebnis
+        server.db_anlegen()
+        Dim db As New CDB(MySQLVerbindung(), 3)
+        db.db_oeffnen()
+        Return db
+    End Function
+
+    Public Function Wert(db As CDB, sql As String) As String
+        db.int_einlesen(sql)
+        Return db.Ergebnis.Tables(0).Rows(0).Item(0).ToString
+    End Function
+End Module
