@@ -17,7 +17,9 @@ Public Module Umgebung
 
     ''' <summary>leert die Datenwurzel und legt die ausgelieferten Dateien nach DATA</summary>
     Public Sub NeueWurzel()
-        If Directory.Exists(Wurzel) Then Directory.Delete(Wurzel, True)
+        Directory.CreateDirectory(Wurzel)
+        For Each alt As String In Directory.GetDirectories(Wurzel) : Directory.Delete(alt, True) : Next
+        For Each alt As String In Directory.GetFiles(Wurzel) : File.Delete(alt) : Next
         For Each ordner As String In {"DATA/ORG", "HIST", "DBXML", "Report", "Pic"}
             Directory.CreateDirectory(Wurzel & ordner)
         Next
