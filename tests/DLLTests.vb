@@ -81,3 +81,30 @@ Public Class BerichtTests
         Assert.StartsWith("%PDF", File.ReadAllText(pdf(0)).Substring(0, 4))
     End Sub
 End Class
+
+<Collection("Datenwurzel")>
+Public Class BenutzerTests
+    <Fact>
+    Public Sub Anmelden_und_Modulrechte()
+        NeueWurzel()
+        Dim db As CDB = NeueMySQLDatenbank()
+        ' "geheim" so gespeichert, wie CustomizingBenutzerverwaltung es tut (MD5, Hex in Großbuchstaben)
+        db.db_schreib("insert into benutzerverwaltung values ('u1', 'wache', 'E8636EA013E682FAF61F56CE1CB1AB5C')")
+        db.db_schreib("insert into benutzerrechte values ('u1', 'modA', 1, 0, 0, 1, 1)")
+        Dim benutzer As New ZENVATO.ObsaNor.DLL.All.CBenutzer With {.DatenBank = db, .Anmeldung = "wache", .PWD = "falsch"}
+        Assert.Equal(3, CInt(benutzer.anmelden()))
+        benutzer.Anmeldung = "niemand"
+        Assert.Equal(2, CInt(benutzer.anmelden()))
+        benutzer.Anmeldung = "wache"
+        benutzer.PWD = "geheim"
+        Assert.Equal(1, CInt(benutzer.anmelden()))
+        Assert.True(benutzer.Angemeldet)
+        benutzer.aktModul = "modA"
+        benutzer.modulBerechtigungen()
+        Assert.True(benutzer.Generell And benutzer.Edit And benutzer.Drucken)
+        Assert.False(benutzer.Neu Or benutzer.Loeschen)
+        benutzer.aktModul = "modB"
+        benutzer.modulBerechtigungen()
+        Assert.False(benutzer.Generell Or benutzer.Drucken)
+    End Sub
+End Class

@@ -10,16 +10,6 @@ Module globalComm
 
     Public ueberSetz As System.Resources.ResourceManager
 
-    Public Sub dgvUeberSetz(ByRef dgv As DataGridView, ByVal zusatz As String)
-        Dim ressource As New System.Resources.ResourceManager(zusatz + ".ZENVATO.ObsaNor.Datenfelder", GetType(Form1).Assembly)
-        Dim i As Int32
-
-        For i = 0 To dgv.Columns.Count - 1
-            ' Resource keys must be the lowercased column names.
-            dgv.Columns(i).HeaderText = ressource.GetString(StrConv(dgv.Columns(i).Name, VbStrConv.Lowercase))
-        Next
-    End Sub
-
     ''' <summary>
     ''' XOR of all character codes, returned as one character. For example, "AB" gives &amp;H41 Xor
     ''' &amp;H42 = &amp;H03, and empty input gives Chr(0).
