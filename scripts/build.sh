@@ -4,3 +4,4 @@ set -euo pipefail
 cd "$(dirname "$0")/.."
 dotnet build ObsaNor.slnx -nologo -v q -clp:ErrorsOnly
 gcc -shared -fPIC -O2 -o bin/libobsanorwin32.so stubs/win32/win32.c
+install -m 755 stubs/7zg/7zg.sh bin/7zg.exe

@@ -1,5 +1,5 @@
 Imports System.IO
-Imports ZENVATO.ObsaNor.DLL.All.ganz_global
+Imports ZENVATO.ObsaNor.GUI.Verwaltung.ganz_global
 Imports ZENVATO.ObsaNor.DLL.Util
 
 Public Class VerwaltungExport

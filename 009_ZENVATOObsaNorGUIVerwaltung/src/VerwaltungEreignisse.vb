@@ -1,0 +1,206 @@
+Imports ZENVATO.ObsaNor.DLL.Util
+
+''' <summary>
+''' Ereignisse: Liste, neu, speichern, löschen. Aus der Fehlerverwaltung geöffnet beginnt er auf dem Chip des
+''' Fehlers (globalVerwaltung.aktFehlerEreignis).
+''' </summary>
+Public Class VerwaltungEreignisse
+
+    Private groessenAnpassung As CResizer
+
+    Private Sub VerwaltungEreignisse_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+        aktHistorie.Eintrag("Ende Ereignisverwaltung")
+        entfernenHotKey()
+    End Sub
+
+    Private Sub VerwaltungEreignisse_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+        groessenAnpassung = New CResizer(Me)
+        nurNeu = False
+        eintragenHotKey()
+        Me.Text = Me.Text & " 2.1.6.6"
+        ueberSetz = New Resources.ResourceManager("ZENVATO.ObsaNor.GUI.Verwaltung.ZENVATO.ObsaNor.GUI.Verwaltung", GetType(Form1).Assembly)
+        aktHistorie.Eintrag("Start Ereignisverwaltung")
+        aktUser.aktModul = "b7463841-b7f0-42c8-bee9-ae0736b63a7b"
+        aktUser.modulBerechtigungen()
+        If Not aktUser.Neu Then
+            LANeu.Visible = False
+            PBNeu.Visible = False
+        End If
+        If Not aktUser.Edit Then
+            LASpeichern.Visible = False
+            PBSpeichern.Visible = False
+        End If
+        If Not aktUser.Loeschen Then
+            LALoeschen.Visible = False
+            PBLoeschen.Visible = False
+        End If
+        einlesenAnzeigen()
+        machLeer()
+        ' Vom Fehler: vorhandenen Kontrollpunkt mit dem Chip bearbeiten, sonst einen neuen mit dem Chip anlegen.
+        If Trim(aktFehlerEreignis) <> "" Then
+            For i1 As Integer = 0 To DGVEreignisse.RowCount - 1
+                If DGVEreignisse.Rows(i1).Cells(3).Value.ToString = aktFehlerEreignis Then
+                    DGVEreignisse.CurrentCell = DGVEreignisse.Rows(i1).Cells(1)
+                    zumEditieren()
+                    MsgBox(ueberSetz.GetString("abgelaufenesEreignis"), MsgBoxStyle.Information)
+                    Exit Sub
+                End If
+            Next
+            PBNeu_Click(Nothing, Nothing)
+            TBChipNummer.Text = aktFehlerEreignis
+            DTPvon.Value = fehlerDatum()
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Datum der zurückgehaltenen Buchung, damit die neue Zuordnung den Eintrag als gültig findet.
+    ''' </summary>
+    Private Function fehlerDatum() As Date
+        aktdb.int_einlesen("select datumuhrzeit from buchungenII where guid = '" & Replace(aktFehlerBuchungII, "'", "''") & "'", False)
+        If aktdb.Ergebnis.Tables(0).Rows.Count > 0 Then Return CDate(aktdb.Ergebnis.Tables(0).Rows(0)(0)).Date
+        Return Now.Date
+    End Function
+
+    Private Sub einlesenAnzeigen()
+        aktdb.db_oeffnen()
+        aktdb.int_einlesen("select * from ereignisse order by angezeigtenr", False)
+        DGVEreignisse.DataSource = aktdb.Ergebnis.Copy.Tables(0)
+        dgvUeberSetz(DGVEreignisse, "ZENVATO.ObsaNor.GUI.Verwaltung")
+        DGVEreignisse.Columns(0).Visible = False
+        DGVEreignisse.AutoResizeColumns()
+        aktdb.int_einlesen("select count(*) from ereignisse", False)
+        If CInt(aktdb.Ergebnis.Tables(0).Rows(0)(0)) >= CInt(lizEreignisse) Then
+            LANeu.Visible = False
+            PBNeu.Visible = False
+        End If
+    End Sub
+
+    Private Sub machLeer()
+        TBGuid.Text = ""
+        TBBezeichnung.Text = ""
+        TBChipNummer.Text = ""
+        TBAngezeigteNummer.Text = ""
+        DTPvon.Value = Now
+        DTPbis.Value = DateSerial(2050, 1, 1)
+    End Sub
+
+    Private Sub VerwaltungEreignisse_SizeChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.SizeChanged
+        If groessenAnpassung Is Nothing Then Exit Sub
+        groessenAnpassung.machNeu(Me)
+    End Sub
+
+    Private Sub PBNeu_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PBNeu.Click
+        machLeer()
+        TBGuid.Text = Guid.NewGuid.ToString
+        If Not PBSpeichern.Visible Then
+            nurNeu = True
+            PBSpeichern.Visible = True
+            LASpeichern.Visible = True
+        End If
+        TBBezeichnung.Focus()
+    End Sub
+
+    Private Sub PBSpeichern_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PBSpeichern.Click
+        Dim meldung As String = ""
+        If TBGuid.Text = "" Then
+            MsgBox(ueberSetz.GetString("Ereigniswaehlen"), MsgBoxStyle.Critical)
+            Exit Sub
+        End If
+        If Trim(TBBezeichnung.Text) = "" Then
+            EP1.SetError(TBBezeichnung, ueberSetz.GetString("BezeichnungFehlt"))
+            Exit Sub
+        End If
+        EP1.SetError(TBBezeichnung, String.Empty)
+        If DTPbis.Value <= DTPvon.Value Then
+            EP1.SetError(DTPbis, ueberSetz.GetString("DatumNonsense"))
+            Exit Sub
+        End If
+        EP1.SetError(DTPbis, String.Empty)
+        ' Ein Chip gehört zu genau einem Kontrollpunkt, SMA oder Ereignis.
+        aktdb.int_einlesen("select guid from ereignisse where chipnummer = '" & TBChipNummer.Text.Replace("'", "''") & "' and guid <> '" & TBGuid.Text & "'", False)
+        If aktdb.Ergebnis.Tables(0).Rows.Count > 0 OrElse (chipVorhanden(TBChipNummer.Text, meldung, 0) And Not istEigenerChip()) Then
+            EP1.SetError(TBChipNummer, ueberSetz.GetString("FehlerChip") & " " & meldung)
+            Exit Sub
+        End If
+        EP1.SetError(TBChipNummer, String.Empty)
+        Dim tStr As String
+        aktdb.db_oeffnen()
+        aktdb.db_schreib("delete from ereignisse where guid = '" & TBGuid.Text & "'")
+        tStr = "insert into ereignisse (guid, bezeichnung, angezeigtenr, chipnummer, gueltigvon, gueltigbis) values ('"
+        tStr = tStr & TBGuid.Text & "','" & TBBezeichnung.Text.Replace("'", "''") & "','"
+        tStr = tStr & TBAngezeigteNummer.Text.Replace("'", "''") & "','" & TBChipNummer.Text.Replace("'", "''") & "',"
+        tStr = tStr & ganz_global.machSQLDatum(DTPvon.Value, aktdb.Art) & "," & ganz_global.machSQLDatum(DTPbis.Value, aktdb.Art) & ")"
+        aktdb.db_schreib(tStr)
+        If Trim(aktdb.Meldung) <> "" Then
+            aktHistorie.Eintrag("Fehler beim Schreiben der Ereignisse:" & vbNewLine & aktdb.Meldung)
+            MsgBox(ueberSetz.GetString("FehlerSchreiben") & vbNewLine & aktdb.Meldung, MsgBoxStyle.Critical)
+        End If
+        If nurNeu Then
+            PBSpeichern.Visible = False
+            LASpeichern.Visible = False
+        End If
+        einlesenAnzeigen()
+        machLeer()
+    End Sub
+
+    Private Function istEigenerChip() As Boolean
+        aktdb.int_einlesen("select guid from ereignisse where guid = '" & TBGuid.Text & "' and chipnummer = '" & TBChipNummer.Text.Replace("'", "''") & "'", False)
+        Return aktdb.Ergebnis.Tables(0).Rows.Count > 0
+    End Function
+
+    Private Sub PBLoeschen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PBLoeschen.Click
+        If TBGuid.Text = "" Then
+            MsgBox(ueberSetz.GetString("Ereigniswaehlen"), MsgBoxStyle.Critical)
+            Exit Sub
+        End If
+        If MsgBox(ueberSetz.GetString("LoescheEreignis"), MsgBoxStyle.Question + MsgBoxStyle.YesNo) <> MsgBoxResult.Yes Then Exit Sub
+        aktdb.db_oeffnen()
+        aktdb.db_schreib("delete from ereignisse where guid = '" & TBGuid.Text & "'")
+        einlesenAnzeigen()
+        machLeer()
+    End Sub
+
+    Private Sub PBVerlassen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PBVerlassen.Click
+        Me.Close()
+    End Sub
+
+    Private Sub DGVEreignisse_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles DGVEreignisse.DoubleClick
+        zumEditieren()
+    End Sub
+
+    ''' <summary>
+    ''' Spalten wie in der Tabelle: guid, bezeichnung, kundenzuordnung, chipnummer, angezeigtenummer, gueltigvon, gueltigbis.
+    ''' </summary>
+    Private Sub zumEditieren()
+        If DGVEreignisse.CurrentRow Is Nothing Then Exit Sub
+        With DGVEreignisse.CurrentRow
+            TBGuid.Text = .Cells(0).Value
+            TBBezeichnung.Text = .Cells(1).Value.ToString
+            TBAngezeigteNummer.Text = .Cells(2).Value.ToString
+            TBChipNummer.Text = .Cells(3).Value.ToString
+            DTPvon.Value = .Cells(4).Value
+            DTPbis.Value = .Cells(5).Value
+        End With
+    End Sub
+
+#Region "HotKey"
+    Private WithEvents HotKey As CLsHotKey = New CLsHotKey(Me)
+    Private Sub eintragenHotKey()
+        HotKey.AddHotKey(Keys.F1, CLsHotKey.MODKEY.MOD_NONE, "Hilfe")
+    End Sub
+    Private Sub entfernenHotKey()
+        HotKey.RemoveHotKey("Hilfe")
+    End Sub
+    Private Sub ReceiveHotKey(ByVal HotKeyID As String) Handles HotKey.HotKeyPressed
+        Select Case HotKeyID
+            Case "Hilfe"
+                Try
+                    Process.Start(New ProcessStartInfo(CurDir() & "\doc\" & My.Application.UICulture.ToString & Me.Name & ".pdf"))
+                Catch ex As Exception
+                    MessageBox.Show(ex.Message)
+                End Try
+        End Select
+    End Sub
+#End Region
+
+End Class

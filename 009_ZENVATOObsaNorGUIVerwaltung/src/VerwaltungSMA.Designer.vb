@@ -1,0 +1,159 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class VerwaltungSMA
+    Inherits System.Windows.Forms.Form
+
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    Private components As System.ComponentModel.IContainer
+
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(VerwaltungSMA))
+        Me.PBNeu = New System.Windows.Forms.PictureBox()
+        Me.LANeu = New System.Windows.Forms.Label()
+        Me.PBSpeichern = New System.Windows.Forms.PictureBox()
+        Me.LASpeichern = New System.Windows.Forms.Label()
+        Me.PBLoeschen = New System.Windows.Forms.PictureBox()
+        Me.LALoeschen = New System.Windows.Forms.Label()
+        Me.PBVerlassen = New System.Windows.Forms.PictureBox()
+        Me.LAVerlassen = New System.Windows.Forms.Label()
+        Me.DGVSMA = New System.Windows.Forms.DataGridView()
+        Me.TBGuid = New System.Windows.Forms.TextBox()
+        Me.Label1 = New System.Windows.Forms.Label()
+        Me.Label2 = New System.Windows.Forms.Label()
+        Me.Label3 = New System.Windows.Forms.Label()
+        Me.Label4 = New System.Windows.Forms.Label()
+        Me.Label5 = New System.Windows.Forms.Label()
+        Me.Label6 = New System.Windows.Forms.Label()
+        Me.TBName = New System.Windows.Forms.TextBox()
+        Me.TBVorname = New System.Windows.Forms.TextBox()
+        Me.TBChipNummer = New System.Windows.Forms.TextBox()
+        Me.TBAngezeigteNummer = New System.Windows.Forms.TextBox()
+        Me.DTPvon = New System.Windows.Forms.DateTimePicker()
+        Me.DTPbis = New System.Windows.Forms.DateTimePicker()
+        Me.EP1 = New System.Windows.Forms.ErrorProvider(Me.components)
+        Me.SuspendLayout()
+        resources.ApplyResources(Me.PBNeu, "PBNeu")
+        Me.PBNeu.Name = "PBNeu"
+        Me.PBNeu.Image = My.Resources.Resources.File_New
+        Me.PBNeu.SizeMode = System.Windows.Forms.PictureBoxSizeMode.Zoom
+        Me.PBNeu.Cursor = System.Windows.Forms.Cursors.Hand
+        resources.ApplyResources(Me.LANeu, "LANeu")
+        Me.LANeu.Name = "LANeu"
+        resources.ApplyResources(Me.PBSpeichern, "PBSpeichern")
+        Me.PBSpeichern.Name = "PBSpeichern"
+        Me.PBSpeichern.Image = My.Resources.Resources.File_Save
+        Me.PBSpeichern.SizeMode = System.Windows.Forms.PictureBoxSizeMode.Zoom
+        Me.PBSpeichern.Cursor = System.Windows.Forms.Cursors.Hand
+        resources.ApplyResources(Me.LASpeichern, "LASpeichern")
+        Me.LASpeichern.Name = "LASpeichern"
+        resources.ApplyResources(Me.PBLoeschen, "PBLoeschen")
+        Me.PBLoeschen.Name = "PBLoeschen"
+        Me.PBLoeschen.Image = My.Resources.Resources.Edit_Delete
+        Me.PBLoeschen.SizeMode = System.Windows.Forms.PictureBoxSizeMode.Zoom
+        Me.PBLoeschen.Cursor = System.Windows.Forms.Cursors.Hand
+        resources.ApplyResources(Me.LALoeschen, "LALoeschen")
+        Me.LALoeschen.Name = "LALoeschen"
+        resources.ApplyResources(Me.PBVerlassen, "PBVerlassen")
+        Me.PBVerlassen.Name = "PBVerlassen"
+        Me.PBVerlassen.Image = My.Resources.Resources._exit
+        Me.PBVerlassen.SizeMode = System.Windows.Forms.PictureBoxSizeMode.Zoom
+        Me.PBVerlassen.Cursor = System.Windows.Forms.Cursors.Hand
+        resources.ApplyResources(Me.LAVerlassen, "LAVerlassen")
+        Me.LAVerlassen.Name = "LAVerlassen"
+        resources.ApplyResources(Me.DGVSMA, "DGVSMA")
+        Me.DGVSMA.Name = "DGVSMA"
+        Me.DGVSMA.ReadOnly = True
+        Me.DGVSMA.AllowUserToAddRows = False
+        Me.DGVSMA.RowHeadersVisible = False
+        Me.DGVSMA.SelectionMode = System.Windows.Forms.DataGridViewSelectionMode.FullRowSelect
+        resources.ApplyResources(Me.TBGuid, "TBGuid")
+        Me.TBGuid.Name = "TBGuid"
+        Me.TBGuid.Visible = False
+        resources.ApplyResources(Me.Label1, "Label1")
+        Me.Label1.Name = "Label1"
+        resources.ApplyResources(Me.Label2, "Label2")
+        Me.Label2.Name = "Label2"
+        resources.ApplyResources(Me.Label3, "Label3")
+        Me.Label3.Name = "Label3"
+        resources.ApplyResources(Me.Label4, "Label4")
+        Me.Label4.Name = "Label4"
+        resources.ApplyResources(Me.Label5, "Label5")
+        Me.Label5.Name = "Label5"
+        resources.ApplyResources(Me.Label6, "Label6")
+        Me.Label6.Name = "Label6"
+        resources.ApplyResources(Me.TBName, "TBName")
+        Me.TBName.Name = "TBName"
+        resources.ApplyResources(Me.TBVorname, "TBVorname")
+        Me.TBVorname.Name = "TBVorname"
+        resources.ApplyResources(Me.TBChipNummer, "TBChipNummer")
+        Me.TBChipNummer.Name = "TBChipNummer"
+        resources.ApplyResources(Me.TBAngezeigteNummer, "TBAngezeigteNummer")
+        Me.TBAngezeigteNummer.Name = "TBAngezeigteNummer"
+        resources.ApplyResources(Me.DTPvon, "DTPvon")
+        Me.DTPvon.Name = "DTPvon"
+        resources.ApplyResources(Me.DTPbis, "DTPbis")
+        Me.DTPbis.Name = "DTPbis"
+        Me.EP1.ContainerControl = Me
+
+        resources.ApplyResources(Me, "$this")
+        Me.Controls.Add(Me.DTPbis)
+        Me.Controls.Add(Me.DTPvon)
+        Me.Controls.Add(Me.TBAngezeigteNummer)
+        Me.Controls.Add(Me.TBChipNummer)
+        Me.Controls.Add(Me.TBVorname)
+        Me.Controls.Add(Me.TBName)
+        Me.Controls.Add(Me.Label6)
+        Me.Controls.Add(Me.Label5)
+        Me.Controls.Add(Me.Label4)
+        Me.Controls.Add(Me.Label3)
+        Me.Controls.Add(Me.Label2)
+        Me.Controls.Add(Me.Label1)
+        Me.Controls.Add(Me.TBGuid)
+        Me.Controls.Add(Me.DGVSMA)
+        Me.Controls.Add(Me.LAVerlassen)
+        Me.Controls.Add(Me.PBVerlassen)
+        Me.Controls.Add(Me.LALoeschen)
+        Me.Controls.Add(Me.PBLoeschen)
+        Me.Controls.Add(Me.LASpeichern)
+        Me.Controls.Add(Me.PBSpeichern)
+        Me.Controls.Add(Me.LANeu)
+        Me.Controls.Add(Me.PBNeu)
+        Me.Name = "VerwaltungSMA"
+        Me.ResumeLayout(False)
+        Me.PerformLayout()
+    End Sub
+    Friend WithEvents PBNeu As System.Windows.Forms.PictureBox
+    Friend WithEvents LANeu As System.Windows.Forms.Label
+    Friend WithEvents PBSpeichern As System.Windows.Forms.PictureBox
+    Friend WithEvents LASpeichern As System.Windows.Forms.Label
+    Friend WithEvents PBLoeschen As System.Windows.Forms.PictureBox
+    Friend WithEvents LALoeschen As System.Windows.Forms.Label
+    Friend WithEvents PBVerlassen As System.Windows.Forms.PictureBox
+    Friend WithEvents LAVerlassen As System.Windows.Forms.Label
+    Friend WithEvents DGVSMA As System.Windows.Forms.DataGridView
+    Friend WithEvents TBGuid As System.Windows.Forms.TextBox
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents TBName As System.Windows.Forms.TextBox
+    Friend WithEvents TBVorname As System.Windows.Forms.TextBox
+    Friend WithEvents TBChipNummer As System.Windows.Forms.TextBox
+    Friend WithEvents TBAngezeigteNummer As System.Windows.Forms.TextBox
+    Friend WithEvents DTPvon As System.Windows.Forms.DateTimePicker
+    Friend WithEvents DTPbis As System.Windows.Forms.DateTimePicker
+    Friend WithEvents EP1 As System.Windows.Forms.ErrorProvider
+End Class
