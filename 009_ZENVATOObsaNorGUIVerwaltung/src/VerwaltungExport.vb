@@ -117,7 +117,7 @@ Public Class VerwaltungExport
             Case "230"
                 hauptdatenquelle = "SMA"
             Case "220"
-                hauptdatenquelle = "KontrollPunkte"
+                hauptdatenquelle = "Kontrollpunkte"
             Case "210"
                 hauptdatenquelle = "Kunden"
             Case "240"

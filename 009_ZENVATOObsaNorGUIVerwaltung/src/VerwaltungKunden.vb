@@ -409,7 +409,7 @@ Public Class VerwaltungKunden
 
             'KP Kopf:
 
-            strSQL = "delete kontrollpunkte where guid = '" + ardsKP.Tables(0).Rows(a)(0) + "'"
+            strSQL = "delete from kontrollpunkte where guid = '" + ardsKP.Tables(0).Rows(a)(0) + "'"
             globalVerwaltung.aktdb.db_schreib(strSQL)
 
         Next
@@ -418,7 +418,7 @@ Public Class VerwaltungKunden
 
 
         ' Kunden löschen:
-        strSQL = "delete kunden where guid = '" & TBGuid.Text.Replace("'", "''") & "'"
+        strSQL = "delete from kunden where guid = '" & TBGuid.Text.Replace("'", "''") & "'"
         globalVerwaltung.aktdb.db_schreib(strSQL)
 
         anzeige_leer()
