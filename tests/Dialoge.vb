@@ -30,12 +30,12 @@ Public Class Dialoge
                 Dim knopf = knoepfe.FirstOrDefault(Function(b) b.Text.Replace("&", "") = antwort)
                 If knopf IsNot Nothing Then antworten.Dequeue() Else knopf = knoepfe.First
                 knopf.PerformClick()
-            ElseIf f.GetType.Name = "VBInputBox" Then
+            ElseIf f.GetType.Name = "VBInputBox" OrElse (f.GetType Is GetType(Form) AndAlso f.Controls.OfType(Of TextBox).Any) Then
                 erledigt.Add(f)
                 Texte.Add(f.Controls.OfType(Of Label).First.Text)
                 If antworten.Count > 0 Then antworten.Dequeue()
                 f.Controls.OfType(Of TextBox).First.Text = antwort
-                f.AcceptButton.PerformClick()
+                If f.AcceptButton IsNot Nothing Then f.AcceptButton.PerformClick() Else f.Controls.OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = "OK").PerformClick()
             End If
         Next
     End Sub

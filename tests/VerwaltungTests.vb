@@ -148,3 +148,49 @@ Public Class VerwaltungKundenTests
         f.Close()
     End Sub
 End Class
+
+<Collection("Datenwurzel")>
+Public Class VerwaltungErfassungsgeraetTests
+    ''' <summary>
+    ''' Aktivieren mit der PIN gibt die unter Fehler 41 zurückgehaltenen Buchungen frei; beim Schließen
+    ''' wird die Überarbeitung der übrigen Fehler angeboten.
+    ''' </summary>
+    <Fact>
+    Public Sub Aktivieren_mit_PIN_gibt_Buchungen_frei()
+        Dim db As CDB = Start()
+        db.db_schreib("insert into buchungenII (guid, datumuhrzeit, erfassungsgeraet, kontrollpunkt, verbuchkz) values ('b1', '2026-01-01 10:00', '4711', 'C1', 0)")
+        db.db_schreib("insert into fehlerverwaltung (guid, datumuhrzeit, fehlerart, buchungII) values ('f1', '2026-01-01 10:00', 41, 'b1')")
+        db.db_schreib("insert into fehlerverwaltung (guid, datumuhrzeit, fehlerart, buchungII) values ('f2', '2026-01-01 10:00', 32, 'b9')")
+        Dim f = Zeige(New V.VerwaltungErfassungsgeraet)
+        Klick(Feld(f, "PBNeu"))
+        Feld(f, "TBSeriennummer").Text = "4711"
+        Feld(f, "CBModell").Text = V.globalVerwaltung.ueberSetz.GetString("ESModell3000")
+        Using d As New Dialoge("1", "OK")
+            CType(Feld(f, "CBXaktiviert"), CheckBox).Checked = True
+            Assert.Equal(V.globalVerwaltung.ueberSetz.GetString("PinFalsch"), d.Texte.Last)
+        End Using
+        Assert.False(CType(Feld(f, "CBXaktiviert"), CheckBox).Checked)
+        Using d As New Dialoge(V.globalVerwaltung.berechnePin("4711"))
+            CType(Feld(f, "CBXaktiviert"), CheckBox).Checked = True
+        End Using
+        Klick(Feld(f, "PBSpeichern"))
+        Assert.Equal("1", Wert(db, "select aktiv from erfassungsgeraete where seriennummer = '4711'"))
+        Assert.Equal("4", Wert(db, "select modell from erfassungsgeraete where seriennummer = '4711'"))
+        Assert.Equal("C1", Wert(db, "select kontrollpunkt from buchungen where guid = 'b1'"))
+        Assert.Equal("0", Wert(db, "select count(*) from buchungenII"))
+        Assert.Equal("f2", Wert(db, "select guid from fehlerverwaltung"))
+        Using d As New Dialoge("No")
+            f.Close()
+            Assert.Equal({V.globalVerwaltung.ueberSetz.GetString("FehlerUeberarbeiten")}, d.Texte)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Geraetegrenze_der_Lizenz_blendet_Neu_aus()
+        Dim db As CDB = Start("1")
+        db.db_schreib("insert into erfassungsgeraete values ('1', 1, 4)")
+        Dim f = Zeige(New V.VerwaltungErfassungsgeraet)
+        Assert.False(Feld(f, "PBNeu").Visible)
+        f.Close()
+    End Sub
+End Class

@@ -278,6 +278,10 @@ Public Class VerwaltungErfassungsgeraet
 
                 ToolStripStatusLabel1.Text = ""
 
+                ' Errors left after the release make FormClosing offer the review (FehlerUeberarbeiten).
+                aktdb.int_einlesen("select count(*) from fehlerverwaltung", False)
+                aktFehlerAnzahl = CInt(aktdb.Ergebnis.Tables(0).Rows(0)(0)) > 0
+
             End If
 
         End If
