@@ -4,6 +4,7 @@ Imports Xunit
 Imports ZENVATO.ObsaNor.DLL.DB
 Imports ZENVATO.ObsaNor.DLL.All
 Imports V = ZENVATO.ObsaNor.GUI.Verwaltung
+Imports ganz = ZENVATO.ObsaNor.GUI.Verwaltung.ganz_global
 
 ''' <summary>
 ''' Die Verwaltung (009). Die Formulare werden hinter der Lizenzprüfung direkt geöffnet, mit den
@@ -191,6 +192,83 @@ Public Class VerwaltungErfassungsgeraetTests
         db.db_schreib("insert into erfassungsgeraete values ('1', 1, 4)")
         Dim f = Zeige(New V.VerwaltungErfassungsgeraet)
         Assert.False(Feld(f, "PBNeu").Visible)
+        f.Close()
+    End Sub
+End Class
+
+''' <summary>schließt ein modal geöffnetes Formular des Typs T, sobald es sichtbar ist, und hält es fest</summary>
+Friend Class Schliesser(Of T As Form)
+    Implements IDisposable
+    Public Gesehen As T
+    Public Pruefung As Action(Of T)
+    Private WithEvents uhr As New Timer With {.Interval = 100}
+    Public Sub New(Optional pruefung As Action(Of T) = Nothing)
+        Me.Pruefung = pruefung
+        uhr.Start()
+    End Sub
+    Private Sub uhr_Tick(sender As Object, e As EventArgs) Handles uhr.Tick
+        For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray
+            If TypeOf f Is T AndAlso f.Visible AndAlso Gesehen Is Nothing Then
+                Gesehen = CType(f, T)
+                uhr.Stop()
+                If Pruefung IsNot Nothing Then Pruefung(Gesehen)
+                f.Close()
+            End If
+        Next
+    End Sub
+    Public Sub Dispose() Implements IDisposable.Dispose
+        uhr.Dispose()
+    End Sub
+End Class
+
+<Collection("Datenwurzel")>
+Public Class VerwaltungFehlerTests
+    Private Function Fehlerliste(db As CDB) As V.VerwaltungFehler
+        db.db_schreib("insert into routenkopf values ('r1', 7, 'Nachtrunde', '', '', 0, '2020-01-01', '2050-01-01')")
+        db.db_schreib("insert into fehlerverwaltung (guid, datumuhrzeit, fehlerart, fehlerbeschreibung, buchung, buchungII, routenzuordnung) values ('f1', " & ganz.machSQLDatum(Now.AddDays(-1), 3) & ", 31, 'alt', '', 'b1', '')")
+        db.db_schreib("insert into fehlerverwaltung (guid, datumuhrzeit, fehlerart, fehlerbeschreibung, buchung, buchungII, routenzuordnung) values ('f2', " & ganz.machSQLDatum(Now.AddHours(-1), 3) & ", 73, 'Reihenfolge', 'b2', '', 'r1')")
+        db.db_schreib("insert into fehlerverwaltung (guid, datumuhrzeit, fehlerart, fehlerbeschreibung, buchung, buchungII, routenzuordnung) values ('f3', " & ganz.machSQLDatum(Now.AddDays(-30), 3) & ", 41, 'zu alt', '', '', '')")
+        Return Zeige(New V.VerwaltungFehler)
+    End Function
+
+    ''' <summary>Liste nach Zeitraum (Standard: 14 Tage) und Fehlerart</summary>
+    <Fact>
+    Public Sub Liste_nach_Zeitraum_und_Art()
+        Dim db As CDB = Start()
+        Dim f = Fehlerliste(db)
+        Dim dgv = CType(Feld(f, "DGVFehler"), DataGridView)
+        Dim zeilen = Function() dgv.Rows.Cast(Of DataGridViewRow).Where(Function(z) Not z.IsNewRow).Select(Function(z) CStr(z.Cells(0).Value)).ToArray
+        Assert.Equal({"f2", "f1"}, zeilen())
+        Assert.EndsWith("(73)", CStr(dgv.Rows(0).Cells(2).Value))
+        Dim art = CType(Feld(f, "CBArt"), ComboBox)
+        art.Text = art.Items.Cast(Of String).First(Function(t) t.EndsWith("(31)"))
+        Klick(Feld(f, "PBSpeichern"))
+        Assert.Equal({"f1"}, zeilen())
+        CType(Feld(f, "DTPvon"), DateTimePicker).Value = Now.AddDays(-40)
+        art.Text = ""
+        Klick(Feld(f, "PBSpeichern"))
+        Assert.Equal(3, zeilen().Length)
+        f.Close()
+    End Sub
+
+    ''' <summary>Ein Routenfehler öffnet die Routenverwaltung auf seiner Route; andere Fehler melden keineFehlerRoute.</summary>
+    <Fact>
+    Public Sub Routenfehler_oeffnet_die_Route()
+        Dim db As CDB = Start()
+        Dim f = Fehlerliste(db)
+        Dim dgv = CType(Feld(f, "DGVFehler"), DataGridView)
+        Dim nummer As String = ""
+        Using s As New Schliesser(Of V.VerwaltungRouten)(Sub(r) nummer = Feld(r, "TBNummer").Text)
+            dgv.CurrentCell = dgv.Rows(0).Cells(1)
+            Klick(Feld(f, "PBRouten"))
+            Assert.NotNull(s.Gesehen)
+        End Using
+        Assert.Equal("7", nummer)
+        Using d As New Dialoge("OK")
+            dgv.CurrentCell = dgv.Rows(1).Cells(1)
+            Klick(Feld(f, "PBRouten"))
+            Assert.Equal({V.globalVerwaltung.ueberSetz.GetString("keineFehlerRoute")}, d.Texte)
+        End Using
         f.Close()
     End Sub
 End Class
