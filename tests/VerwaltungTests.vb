@@ -272,3 +272,120 @@ Public Class VerwaltungFehlerTests
         f.Close()
     End Sub
 End Class
+
+<Collection("Datenwurzel")>
+Public Class VerwaltungRoutenTests
+    Private Shared Function Zeilen(dgv As DataGridView) As DataGridViewRow()
+        Return dgv.Rows.Cast(Of DataGridViewRow).Where(Function(z) Not z.IsNewRow).ToArray
+    End Function
+
+    ''' <summary>
+    ''' Route anlegen, Stationen (VerwaltungRoutenDetails) hinzufügen, verschieben, ändern, löschen,
+    ''' dann je Station Lage, Anweisung und Bild (in den Pic-Ordner kopiert) speichern.
+    ''' </summary>
+    <Fact>
+    Public Sub Route_mit_Stationen_und_Anweisungen()
+        Dim db As CDB = Start()
+        db.db_schreib("insert into kontrollpunkte values ('kp1', 'Tor', '', 'C1', '1', '2020-01-01', '2050-01-01')")
+        db.db_schreib("insert into kontrollpunkte values ('kp2', 'Keller', '', 'C2', '2', '2020-01-01', '2050-01-01')")
+        db.db_schreib("insert into kontrollpunkte values ('kp3', 'Dach', '', 'C3', '3', '2020-01-01', '2050-01-01')")
+        Dim f = Zeige(New V.VerwaltungRouten)
+        Klick(Feld(f, "PBNeu"))
+        Feld(f, "TBNummer").Text = "7"
+        Feld(f, "TBBezeichnung").Text = "Nachtrunde"
+        Feld(f, "CBStartChip").Text = "(1) Tor"
+        Klick(Feld(f, "PBSpeichern"))
+        Assert.Equal("kp1", Wert(db, "select startchip from routenkopf where nummer = 7"))
+        Dim route As String = Wert(db, "select guid from routenkopf")
+        Dim dgvRoute = CType(Feld(f, "DGVRoute"), DataGridView)
+        Doppelklick(dgvRoute, 0)
+        Using s As New Schliesser(Of V.VerwaltungRoutenDetails)(
+            Sub(r)
+                Dim dgv = CType(Feld(r, "DGVDetails"), DataGridView)
+                Dim kp = CType(Feld(r, "CBKontrollPunkt"), ComboBox)
+                For Each i As Integer In {0, 1, 2}
+                    Klick(Feld(r, "PBNeu"))
+                    kp.SelectedIndex = i
+                    Klick(Feld(r, "PBSpeichern"))
+                Next
+                Assert.Equal({"Tor", "Keller", "Dach"}, Zeilen(dgv).Select(Function(z) CStr(z.Cells(3).Value)))
+                dgv.CurrentCell = dgv.Rows(2).Cells(1)
+                Klick(Feld(r, "PBRauf"))
+                Assert.Equal({"Tor", "Dach", "Keller"}, Zeilen(dgv).Select(Function(z) CStr(z.Cells(3).Value)))
+                Doppelklick(dgv, 1)
+                Feld(r, "TBAnzahl").Text = "2"
+                CType(Feld(r, "CBXZeitfenster"), CheckBox).Checked = True
+                CType(Feld(r, "DTPZeitVon"), DateTimePicker).Value = Now.Date.AddHours(22)
+                CType(Feld(r, "DTPZeitBis"), DateTimePicker).Value = Now.Date.AddHours(23).AddMinutes(30)
+                Klick(Feld(r, "PBSpeichern"))
+                Doppelklick(dgv, 0)
+                Using d As New Dialoge("Yes")
+                    Klick(Feld(r, "PBLoeschen"))
+                End Using
+            End Sub)
+            Klick(Feld(f, "PBRoutenDetails"))
+            Assert.NotNull(s.Gesehen)
+        End Using
+        Assert.Equal("Dach 1 2 True 1320 1410|Keller 2 1 False 0 0", String.Join("|", From z In Zeilen2(db, route) Select z))
+        ' Anweisungen: die erste Station bekommt Lage, Anweisung und Bild
+        Dim bild As String = Path.Combine(Path.GetTempPath, "wache.png")
+        Using b As New Bitmap(2, 2) : b.Save(bild, Imaging.ImageFormat.Png) : End Using
+        Using s As New Schliesser(Of V.VerwaltungRoutenAnweisung)(
+            Sub(a)
+                Feld(a, "TBLage").Text = "hinter dem Lager"
+                Feld(a, "TBAnweisung").Text = "Tür prüfen"
+                Using w As New Dateiwahl(bild.Replace("/", "\"))
+                    CType(Feld(a, "Button1"), Button).PerformClick()
+                End Using
+                Klick(Feld(a, "PBSpeichern"))
+            End Sub)
+            Klick(Feld(f, "PBAnweisung"))
+            Assert.NotNull(s.Gesehen)
+        End Using
+        Assert.Equal("hinter dem Lager|Tür prüfen|wache.png", Wert(db, "select concat(lagebeschreibung, '|', anweisung, '|', bild) from routenanweisung, routendetails where routendetails.guid = routenanweisung.position and routendetails.position = 1"))
+        Assert.True(File.Exists(Wurzel & "Pic/wache.png"))
+        Assert.Equal("2", Wert(db, "select count(*) from routenanweisung"))
+        Using d As New Dialoge("Yes")
+            Klick(Feld(f, "PBLoeschen"))
+        End Using
+        Assert.Equal("0", Wert(db, "select count(*) from routenkopf"))
+        Assert.Equal("0", Wert(db, "select count(*) from routendetails"))
+        f.Close()
+    End Sub
+
+    Private Shared Function Zeilen2(db As CDB, route As String) As IEnumerable(Of String)
+        db.int_einlesen("select kontrollpunkte.bezeichnung, position, anzahl, zeitfenster, zeitfenstervon, zeitfensterbis from routendetails, kontrollpunkte where kontrollpunkte.guid = kontrollpunkt and routenguid = '" & route & "' order by position")
+        Return db.Ergebnis.Tables(0).Rows.Cast(Of DataRow).Select(Function(z) String.Join(" ", z.ItemArray.Select(Function(w) w.ToString))).ToArray
+    End Function
+End Class
+
+''' <summary>wählt im nächsten Dateidialog (Mono) die angegebene Datei</summary>
+Friend Class Dateiwahl
+    Implements IDisposable
+    Private ReadOnly datei As String
+    Private WithEvents uhr As New Timer With {.Interval = 100}
+    Public Sub New(datei As String)
+        Me.datei = datei
+        uhr.Start()
+    End Sub
+    Private Sub uhr_Tick(sender As Object, e As EventArgs) Handles uhr.Tick
+        For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray
+            Dim oeffnen = AlleKnoepfe(f).FirstOrDefault(Function(b) b.Text.Replace("&", "") = "Open")
+            If f.Visible AndAlso oeffnen IsNot Nothing Then
+                uhr.Stop()
+                ' die Auswahlfelder von oben: Suchen in, Dateiname, Dateityp
+                Alle(f).OfType(Of ComboBox).OrderBy(Function(c) c.PointToScreen(Point.Empty).Y).ElementAt(1).Text = datei
+                oeffnen.PerformClick()
+            End If
+        Next
+    End Sub
+    Private Shared Function Alle(c As Control) As IEnumerable(Of Control)
+        Return c.Controls.Cast(Of Control).Concat(c.Controls.Cast(Of Control).SelectMany(Function(k) Alle(k)))
+    End Function
+    Private Shared Function AlleKnoepfe(c As Control) As IEnumerable(Of Button)
+        Return Alle(c).OfType(Of Button)
+    End Function
+    Public Sub Dispose() Implements IDisposable.Dispose
+        uhr.Dispose()
+    End Sub
+End Class

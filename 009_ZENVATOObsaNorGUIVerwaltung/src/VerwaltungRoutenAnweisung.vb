@@ -223,7 +223,7 @@ Public Class VerwaltungRoutenAnweisung
             dat = System.Environment.GetFolderPath(Environment.SpecialFolder.CommonDocuments) & "\ZENVATO.ObsaNor\Pic\" & TBBild.Text
             ' Only the bare file name is stored, and it is resolved against the shared Pic folder.
             ' Image.FromFile keeps the file open for as long as the image lives.
-            PBBild.Image = Image.FromFile(dat)
+            PBBild.Image = Image.FromStream(New IO.MemoryStream(IO.File.ReadAllBytes(dat))) ' read through managed IO: libgdiplus does not map the backslash path
         Else
             PBBild.Image = Nothing
         End If
@@ -278,8 +278,7 @@ Public Class VerwaltungRoutenAnweisung
 
         TBBild.Text = DateiTeil
         'Bild 
-        PBBild.Image = Image.FromFile(System.Environment.GetFolderPath(Environment.SpecialFolder.CommonDocuments) & "\ZENVATO.ObsaNor\Pic\" & DateiTeil)
-
+        PBBild.Image = Image.FromStream(New IO.MemoryStream(IO.File.ReadAllBytes(System.Environment.GetFolderPath(Environment.SpecialFolder.CommonDocuments) & "\ZENVATO.ObsaNor\Pic\" & DateiTeil))) ' read through managed IO: libgdiplus does not map the backslash path
     End Sub
 
     Private Sub PBSpeichern_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PBSpeichern.Click
