@@ -146,7 +146,7 @@ Public Class vorSchaltUni
         ' With no settings row, the setup tool is started and this application ends; a failed
         ' start is only logged before ending.
         If dsBenutzerEinstellungen.Tables("Einstellungen").Rows.Count < 1 Then
-            If Mid(meinAssembly.GetTypes()(0).Namespace.ToString, 1, 28) <> "ZENVATO.ObsaNor.GUI.Customizing" Then
+            If Mid(meinAssembly.GetTypes()(0).Namespace.ToString, 1, 31) <> "ZENVATO.ObsaNor.GUI.Customizing" Then
                 Dim proc As New Process
                 With proc
                     .StartInfo.WorkingDirectory = CurDir()
@@ -175,7 +175,7 @@ Public Class vorSchaltUni
             If aktXMLDatei.Ergebnis.Tables("Einstellungen").Rows(0).IsNull("DatenbankArt") Or aktXMLDatei.Ergebnis.Tables("Einstellungen").Rows(0).IsNull("ConnectionString") Then aufDa_fehlt = True
 
             If aufDa_fehlt Then
-                If Mid(meinAssembly.GetTypes()(0).Namespace.ToString, 1, 28) <> "ZENVATO.ObsaNor.GUI.Customizing" Then
+                If Mid(meinAssembly.GetTypes()(0).Namespace.ToString, 1, 31) <> "ZENVATO.ObsaNor.GUI.Customizing" Then
                     Dim proc As New Process
                     With proc
                         .StartInfo.WorkingDirectory = CurDir()

@@ -88,7 +88,7 @@ Public Class CustomizingModulverwaltung
             End If
             ' Rows whose column 1 begins with the current culture name are dropped. With culture
             ' "de-DE", the first 5 characters are compared.
-            If Mid(dsModuln.Tables("Bezeichnung").Rows.Item(i).Item(1), 1, Len(My.Application.Culture.ToString)) = My.Application.Culture.ToString Then
+            If Mid(dsModuln.Tables("Bezeichnung").Rows.Item(i).Item(1), 1, Len(My.Application.Culture.ToString)) <> My.Application.Culture.ToString Then
                 dsModuln.Tables("Bezeichnung").Rows.Item(i).Delete()
                 ' Stepping back means the row that moves into slot i, once the deleted row leaves
                 ' the collection, is still checked.

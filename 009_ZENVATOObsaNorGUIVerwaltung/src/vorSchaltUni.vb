@@ -128,7 +128,7 @@ Public Class vorSchaltUni
         If (dsBenutzerEinstellungen.Tables("Einstellungen").Rows.Count < 1) Then
             'Benutzer beendet gerade Customizing 
             Dim p As System.Diagnostics.Process
-            If Mid(aktAssembly.GetTypes()(0).Namespace.ToString, 1, 28) <> "ZENVATO.ObsaNor.GUI.Customizing" Then
+            If Mid(aktAssembly.GetTypes()(0).Namespace.ToString, 1, 31) <> "ZENVATO.ObsaNor.GUI.Customizing" Then
                 p = New System.Diagnostics.Process
                 With p
                     .StartInfo.WorkingDirectory = CurDir()
@@ -160,7 +160,7 @@ Public Class vorSchaltUni
                 neueDatenbank = True
             End If
             If neueDatenbank Then
-                If Mid(aktAssembly.GetTypes()(0).Namespace.ToString, 1, 28) <> "ZENVATO.ObsaNor.GUI.Customizing" Then
+                If Mid(aktAssembly.GetTypes()(0).Namespace.ToString, 1, 31) <> "ZENVATO.ObsaNor.GUI.Customizing" Then
                     Dim p = New System.Diagnostics.Process
                     With p
                         .StartInfo.WorkingDirectory = CurDir()
