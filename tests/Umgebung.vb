@@ -52,4 +52,26 @@ Public Module Umgebung
         db.int_einlesen(sql)
         Return db.Ergebnis.Tables(0).Rows(0).Item(0).ToString
     End Function
+
+    ''' <summary>
+    ''' startet ein Programm des Ausgabeordners als eigenen Prozess (wie ein Benutzer, mit Argumenten)
+    ''' und bestätigt jede seiner Meldungen (Fenstertitel = Programmname) mit Enter über xdotool,
+    ''' bis es endet (höchstens 60 s); gibt die Zahl der bestätigten Meldungen zurück
+    ''' </summary>
+    Public Function StarteProgramm(programm As String, argumente As String) As Integer
+        Dim p As Process = Process.Start(New ProcessStartInfo("mono", programm & ".exe " & argumente) With {.UseShellExecute = False, .WorkingDirectory = Ausgabe})
+        Dim bestaetigt As Integer = 0
+        Dim ende As Date = Now.AddSeconds(60)
+        Do Until p.WaitForExit(700) OrElse Now > ende
+            Dim suche As Process = Process.Start(New ProcessStartInfo("xdotool", "search --onlyvisible --name ^" & programm & "$") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+            Dim fenster As String = suche.StandardOutput.ReadLine()
+            suche.WaitForExit()
+            If fenster IsNot Nothing Then
+                Process.Start("xdotool", "windowfocus --sync " & fenster & " key Return").WaitForExit()
+                bestaetigt += 1
+            End If
+        Loop
+        If Not p.HasExited Then p.Kill()
+        Return bestaetigt
+    End Function
 End Module

@@ -167,8 +167,8 @@ Public Class Form1
                     If weiterMachen Then
                         For zae3 As Integer = 0 To aktDataSet.Tables(0).Rows.Count - 1
                             anweisung = "insert into erfassungsgeraete (seriennummer, aktiv, modell) values ('"
-                            anweisung = anweisung & Replace(aktDataSet.Tables(0).Rows(zae3).Item(0).ToString, "'", "''") & "','"
-                            anweisung = anweisung & aktDataSet.Tables(0).Rows(zae3).Item(1) & "',"
+                            anweisung = anweisung & Replace(aktDataSet.Tables(0).Rows(zae3).Item(0).ToString, "'", "''") & "',"
+                            anweisung = anweisung & aktDataSet.Tables(0).Rows(zae3).Item(1) & ","
                             anweisung = anweisung & aktDataSet.Tables(0).Rows(zae3).Item(2) & ")"
                             aktdb.db_schreib(anweisung)
                         Next
