@@ -247,16 +247,19 @@ Public Class BuchungsListe
                 Rr = Me.RBSMA.Text
                 Dim SQL2 As String = ""
 
-                ' Each bound is the entry text up to its first comma, which drops the first name.
-                For zaeler As Integer = 1 To Len(Me.CBVon.Text)
-                    If Mid(Me.CBVon.Text, zaeler, 1) = "," Then
-                        SQL2 = "select guid from sma where name >= '" + Replace(Mid(Me.CBVon.Text, 1, zaeler - 1), "'", "''") + "' "
+                ' Each bound is the entry text up to its first comma, which drops the first name;
+                ' the leading "(number) " of the entry is dropped too.
+                Dim vonText As String = Mid(Me.CBVon.Text, InStr(Me.CBVon.Text, ") ") + IIf(InStr(Me.CBVon.Text, ") ") > 0, 2, 1))
+                Dim bisText As String = Mid(Me.CBBis.Text, InStr(Me.CBBis.Text, ") ") + IIf(InStr(Me.CBBis.Text, ") ") > 0, 2, 1))
+                For zaeler As Integer = 1 To Len(vonText)
+                    If Mid(vonText, zaeler, 1) = "," Then
+                        SQL2 = "select guid from sma where name >= '" + Replace(Mid(vonText, 1, zaeler - 1), "'", "''") + "' "
                         Exit For
                     End If
                 Next
-                For zaeler As Integer = 1 To Len(Me.CBBis.Text)
-                    If Mid(Me.CBBis.Text, zaeler, 1) = "," Then
-                        SQL2 = SQL2 + " and name <= '" + Replace(Mid(Me.CBBis.Text, 1, zaeler - 1), "'", "''") + "' "
+                For zaeler As Integer = 1 To Len(bisText)
+                    If Mid(bisText, zaeler, 1) = "," Then
+                        SQL2 = SQL2 + " and name <= '" + Replace(Mid(bisText, 1, zaeler - 1), "'", "''") + "' "
                         Exit For
                     End If
                 Next

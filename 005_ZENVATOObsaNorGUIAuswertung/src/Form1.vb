@@ -241,7 +241,7 @@ Public Class Form1
                     dsAuswertung = New System.Data.DataSet
                     selectString = "select routenkopf.nummer, routenkopf.bezeichnung, kontrollpunkte.angezeigtenummer, kontrollpunkte.bezeichnung as beschreibung, routenanweisung.lagebeschreibung, "
                     selectString = selectString + "routenanweisung.anweisung, routenanweisung.bild from routenkopf, routenanweisung, kontrollpunkte where routenanweisung.routenguid = '" + Trim(externSelektion).Replace("'", "''")
-                    selectString = selectString + "'" + vbTab + "and dbo.routenkopf.guid = dbo.routenanweisung.routenguid and dbo.kontrollpunkte.guid = (select kontrollpunkt from dbo.routendetails where guid = dbo.routenanweisung.position)"
+                    selectString = selectString + "'" + vbTab + "and routenkopf.guid = routenanweisung.routenguid and kontrollpunkte.guid = (select kontrollpunkt from routendetails where guid = routenanweisung.position)"
                     aktdb.db_oeffnen()
                     aktdb.int_einlesen(selectString, False)
                     dsAuswertung = aktdb.Ergebnis.Copy

@@ -56,7 +56,7 @@ Public Class anmeldung
         groessenAnpassung = New DLL.Util.CResizer(Me)
         Me.Text += " 2.1.6.6"
         ' ueberSetz is only created here, so ueberpruefen must not run before Load.
-        ueberSetz = New Resources.ResourceManager("ZENVATO.ObsaNor.GUI.Verwaltung.ZENVATO.ObsaNor.GUI.Verwaltung", GetType(Form1).Assembly)
+        ueberSetz = New Resources.ResourceManager("ZENVATO.ObsaNor.GUI.Auswertung.ZENVATO.ObsaNor.GUI.Auswertung", GetType(Form1).Assembly)
         eintragenHotKey()
     End Sub
 
