@@ -4,6 +4,7 @@ Imports Xunit
 Imports ZENVATO.ObsaNor.DLL.DB
 Imports ZENVATO.ObsaNor.DLL.All
 Imports V = ZENVATO.ObsaNor.GUI.Verwaltung
+Imports ganz = ZENVATO.ObsaNor.GUI.Verwaltung.ganz_global
 
 ''' <summary>
 ''' Die Verwaltung (009). Die Formulare werden hinter der Lizenzprüfung direkt geöffnet, mit den
@@ -145,6 +146,129 @@ Public Class VerwaltungKundenTests
         db.db_schreib("insert into kunden (guid, kundennummer, bezeichnung) values ('k1', '1', 'A')")
         Dim f = Zeige(New V.VerwaltungKunden)
         Assert.False(Feld(f, "PBNeu").Visible)
+        f.Close()
+    End Sub
+End Class
+
+<Collection("Datenwurzel")>
+Public Class VerwaltungErfassungsgeraetTests
+    ''' <summary>
+    ''' Aktivieren mit der PIN gibt die unter Fehler 41 zurückgehaltenen Buchungen frei; beim Schließen
+    ''' wird die Überarbeitung der übrigen Fehler angeboten.
+    ''' </summary>
+    <Fact>
+    Public Sub Aktivieren_mit_PIN_gibt_Buchungen_frei()
+        Dim db As CDB = Start()
+        db.db_schreib("insert into buchungenII (guid, datumuhrzeit, erfassungsgeraet, kontrollpunkt, verbuchkz) values ('b1', '2026-01-01 10:00', '4711', 'C1', 0)")
+        db.db_schreib("insert into fehlerverwaltung (guid, datumuhrzeit, fehlerart, buchungII) values ('f1', '2026-01-01 10:00', 41, 'b1')")
+        db.db_schreib("insert into fehlerverwaltung (guid, datumuhrzeit, fehlerart, buchungII) values ('f2', '2026-01-01 10:00', 32, 'b9')")
+        Dim f = Zeige(New V.VerwaltungErfassungsgeraet)
+        Klick(Feld(f, "PBNeu"))
+        Feld(f, "TBSeriennummer").Text = "4711"
+        Feld(f, "CBModell").Text = V.globalVerwaltung.ueberSetz.GetString("ESModell3000")
+        Using d As New Dialoge("1", "OK")
+            CType(Feld(f, "CBXaktiviert"), CheckBox).Checked = True
+            Assert.Equal(V.globalVerwaltung.ueberSetz.GetString("PinFalsch"), d.Texte.Last)
+        End Using
+        Assert.False(CType(Feld(f, "CBXaktiviert"), CheckBox).Checked)
+        Using d As New Dialoge(V.globalVerwaltung.berechnePin("4711"))
+            CType(Feld(f, "CBXaktiviert"), CheckBox).Checked = True
+        End Using
+        Klick(Feld(f, "PBSpeichern"))
+        Assert.Equal("1", Wert(db, "select aktiv from erfassungsgeraete where seriennummer = '4711'"))
+        Assert.Equal("4", Wert(db, "select modell from erfassungsgeraete where seriennummer = '4711'"))
+        Assert.Equal("C1", Wert(db, "select kontrollpunkt from buchungen where guid = 'b1'"))
+        Assert.Equal("0", Wert(db, "select count(*) from buchungenII"))
+        Assert.Equal("f2", Wert(db, "select guid from fehlerverwaltung"))
+        Using d As New Dialoge("No")
+            f.Close()
+            Assert.Equal({V.globalVerwaltung.ueberSetz.GetString("FehlerUeberarbeiten")}, d.Texte)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Geraetegrenze_der_Lizenz_blendet_Neu_aus()
+        Dim db As CDB = Start("1")
+        db.db_schreib("insert into erfassungsgeraete values ('1', 1, 4)")
+        Dim f = Zeige(New V.VerwaltungErfassungsgeraet)
+        Assert.False(Feld(f, "PBNeu").Visible)
+        f.Close()
+    End Sub
+End Class
+
+''' <summary>schließt ein modal geöffnetes Formular des Typs T, sobald es sichtbar ist, und hält es fest</summary>
+Friend Class Schliesser(Of T As Form)
+    Implements IDisposable
+    Public Gesehen As T
+    Public Pruefung As Action(Of T)
+    Private WithEvents uhr As New Timer With {.Interval = 100}
+    Public Sub New(Optional pruefung As Action(Of T) = Nothing)
+        Me.Pruefung = pruefung
+        uhr.Start()
+    End Sub
+    Private Sub uhr_Tick(sender As Object, e As EventArgs) Handles uhr.Tick
+        For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray
+            If TypeOf f Is T AndAlso f.Visible AndAlso Gesehen Is Nothing Then
+                Gesehen = CType(f, T)
+                uhr.Stop()
+                If Pruefung IsNot Nothing Then Pruefung(Gesehen)
+                f.Close()
+            End If
+        Next
+    End Sub
+    Public Sub Dispose() Implements IDisposable.Dispose
+        uhr.Dispose()
+    End Sub
+End Class
+
+<Collection("Datenwurzel")>
+Public Class VerwaltungFehlerTests
+    Private Function Fehlerliste(db As CDB) As V.VerwaltungFehler
+        db.db_schreib("insert into routenkopf values ('r1', 7, 'Nachtrunde', '', '', 0, '2020-01-01', '2050-01-01')")
+        db.db_schreib("insert into fehlerverwaltung (guid, datumuhrzeit, fehlerart, fehlerbeschreibung, buchung, buchungII, routenzuordnung) values ('f1', " & ganz.machSQLDatum(Now.AddDays(-1), 3) & ", 31, 'alt', '', 'b1', '')")
+        db.db_schreib("insert into fehlerverwaltung (guid, datumuhrzeit, fehlerart, fehlerbeschreibung, buchung, buchungII, routenzuordnung) values ('f2', " & ganz.machSQLDatum(Now.AddHours(-1), 3) & ", 73, 'Reihenfolge', 'b2', '', 'r1')")
+        db.db_schreib("insert into fehlerverwaltung (guid, datumuhrzeit, fehlerart, fehlerbeschreibung, buchung, buchungII, routenzuordnung) values ('f3', " & ganz.machSQLDatum(Now.AddDays(-30), 3) & ", 41, 'zu alt', '', '', '')")
+        Return Zeige(New V.VerwaltungFehler)
+    End Function
+
+    ''' <summary>Liste nach Zeitraum (Standard: 14 Tage) und Fehlerart</summary>
+    <Fact>
+    Public Sub Liste_nach_Zeitraum_und_Art()
+        Dim db As CDB = Start()
+        Dim f = Fehlerliste(db)
+        Dim dgv = CType(Feld(f, "DGVFehler"), DataGridView)
+        Dim zeilen = Function() dgv.Rows.Cast(Of DataGridViewRow).Where(Function(z) Not z.IsNewRow).Select(Function(z) CStr(z.Cells(0).Value)).ToArray
+        Assert.Equal({"f2", "f1"}, zeilen())
+        Assert.EndsWith("(73)", CStr(dgv.Rows(0).Cells(2).Value))
+        Dim art = CType(Feld(f, "CBArt"), ComboBox)
+        art.Text = art.Items.Cast(Of String).First(Function(t) t.EndsWith("(31)"))
+        Klick(Feld(f, "PBSpeichern"))
+        Assert.Equal({"f1"}, zeilen())
+        CType(Feld(f, "DTPvon"), DateTimePicker).Value = Now.AddDays(-40)
+        art.Text = ""
+        Klick(Feld(f, "PBSpeichern"))
+        Assert.Equal(3, zeilen().Length)
+        f.Close()
+    End Sub
+
+    ''' <summary>Ein Routenfehler öffnet die Routenverwaltung auf seiner Route; andere Fehler melden keineFehlerRoute.</summary>
+    <Fact>
+    Public Sub Routenfehler_oeffnet_die_Route()
+        Dim db As CDB = Start()
+        Dim f = Fehlerliste(db)
+        Dim dgv = CType(Feld(f, "DGVFehler"), DataGridView)
+        Dim nummer As String = ""
+        Using s As New Schliesser(Of V.VerwaltungRouten)(Sub(r) nummer = Feld(r, "TBNummer").Text)
+            dgv.CurrentCell = dgv.Rows(0).Cells(1)
+            Klick(Feld(f, "PBRouten"))
+            Assert.NotNull(s.Gesehen)
+        End Using
+        Assert.Equal("7", nummer)
+        Using d As New Dialoge("OK")
+            dgv.CurrentCell = dgv.Rows(1).Cells(1)
+            Klick(Feld(f, "PBRouten"))
+            Assert.Equal({V.globalVerwaltung.ueberSetz.GetString("keineFehlerRoute")}, d.Texte)
+        End Using
         f.Close()
     End Sub
 End Class
