@@ -180,7 +180,7 @@ Public Class CDaImp
         Return True
     End Function
     'hier wird das "rohe" Ergebnis in die Dataset geschrieben
-    Private Sub machDaten(ByVal eingabe As String)
+    Friend Sub machDaten(ByVal eingabe As String)
         Dim buchung As String
         Dim minuten As Integer
         Dim zeit As Date

@@ -223,7 +223,7 @@ Public Class C3000DLL
     ''' field 3 the timestamp and field 4 the chip. A non-numeric field 2, or too few fields,
     ''' throws.
     ''' </summary>
-    Private Sub mach_buchung(ByRef eingabe As String, ByRef kollektor As String, ByRef datumUhrzeit As String, ByRef chip As String, ByRef art As Integer)
+    Friend Sub mach_buchung(ByRef eingabe As String, ByRef kollektor As String, ByRef datumUhrzeit As String, ByRef chip As String, ByRef art As Integer)
 
 
         Dim teile() As String

@@ -127,6 +127,11 @@ Public Class CBTUComm
         Return _kommGeraet.uhrzeit
     End Function
 
+    'Uhr des Kollektors stellen (Aufruf beim Schließen der Kommunikation)
+    Public Function uhrzeitSetzen() As Boolean
+        Return uhrzeit()
+    End Function
+
     Public Function endVerarbeitung() As Boolean Implements Schnittstellen.ICommZENVATO.endVerarbeitung
         Return _kommGeraet.endVerarbeitung
     End Function
@@ -178,23 +183,23 @@ Public Class CBTUComm
     ''' </summary>
     Private Sub machArt()
         Select Case _art
-            Case globalComm.GECommSysteme.conCM800
+            Case globalComm.GECommSysteme.Modell800
                 _kommGeraet = New CM800()
-            Case globalComm.GECommSysteme.conCM1000
+            Case globalComm.GECommSysteme.Modell1000
                 _kommGeraet = New CM1000()
-            Case globalComm.GECommSysteme.conProxy
+            Case globalComm.GECommSysteme.Proxy
                 _kommGeraet = New CProxy()
-            Case globalComm.GECommSysteme.conCM3000
+            Case globalComm.GECommSysteme.Modell3000
                 _kommGeraet = New CM3000()
-            Case globalComm.GECommSysteme.conCM3000GSM
+            Case globalComm.GECommSysteme.Modell3000GSM
                 _kommGeraet = New CM3000GSM()
-            Case globalComm.GECommSysteme.conCM3000Plus
+            Case globalComm.GECommSysteme.Modell3000Plus
                 _kommGeraet = New CM3000Plus()
-            Case globalComm.GECommSysteme.conCM3000PlusEth
+            Case globalComm.GECommSysteme.Modell3000PlusEth
                 _kommGeraet = New CM3000PlusEth()
-            Case globalComm.GECommSysteme.conCDaImp
+            Case globalComm.GECommSysteme.DatenImport
                 _kommGeraet = New CDaImp()
-            Case globalComm.GECommSysteme.conNfc
+            Case globalComm.GECommSysteme.NFC
                 _kommGeraet = New CNFC()
         End Select
     End Sub

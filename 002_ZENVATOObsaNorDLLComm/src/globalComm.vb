@@ -138,3 +138,17 @@ Module globalComm
     End Enum
 
 End Module
+
+''' <summary>
+''' Zustand eines Kollektors (ICommZENVATO.Zustand), wie CDaImp und CNFC ihn setzen und die
+''' Kommunikation ihn abfragt: kaputt = Auslesung liegt in Ergebnis, lastmemory = nichts zu lesen,
+''' versuchStart = Zuordnung läuft, beendet = Zuordnung fertig, fertig = Auslesung abgeschlossen.
+''' </summary>
+Public Enum commZustand As Integer
+    nixlos = 0
+    versuchStart = 66
+    lastmemory = 88
+    kaputt = 99
+    beendet = 101
+    fertig = 999
+End Enum
