@@ -4,3 +4,5 @@ set -euo pipefail
 cd "$(dirname "$0")/.."
 dotnet build ObsaNor.slnx -nologo -v q -clp:ErrorsOnly
 gcc -shared -fPIC -O2 -o bin/libobsanorwin32.so stubs/win32/win32.c
+gcc -shared -fPIC -O2 -o bin/libobsanorpty.so stubs/collector/ptyshim.c -ldl
+gcc -shared -fPIC -O2 -o bin/libobsanorbp02sck.so stubs/bp02sck/bp02sck.c

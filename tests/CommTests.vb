@@ -15,12 +15,13 @@ Public Module CommUmgebung
     Public ReadOnly Stubs As String = Path.GetFullPath(Path.Combine(Ausgabe, "..", "stubs"))
 
     ''' <summary>öffnet den Kollektor n an schnittstelle und wartet, bis er nicht mehr 0 meldet</summary>
-    Public Function Auslesen(n As Integer, schnittstelle As String) As CBTUComm
+    Public Function Auslesen(n As Integer, schnittstelle As String, Optional danach As Action = Nothing) As CBTUComm
         Thread.CurrentThread.CurrentCulture = New CultureInfo("de-DE")
         Dim comm As New CBTUComm(n)
         comm.boolMonitoring = True
         comm.Schnittstelle = schnittstelle
         Assert.True(comm.oeffnen(), comm.strMonitoring)
+        If danach IsNot Nothing Then danach()
         Dim bis As Date = Now.AddSeconds(20)
         Do While comm.Zustand = commZustand.nixlos AndAlso Now < bis
             Thread.Sleep(50)
@@ -43,6 +44,22 @@ Public Module CommUmgebung
         Dim system = GetType(ConfigurationManager).GetField("configSystem", BindingFlags.Static Or BindingFlags.NonPublic)
         system.SetValue(Nothing, Activator.CreateInstance(system.GetValue(Nothing).GetType(), True))
     End Sub
+
+    ''' <summary>schließt wie die Kommunikation beim Schließen des Fensters</summary>
+    Public Sub Schliessen(comm As CBTUComm)
+        comm.endVerarbeitung()
+        comm.uhrzeitSetzen()
+        comm.schliessen()
+    End Sub
+
+    ''' <summary>wartet, bis datei existiert und etwas enthält</summary>
+    Public Function Inhalt(datei As String) As String
+        For i As Integer = 1 To 100
+            If File.Exists(datei) AndAlso File.ReadAllText(datei) <> "" Then Return File.ReadAllText(datei)
+            Thread.Sleep(100)
+        Next
+        Return ""
+    End Function
 
     ''' <summary>startet ein Programm der Stand-ins und wartet, bis es auf dem TCP-Port horcht</summary>
     Public Function StartDienst(programm As String, argumente As String, port As Integer) As Process
@@ -135,5 +152,106 @@ Public Class NFCTests
         Finally
             p.Kill()
         End Try
+    End Sub
+End Class
+
+<Collection("Datenwurzel")>
+Public Class SeriellTests
+    ' Kopf 2026-03-01 10:30, +5 min Chip 0000A1B2C3, +10 min Chip 0001020304
+    Private Const Auslesung As String = "1A03010A1E00050000A1B2C30A0001020304FF"
+
+    ''' <summary>Kollektor-Stand-in an der pty ordner/tty (socat)</summary>
+    Private Function Kollektor(antwort As String, ordner As String, Optional gsm As Boolean = False) As Process
+        File.WriteAllText(Path.Combine(ordner, "antwort.txt"), antwort)
+        Dim port As String = Path.Combine(ordner, "tty")
+        Dim p As Process = Process.Start(New ProcessStartInfo("socat", "pty,raw,echo=0,link=" & port &
+            " ""EXEC:python3 " & Path.Combine(Stubs, "collector", "kollektor.py") & " " & Path.Combine(ordner, "antwort.txt") & " " &
+            Path.Combine(ordner, "uhr.txt") & If(gsm, " gsm", "") & """") With {.UseShellExecute = False})
+        For i As Integer = 1 To 50
+            If File.Exists(port) Then Exit For
+            Thread.Sleep(100)
+        Next
+        Return p
+    End Function
+
+    <Fact>
+    Public Sub Serielle_Kollektoren_lesen_und_stellen_die_Uhr()
+        NeueWurzel()
+        Dim ordner As String = Path.GetFullPath(Wurzel & "seriell")
+        For Each n As Integer In {0, 1, 2, 3, 6}
+            Directory.CreateDirectory(ordner)
+            Dim p As Process = Kollektor("K123;" & Auslesung, ordner, n = 6)
+            Try
+                Dim comm As CBTUComm = Auslesen(n, Path.Combine(ordner, "tty"))
+                Assert.Equal(commZustand.kaputt, CType(comm.Zustand, commZustand))
+                Assert.Equal(If(n = 6, "GSM", "K123"), comm.Ergebnis.Tables("Kollektor").Rows(0).Item(0))
+                Assert.Equal({"01.03.2026 10:35:00 0000A1B2C3", "01.03.2026 10:45:00 0001020304"}, Buchungen(comm))
+                Schliessen(comm)
+                Assert.Matches("^\d{12}\n$", Inhalt(Path.Combine(ordner, "uhr.txt")))
+            Finally
+                If Not p.HasExited Then p.Kill()
+                p.WaitForExit()
+            End Try
+            Directory.Delete(ordner, True)
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub Leere_Auslesung_und_fehlender_Port()
+        NeueWurzel()
+        Dim ordner As String = Path.GetFullPath(Wurzel & "seriell")
+        Directory.CreateDirectory(ordner)
+        Dim p As Process = Kollektor("K123;", ordner)
+        Try
+            Assert.Equal(commZustand.lastmemory, CType(Auslesen(0, Path.Combine(ordner, "tty")).Zustand, commZustand))
+        Finally
+            If Not p.HasExited Then p.Kill()
+        End Try
+        Dim fehlt As New CBTUComm(0)
+        fehlt.Schnittstelle = Path.Combine(ordner, "keinPort")
+        Assert.False(fehlt.oeffnen())
+    End Sub
+End Class
+
+<Collection("Datenwurzel")>
+Public Class Terminal3000PlusTests
+    Private ReadOnly Saetze As String() = {"T9,0,1,01.03.2026 10:35,0000A1B2C3", "T9,0,250,01.03.2026 10:40,0000000000", "T9,0,2,01.03.2026 10:45,0001020304"}
+
+    <Fact>
+    Public Sub Terminal_ueber_die_Hersteller_DLL()
+        NeueWurzel()
+        Dim port As String = Path.GetFullPath(Wurzel & "terminal")
+        File.WriteAllLines(port, Saetze)
+        Dim comm As CBTUComm = Auslesen(4, port)
+        Assert.Equal(commZustand.kaputt, CType(comm.Zustand, commZustand))
+        Assert.Equal("T9", comm.Ergebnis.Tables("Kollektor").Rows(0).Item(0))
+        Assert.Equal({"01.03.2026 10:35 0000A1B2C3", "01.03.2026 10:45 0001020304"}, Buchungen(comm))
+        Schliessen(comm)
+        Assert.Matches("^\d{4}-\d\d-\d\d \d\d:\d\d:\d\d\n$", Inhalt(port & ".uhr"))
+        File.WriteAllText(port, "")
+        Assert.Equal(commZustand.lastmemory, CType(Auslesen(4, port).Zustand, commZustand))
+        Dim fehlt As New CBTUComm(4)
+        fehlt.Schnittstelle = port & ".fehlt"
+        Assert.False(fehlt.oeffnen())
+    End Sub
+
+    <Fact>
+    Public Sub Terminal_hinter_der_Ethernet_Station()
+        NeueWurzel()
+        Const Port As Integer = 18085
+        Dim daten As String = Path.GetFullPath(Wurzel & "station.txt")
+        File.WriteAllText(daten, String.Join(vbCrLf, Saetze) & vbCrLf)
+        ' die Station verbindet sich mit dem Server-Port und sendet ihre Buchungen
+        Dim station As Action = Sub() Process.Start("socat", "-u OPEN:" & daten & " TCP:127.0.0.1:" & Port)
+        Dim comm As CBTUComm = Auslesen(5, Port.ToString, station)
+        Assert.Equal(commZustand.kaputt, CType(comm.Zustand, commZustand))
+        Assert.Equal("T9", comm.Ergebnis.Tables("Kollektor").Rows(0).Item(0))
+        Assert.Equal({"01.03.2026 10:35 0000A1B2C3", "01.03.2026 10:45 0001020304"}, Buchungen(comm))
+        Dim belegt As New CBTUComm(5)
+        belegt.Schnittstelle = Port.ToString
+        Assert.False(belegt.oeffnen())
+        comm.schliessen()
+        File.WriteAllText(daten, "")
+        Assert.Equal(commZustand.lastmemory, CType(Auslesen(5, Port.ToString, station).Zustand, commZustand))
     End Sub
 End Class

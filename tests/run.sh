@@ -5,6 +5,8 @@ set -uo pipefail
 cd "$(dirname "$0")/.."
 bash scripts/build.sh || exit 1
 export MONO_IOMAP=all DISPLAY="${DISPLAY:-:99}"
+# Mono opens the serial collectors' pty stand-ins only with this shim (stubs/collector/ptyshim.c)
+export LD_PRELOAD="$PWD/bin/libobsanorpty.so"
 runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe)
 (cd bin && mono "$runner" ZENVATO.ObsaNor.Tests.dll -noshadow -noappdomain -parallel none -xml testergebnis.xml)
 rc=$?
