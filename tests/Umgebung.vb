@@ -43,6 +43,7 @@ Public Module Umgebung
         server.db_schreib("create database obsanor")
         server.Ergebnis = New CXMLHandling(0, "ZENVATO.ObsaNor.DB.XML").Ergebnis
         server.db_anlegen()
+        If server.Meldung <> "" Then Throw New InvalidOperationException("db_anlegen: " & server.Meldung)
         Dim db As New CDB(MySQLVerbindung(), 3)
         db.db_oeffnen()
         Return db
