@@ -1,0 +1,257 @@
+Imports System.Configuration
+Imports System.Globalization
+Imports System.Reflection
+Imports System.IO
+Imports System.Net.Sockets
+Imports System.Threading
+Imports Xunit
+Imports ZENVATO.ObsaNor.DLL.Comm
+
+''' <summary>
+''' Die Kollektoren, wie die Kommunikation sie bedient: New CBTUComm(n), Schnittstelle, oeffnen,
+''' dann Zustand abfragen bis kaputt (Auslesung in Ergebnis) oder lastmemory (nichts zu lesen).
+''' </summary>
+Public Module CommUmgebung
+    Public ReadOnly Stubs As String = Path.GetFullPath(Path.Combine(Ausgabe, "..", "stubs"))
+
+    ''' <summary>öffnet den Kollektor n an schnittstelle und wartet, bis er nicht mehr 0 meldet</summary>
+    Public Function Auslesen(n As Integer, schnittstelle As String, Optional danach As Action = Nothing) As CBTUComm
+        Thread.CurrentThread.CurrentCulture = New CultureInfo("de-DE")
+        Dim comm As New CBTUComm(n)
+        comm.boolMonitoring = True
+        comm.Schnittstelle = schnittstelle
+        Assert.True(comm.oeffnen(), comm.strMonitoring)
+        If danach IsNot Nothing Then danach()
+        Dim bis As Date = Now.AddSeconds(20)
+        Do While comm.Zustand = commZustand.nixlos AndAlso Now < bis
+            Thread.Sleep(50)
+        Loop
+        Return comm
+    End Function
+
+    Public Function Buchungen(comm As CBTUComm) As String()
+        Return comm.Ergebnis.Tables("Daten").Rows.Cast(Of DataRow).Select(Function(r) CStr(r(0)) & " " & CStr(r(1))).ToArray()
+    End Function
+
+    ''' <summary>
+    ''' nimmt datei als Konfiguration dieses Prozesses (wie die .exe.config eines Programms). Mono kennt
+    ''' APP_CONFIG_FILE nicht: die Einrichtung der AppDomain wird gesetzt und der Zwischenspeicher von
+    ''' ConfigurationManager neu angelegt.
+    ''' </summary>
+    Public Sub Konfiguration(datei As String)
+        Dim setup = CType(GetType(AppDomain).GetMethod("getSetup", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(AppDomain.CurrentDomain, Nothing), AppDomainSetup)
+        setup.ConfigurationFile = Path.GetFullPath(datei)
+        Dim system = GetType(ConfigurationManager).GetField("configSystem", BindingFlags.Static Or BindingFlags.NonPublic)
+        system.SetValue(Nothing, Activator.CreateInstance(system.GetValue(Nothing).GetType(), True))
+    End Sub
+
+    ''' <summary>schließt wie die Kommunikation beim Schließen des Fensters</summary>
+    Public Sub Schliessen(comm As CBTUComm)
+        comm.endVerarbeitung()
+        comm.uhrzeitSetzen()
+        comm.schliessen()
+    End Sub
+
+    ''' <summary>wartet, bis datei existiert und etwas enthält</summary>
+    Public Function Inhalt(datei As String) As String
+        For i As Integer = 1 To 100
+            If File.Exists(datei) AndAlso File.ReadAllText(datei) <> "" Then Return File.ReadAllText(datei)
+            Thread.Sleep(100)
+        Next
+        Return ""
+    End Function
+
+    ''' <summary>startet ein Programm der Stand-ins und wartet, bis es auf dem TCP-Port horcht</summary>
+    Public Function StartDienst(programm As String, argumente As String, port As Integer) As Process
+        Dim p As Process = Process.Start(New ProcessStartInfo(programm, argumente) With {.UseShellExecute = False})
+        For i As Integer = 1 To 100
+            Try
+                Using c As New TcpClient("127.0.0.1", port)
+                End Using
+                Return p
+            Catch ex As SocketException
+                Thread.Sleep(100)
+            End Try
+        Next
+        Return p
+    End Function
+End Module
+
+<Collection("Datenwurzel")>
+Public Class DateiImportTests
+    ' Kopf 2026-03-01 10:30, dann +5 min Chip 0000A1B2C3, +10 min Chip 0001020304, FF = Ende
+    Private Const Auslesung As String = "1A03010A1E00050000A1B2C30A0001020304FF"
+
+    <Fact>
+    Public Sub Gespeicherte_Datei_gibt_ihre_Buchungen_und_das_Original_wird_wieder_gelesen()
+        NeueWurzel()
+        For Each endung As String In {"800", "prx", "1000", "3000"}
+            File.WriteAllText(Wurzel & "auslesung." & endung, Auslesung)
+            Dim comm As CBTUComm = Auslesen(7, Wurzel & "auslesung." & endung)
+            Assert.Equal(commZustand.kaputt, CType(comm.Zustand, commZustand))
+            Assert.Equal("778877", comm.Ergebnis.Tables("Kollektor").Rows(0).Item(0))
+            Assert.Equal({"01.03.2026 10:35:00 0000A1B2C3", "01.03.2026 10:45:00 0001020304"}, Buchungen(comm))
+        Next
+        Dim erste As CBTUComm = Auslesen(7, Wurzel & "auslesung.800")
+        Assert.True(erste.orgBuchungenSchreiben())
+        Dim org As String = Directory.GetFiles(Wurzel & "DATA/ORG", "*.org").Single()
+        Dim wieder As CBTUComm = Auslesen(7, org & ".wcf")
+        Assert.Equal(commZustand.kaputt, CType(wieder.Zustand, commZustand))
+        Assert.Equal("778877", wieder.Ergebnis.Tables("Kollektor").Rows(0).Item(0))
+        Assert.Equal(Buchungen(erste), Buchungen(wieder))
+        ' Zuordnung läuft (versuchStart), danach nixlos: der Kollektor meldet beendet
+        wieder.Zustand = commZustand.versuchStart
+        wieder.Zustand = commZustand.nixlos
+        Assert.Equal(commZustand.beendet, CType(wieder.Zustand, commZustand))
+    End Sub
+
+    <Fact>
+    Public Sub Fehlende_Datei_oeffnet_nicht()
+        NeueWurzel()
+        Dim comm As New CBTUComm(7)
+        comm.Schnittstelle = Wurzel & "fehlt.800"
+        Assert.False(comm.oeffnen())
+    End Sub
+End Class
+
+<Collection("Datenwurzel")>
+Public Class NFCTests
+    Private Const Port As Integer = 18080
+
+    Private Function Dienst(ordner As String) As Process
+        ' der Client liest seinen Endpunkt aus der Konfiguration des Comm-Programms
+        Konfiguration(Path.Combine(Ausgabe, "..", "006_ZENVATOObsaNorGUIComm", "src", "app.config"))
+        Return StartDienst("python3", """" & Path.Combine(Stubs, "nfc", "nfcdienst.py") & """ " & Port & " """ & ordner & """", Port)
+    End Function
+
+    <Fact>
+    Public Sub Ungelesene_Buchungen_mit_Bild_und_GPS_und_Zeitraum()
+        NeueWurzel()
+        Dim ordner As String = Wurzel & "nfc"
+        Directory.CreateDirectory(ordner)
+        Using b As New Bitmap(2, 2) : b.Save(Path.Combine(ordner, "foto1.png"), Imaging.ImageFormat.Png) : End Using
+        File.WriteAllLines(Path.Combine(ordner, "buchungen.txt"), {
+            String.Join(vbTab, "4711", "2026-03-01 10:35", "N77", "42 Tor Nord", "foto1.png", "52.1,13.2", "0"),
+            String.Join(vbTab, "4711", "2026-03-01 11:00", "N77", "AB12 Lager", "", "", "0"),
+            String.Join(vbTab, "4711", "2026-03-02 09:00", "N77", "43 Halle", "", "", "1"),
+            String.Join(vbTab, "0815", "2026-03-01 10:40", "N99", "44 Fremd", "", "", "0")})
+        Dim p As Process = Dienst(ordner)
+        Try
+            Dim comm As CBTUComm = Auslesen(8, "A 4711")
+            Assert.Equal(commZustand.kaputt, CType(comm.Zustand, commZustand))
+            Assert.Equal("N77", comm.Ergebnis.Tables("Kollektor").Rows(0).Item(0))
+            Assert.Equal({"01.03.2026 10:35 NFC0000042", "01.03.2026 11:00 NFC000AB12"}, Buchungen(comm))
+            Dim bild As String = comm.Ergebnis.Tables("Daten").Rows(0).Item(2)
+            Assert.True(File.Exists(bild))
+            Assert.Equal(Path.GetFullPath(Wurzel & "Pic/foto1.png"), bild)
+            Assert.Equal("52.1,13.2", comm.Ergebnis.Tables("Daten").Rows(0).Item(3))
+            ' gelesen markiert: ein zweites Mal gibt es nichts
+            Assert.Equal(commZustand.lastmemory, CType(Auslesen(8, "A 4711").Zustand, commZustand))
+            Dim zeitraum As CBTUComm = Auslesen(8, "Z 01.03.2026 10:50 02.03.2026 10:00 4711")
+            Assert.Equal({"01.03.2026 11:00 NFC000AB12", "02.03.2026 09:00 NFC0000043"}, Buchungen(zeitraum))
+        Finally
+            p.Kill()
+        End Try
+    End Sub
+End Class
+
+<Collection("Datenwurzel")>
+Public Class SeriellTests
+    ' Kopf 2026-03-01 10:30, +5 min Chip 0000A1B2C3, +10 min Chip 0001020304
+    Private Const Auslesung As String = "1A03010A1E00050000A1B2C30A0001020304FF"
+
+    ''' <summary>Kollektor-Stand-in an der pty ordner/tty (socat)</summary>
+    Private Function Kollektor(antwort As String, ordner As String, Optional gsm As Boolean = False) As Process
+        File.WriteAllText(Path.Combine(ordner, "antwort.txt"), antwort)
+        Dim port As String = Path.Combine(ordner, "tty")
+        Dim p As Process = Process.Start(New ProcessStartInfo("socat", "pty,raw,echo=0,link=" & port &
+            " ""EXEC:python3 " & Path.Combine(Stubs, "collector", "kollektor.py") & " " & Path.Combine(ordner, "antwort.txt") & " " &
+            Path.Combine(ordner, "uhr.txt") & If(gsm, " gsm", "") & """") With {.UseShellExecute = False})
+        For i As Integer = 1 To 50
+            If File.Exists(port) Then Exit For
+            Thread.Sleep(100)
+        Next
+        Return p
+    End Function
+
+    <Fact>
+    Public Sub Serielle_Kollektoren_lesen_und_stellen_die_Uhr()
+        NeueWurzel()
+        Dim ordner As String = Path.GetFullPath(Wurzel & "seriell")
+        For Each n As Integer In {0, 1, 2, 3, 6}
+            Directory.CreateDirectory(ordner)
+            Dim p As Process = Kollektor("K123;" & Auslesung, ordner, n = 6)
+            Try
+                Dim comm As CBTUComm = Auslesen(n, Path.Combine(ordner, "tty"))
+                Assert.Equal(commZustand.kaputt, CType(comm.Zustand, commZustand))
+                Assert.Equal(If(n = 6, "GSM", "K123"), comm.Ergebnis.Tables("Kollektor").Rows(0).Item(0))
+                Assert.Equal({"01.03.2026 10:35:00 0000A1B2C3", "01.03.2026 10:45:00 0001020304"}, Buchungen(comm))
+                Schliessen(comm)
+                Assert.Matches("^\d{12}\n$", Inhalt(Path.Combine(ordner, "uhr.txt")))
+            Finally
+                If Not p.HasExited Then p.Kill()
+                p.WaitForExit()
+            End Try
+            Directory.Delete(ordner, True)
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub Leere_Auslesung_und_fehlender_Port()
+        NeueWurzel()
+        Dim ordner As String = Path.GetFullPath(Wurzel & "seriell")
+        Directory.CreateDirectory(ordner)
+        Dim p As Process = Kollektor("K123;", ordner)
+        Try
+            Assert.Equal(commZustand.lastmemory, CType(Auslesen(0, Path.Combine(ordner, "tty")).Zustand, commZustand))
+        Finally
+            If Not p.HasExited Then p.Kill()
+        End Try
+        Dim fehlt As New CBTUComm(0)
+        fehlt.Schnittstelle = Path.Combine(ordner, "keinPort")
+        Assert.False(fehlt.oeffnen())
+    End Sub
+End Class
+
+<Collection("Datenwurzel")>
+Public Class Terminal3000PlusTests
+    Private ReadOnly Saetze As String() = {"T9,0,1,01.03.2026 10:35,0000A1B2C3", "T9,0,250,01.03.2026 10:40,0000000000", "T9,0,2,01.03.2026 10:45,0001020304"}
+
+    <Fact>
+    Public Sub Terminal_ueber_die_Hersteller_DLL()
+        NeueWurzel()
+        Dim port As String = Path.GetFullPath(Wurzel & "terminal")
+        File.WriteAllLines(port, Saetze)
+        Dim comm As CBTUComm = Auslesen(4, port)
+        Assert.Equal(commZustand.kaputt, CType(comm.Zustand, commZustand))
+        Assert.Equal("T9", comm.Ergebnis.Tables("Kollektor").Rows(0).Item(0))
+        Assert.Equal({"01.03.2026 10:35 0000A1B2C3", "01.03.2026 10:45 0001020304"}, Buchungen(comm))
+        Schliessen(comm)
+        Assert.Matches("^\d{4}-\d\d-\d\d \d\d:\d\d:\d\d\n$", Inhalt(port & ".uhr"))
+        File.WriteAllText(port, "")
+        Assert.Equal(commZustand.lastmemory, CType(Auslesen(4, port).Zustand, commZustand))
+        Dim fehlt As New CBTUComm(4)
+        fehlt.Schnittstelle = port & ".fehlt"
+        Assert.False(fehlt.oeffnen())
+    End Sub
+
+    <Fact>
+    Public Sub Terminal_hinter_der_Ethernet_Station()
+        NeueWurzel()
+        Const Port As Integer = 18085
+        Dim daten As String = Path.GetFullPath(Wurzel & "station.txt")
+        File.WriteAllText(daten, String.Join(vbCrLf, Saetze) & vbCrLf)
+        ' die Station verbindet sich mit dem Server-Port und sendet ihre Buchungen
+        Dim station As Action = Sub() Process.Start("socat", "-u OPEN:" & daten & " TCP:127.0.0.1:" & Port)
+        Dim comm As CBTUComm = Auslesen(5, Port.ToString, station)
+        Assert.Equal(commZustand.kaputt, CType(comm.Zustand, commZustand))
+        Assert.Equal("T9", comm.Ergebnis.Tables("Kollektor").Rows(0).Item(0))
+        Assert.Equal({"01.03.2026 10:35 0000A1B2C3", "01.03.2026 10:45 0001020304"}, Buchungen(comm))
+        Dim belegt As New CBTUComm(5)
+        belegt.Schnittstelle = Port.ToString
+        Assert.False(belegt.oeffnen())
+        comm.schliessen()
+        File.WriteAllText(daten, "")
+        Assert.Equal(commZustand.lastmemory, CType(Auslesen(5, Port.ToString, station).Zustand, commZustand))
+    End Sub
+End Class
