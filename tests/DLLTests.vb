@@ -20,6 +20,9 @@ Public Class DatenbankTests
         Assert.Equal(" ", db.Ergebnis.Tables(0).Rows(0).Item(2))
         db.db_schreib("insert into kunden (guid) values ('k1')")
         Assert.Equal(-1, db.betroffeneSaetze)
+        db.db_schreib("insert into kunden (guid, bezeichnung) values (?, ?)", "k2", "O'Neill")
+        db.int_einlesen("select bezeichnung from kunden where guid = ?", False, "k2")
+        Assert.Equal("O'Neill", db.Ergebnis.Tables(0).Rows(0).Item(0))
         Assert.Contains("Duplicate", db.Meldung)
     End Sub
 
@@ -35,6 +38,8 @@ Public Class DatenbankTests
         db.int_einlesen("select guid from buchungen where datumuhrzeit < " & "'2026-03-15 00:00'")
         Assert.Equal(1, db.Ergebnis.Tables(0).Rows.Count)
         Assert.Equal("b1", db.Ergebnis.Tables(0).Rows(0).Item(0))
+        db.int_einlesen("select guid from buchungen where datumuhrzeit > ?", False, "2026-03-15 00:00")
+        Assert.Equal("b2", db.Ergebnis.Tables(0).Rows.Cast(Of DataRow).Single.Item(0))
         db.db_schreib("select nichts from keinetabelle")
         Assert.NotEqual("", db.Meldung)
         ' zweites Öffnen legt nicht noch einmal an

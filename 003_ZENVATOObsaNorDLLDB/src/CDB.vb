@@ -102,8 +102,19 @@ Public Class CDB
         _echteDB.int_einlesen(sql_befehl, ohne_struktur)
     End Sub
 
-    Public Sub db_schreib(ByVal sql_befehl As String)
-        _echteDB.db_schreib(sql_befehl)
+    Public Sub int_einlesen(ByVal sql_befehl As String, ByVal ohne_struktur As Boolean, ByVal ParamArray werte() As Object)
+        _echteDB.int_einlesen(sql_befehl, ohne_struktur, werte)
+    End Sub
+
+    ''' <summary>
+    ''' Mit werte: die Platzhalter ? in sql_befehl werden als Parameter übergeben (MySQL, Datei-Datenbank).
+    ''' </summary>
+    Public Sub db_schreib(ByVal sql_befehl As String, ByVal ParamArray werte() As Object)
+        If werte.Length = 0 Then
+            _echteDB.db_schreib(sql_befehl)
+        Else
+            _echteDB.db_schreib(sql_befehl, werte)
+        End If
     End Sub
 
     Public Sub cosoft_anlegen(ByVal user As String, ByVal passwort As String, ByVal server As String, ByVal datenbankname As String, masterName As String, masterpwd As String)

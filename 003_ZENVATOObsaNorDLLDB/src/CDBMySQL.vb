@@ -220,6 +220,14 @@ Public Class CDBMySQL
     End Sub
 
 
+    ' Werte für die Platzhalter ? der nächsten Abfrage
+    Private _werte() As Object = {}
+
+    Public Sub int_einlesen(ByVal sql_befehl As String, ByVal ohne_struktur As Boolean, ByVal ParamArray werte() As Object)
+        _werte = werte
+        int_einlesen(sql_befehl, ohne_struktur)
+    End Sub
+
     Public Sub int_einlesen(ByVal sql_befehl As String, Optional ByVal ohne_struktur As Boolean = False)
         Dim strukturVorhanden As Boolean
         Dim i_sp As Integer
@@ -258,6 +266,8 @@ Public Class CDBMySQL
 
         ' sql-satz eintragen
         odbc_command.CommandText = sql_befehl
+        For Each wert As Object In _werte : odbc_command.Parameters.AddWithValue("?", wert) : Next
+        _werte = {}
 
         If bereich IsNot Nothing Then
             ' A reader left from the previous call is closed before a new one is assigned.
@@ -363,7 +373,7 @@ Public Class CDBMySQL
     ''' <summary>
     ''' schreibt einen sql-Befehl - endet der Befehl auf der Serverseite
     ''' </summary>
-    Public Overridable Sub db_schreib(ByVal sql_befehl As String)
+    Public Overridable Sub db_schreib(ByVal sql_befehl As String, ByVal ParamArray werte() As Object)
         ' A local connection keeps the fields used by db_oeffnen and int_einlesen untouched.
         Dim _dbconnect2 As OdbcConnection = Nothing
         Dim _dbcommand2 As OdbcCommand = Nothing
@@ -393,6 +403,7 @@ Public Class CDBMySQL
 
         ' sql-satz eintragen
         _dbcommand2.CommandText = sql_befehl
+        For Each wert As Object In werte : _dbcommand2.Parameters.AddWithValue("?", wert) : Next
 
         Try
             ' Statement errors are caught, so callers must check betroffeneSaetze and Meldung.

@@ -26,7 +26,7 @@ Public Class CDBXML
     End Sub
 
     ' SQLite kennt kein Datenbank-Präfix: "obsanor." aus db_anlegen entfällt
-    Public Overrides Sub db_schreib(ByVal sql_befehl As String)
-        MyBase.db_schreib(Replace(sql_befehl, "obsanor.", "", Compare:=CompareMethod.Text))
+    Public Overrides Sub db_schreib(ByVal sql_befehl As String, ByVal ParamArray werte() As Object)
+        MyBase.db_schreib(Replace(sql_befehl, "obsanor.", "", Compare:=CompareMethod.Text), werte)
     End Sub
 End Class
