@@ -389,3 +389,183 @@ Friend Class Dateiwahl
         uhr.Dispose()
     End Sub
 End Class
+
+<Collection("Datenwurzel")>
+Public Class VerwaltungStammdatenTests
+    Private Shared Function Zeilen(dgv As DataGridView) As DataGridViewRow()
+        Return dgv.Rows.Cast(Of DataGridViewRow).Where(Function(z) Not z.IsNewRow).ToArray
+    End Function
+
+    ''' <summary>
+    ''' Fehler 32 (unbekannter Kontrollpunkt): der Dialog beginnt mit dem Chip des Fehlers; nach dem
+    ''' Speichern findet die Zuordnung (Chip und Gültigkeit am Buchungstag) den Kontrollpunkt.
+    ''' </summary>
+    <Fact>
+    Public Sub Kontrollpunkt_vom_Fehler_anlegen()
+        Dim db As CDB = Start()
+        db.db_schreib("insert into kunden (guid, kundennummer, bezeichnung) values ('k1', '1', 'Museum')")
+        Dim tag As Date = Now.AddDays(-2)
+        db.db_schreib("insert into buchungenII (guid, datumuhrzeit, erfassungsgeraet, kontrollpunkt, sma, ereignis) values ('b1', ?, '4711', 'C9', '', '')", tag)
+        db.db_schreib("insert into fehlerverwaltung values ('f1', ?, 32, 'unbekannt', '', 'b1', '')", tag)
+        Dim f = Zeige(New V.VerwaltungFehler)
+        CType(Feld(f, "DGVFehler"), DataGridView).CurrentCell = CType(Feld(f, "DGVFehler"), DataGridView).Rows(0).Cells(1)
+        Dim chip As String = ""
+        Using s As New Schliesser(Of V.VerwaltungKontrollPunkte)(
+            Sub(k)
+                chip = Feld(k, "TBChipNummer").Text
+                Feld(k, "TBBezeichnung").Text = "Hintertür"
+                CType(Feld(k, "CBKunde"), ComboBox).SelectedIndex = 0
+                Klick(Feld(k, "PBSpeichern"))
+            End Sub)
+            Klick(Feld(f, "PBKontrollPunkte"))
+            Assert.NotNull(s.Gesehen)
+        End Using
+        Assert.Equal("C9", chip)
+        db.int_einlesen("select guid, gueltigvon, gueltigbis, kundenzuordnung from kontrollpunkte where chipnummer = 'C9'")
+        Dim kp As DataRow = db.Ergebnis.Tables(0).Rows(0)
+        Assert.True(CDate(kp(1)) <= tag And CDate(kp(2)) >= tag)
+        Assert.Equal("k1", kp(3))
+        f.Close()
+    End Sub
+
+    ''' <summary>SMA: anlegen, ändern, löschen; ein Chip gehört nur einem Mitarbeiter.</summary>
+    <Fact>
+    Public Sub SMA_anlegen_aendern_loeschen()
+        Dim db As CDB = Start()
+        Dim f = Zeige(New V.VerwaltungSMA)
+        For Each n As String In {"Meier", "Schulz"}
+            Klick(Feld(f, "PBNeu"))
+            Feld(f, "TBName").Text = n
+            Feld(f, "TBChipNummer").Text = "S-" & n
+            Klick(Feld(f, "PBSpeichern"))
+        Next
+        Dim dgv = CType(Feld(f, "DGVSMA"), DataGridView)
+        Assert.Equal(2, Zeilen(dgv).Length)
+        Doppelklick(dgv, Array.FindIndex(Zeilen(dgv), Function(z) CStr(z.Cells(1).Value) = "Meier"))
+        Feld(f, "TBVorname").Text = "Eva"
+        Feld(f, "TBChipNummer").Text = "S-Schulz"
+        Klick(Feld(f, "PBSpeichern"))
+        Assert.Equal(V.globalVerwaltung.ueberSetz.GetString("FehlerChip"), CType(f.GetType.GetField("_EP1", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f), ErrorProvider).GetError(Feld(f, "TBChipNummer")))
+        Feld(f, "TBChipNummer").Text = "S-Meier"
+        Klick(Feld(f, "PBSpeichern"))
+        Assert.Equal("Eva", Wert(db, "select vorname from sma where name = 'Meier'"))
+        Doppelklick(dgv, Array.FindIndex(Zeilen(dgv), Function(z) CStr(z.Cells(1).Value) = "Schulz"))
+        Using d As New Dialoge("Yes")
+            Klick(Feld(f, "PBLoeschen"))
+        End Using
+        Assert.Equal("Meier", Wert(db, "select group_concat(name) from sma"))
+        f.Close()
+    End Sub
+
+    ''' <summary>Fehler 21 (ungültiges Ereignis): der Dialog öffnet das abgelaufene Ereignis; verlängert gilt es wieder.</summary>
+    <Fact>
+    Public Sub Abgelaufenes_Ereignis_vom_Fehler_verlaengern()
+        Dim db As CDB = Start()
+        db.db_schreib("insert into ereignisse values ('e1', 'Brand', '5', 'E5', '2020-01-01', '2021-01-01')")
+        db.db_schreib("insert into buchungenII (guid, datumuhrzeit, erfassungsgeraet, kontrollpunkt, sma, ereignis) values ('b1', ?, '4711', '', '', 'E5')", Now.AddDays(-1))
+        db.db_schreib("insert into fehlerverwaltung values ('f1', ?, 21, 'abgelaufen', '', 'b1', '')", Now.AddDays(-1))
+        Dim f = Zeige(New V.VerwaltungFehler)
+        CType(Feld(f, "DGVFehler"), DataGridView).CurrentCell = CType(Feld(f, "DGVFehler"), DataGridView).Rows(0).Cells(1)
+        Using d As New Dialoge("OK")
+            Using s As New Schliesser(Of V.VerwaltungEreignisse)(
+                Sub(e)
+                    Assert.Equal("Brand", Feld(e, "TBBezeichnung").Text)
+                    CType(Feld(e, "DTPbis"), DateTimePicker).Value = New Date(2030, 1, 1)
+                    Klick(Feld(e, "PBSpeichern"))
+                End Sub)
+                Klick(Feld(f, "PBEreignisse"))
+                Assert.NotNull(s.Gesehen)
+            End Using
+            Assert.Contains(V.globalVerwaltung.ueberSetz.GetString("abgelaufenesEreignis"), d.Texte)
+        End Using
+        Assert.Equal("2030", Wert(db, "select year(gueltigbis) from ereignisse where chipnummer = 'E5'"))
+        Assert.Equal("1", Wert(db, "select count(*) from ereignisse"))
+        f.Close()
+    End Sub
+
+    ''' <summary>Buchung hinter einem Fehler: die Prüfung ändert die zurückgehaltene Buchung und erledigt den Fehler.</summary>
+    <Fact>
+    Public Sub Buchung_vom_Fehler_aendern()
+        Dim db As CDB = Start()
+        db.db_schreib("insert into buchungenII (guid, datumuhrzeit, erfassungsgeraet, kontrollpunkt, sma, ereignis, bemerkung) values ('b1', ?, '4711', 'C9', '', '', '')", Now.AddDays(-1))
+        db.db_schreib("insert into fehlerverwaltung values ('f1', ?, 33, 'Chip', '', 'b1', '')", Now.AddDays(-1))
+        Dim f = Zeige(New V.VerwaltungFehler)
+        CType(Feld(f, "DGVFehler"), DataGridView).CurrentCell = CType(Feld(f, "DGVFehler"), DataGridView).Rows(0).Cells(1)
+        Using s As New Schliesser(Of V.VerwaltungBuchung)(
+            Sub(b)
+                Assert.Equal("C9", Feld(b, "TBKontrollPunkt").Text)
+                Assert.Equal(V.globalVerwaltung.ueberSetz.GetString("Buchungstabelle2"), Feld(b, "TBTabelle").Text)
+                Feld(b, "TBKontrollPunkt").Text = "C1"
+                Feld(b, "TBBemerkung").Text = "geprüft"
+                Klick(Feld(b, "PBSpeichern"))
+            End Sub)
+            Klick(Feld(f, "PBBuchungen"))
+            Assert.NotNull(s.Gesehen)
+        End Using
+        Assert.Equal("C1 geprüft", Wert(db, "select concat(kontrollpunkt, ' ', bemerkung) from buchungenII"))
+        Assert.Equal("0", Wert(db, "select count(*) from fehlerverwaltung"))
+        f.Close()
+    End Sub
+
+    ''' <summary>Feiertagskalender: für ein Jahr anlegen, Tage mit Klasse eintragen und löschen; AuswahlFTS listet und wählt ihn.</summary>
+    <Fact>
+    Public Sub Feiertagskalender_anlegen_und_waehlen()
+        Dim db As CDB = Start()
+        Dim f = Zeige(New V.AuswahlFTS)
+        Using s As New Schliesser(Of V.VerwaltungFTS)(
+            Sub(k)
+                Klick(Feld(k, "PBNeu"))
+                Feld(k, "TBNummer").Text = "1"
+                Feld(k, "TBBezeichnung").Text = "Bayern"
+                Feld(k, "TBJahr").Text = "20x6"
+                Klick(Feld(k, "PBSpeichern"))
+                Feld(k, "TBJahr").Text = "2026"
+                Using d As New Dialoge("OK", "Yes")
+                    Klick(Feld(k, "PBSpeichern"))
+                    For Each t As Date In {New Date(2026, 1, 6), New Date(2026, 12, 25), New Date(2026, 8, 15)}
+                        CType(Feld(k, "DTPTag"), DateTimePicker).Value = t
+                        CType(Feld(k, "CBKlasse"), ComboBox).SelectedIndex = If(t.Month = 12, 2, 0)
+                        Klick(Feld(k, "PBTage"))
+                    Next
+                    Doppelklick(CType(Feld(k, "DGVTage"), DataGridView), 1)
+                    Assert.Equal({"ftsGespeichert", "automatischLoeschen"}.Select(Function(x) V.globalVerwaltung.ueberSetz.GetString(x)), d.Texte)
+                End Using
+            End Sub)
+            Klick(Feld(f, "PictureBox3"))
+            Assert.NotNull(s.Gesehen)
+        End Using
+        Assert.Equal("1 Bayern 2026", Wert(db, "select concat(nummer, ' ', bezeichnung, ' ', jahr) from fts"))
+        Assert.Equal("6.1.1,25.12.3", Wert(db, "select group_concat(concat(tag, '.', monat, '.', ftklasse) order by monat) from ftsdetails"))
+        Dim dgv = CType(Feld(f, "DGVFTS"), DataGridView)
+        Assert.Equal("Bayern", CStr(Zeilen(dgv)(0).Cells(2).Value))
+        Doppelklick(dgv, 0)
+        Klick(Feld(f, "PictureBox2"))
+        Assert.Equal("(1) Bayern", V.globalFeiertagKalender.gewKalenderLesbar)
+        Assert.Equal(Wert(db, "select guid from fts"), V.globalFeiertagKalender.gewGuidKalender)
+    End Sub
+
+    ''' <summary>Überarbeitung nach einem Gerätewechsel: Buchungen eines nun aktiven Geräts werden verbucht.</summary>
+    <Fact>
+    Public Sub Fehler_ueberarbeiten_nach_Geraetewechsel()
+        Dim db As CDB = Start()
+        db.db_schreib("insert into erfassungsgeraete values ('4711', 1, 4)")
+        db.db_schreib("insert into buchungenII (guid, datumuhrzeit, erfassungsgeraet, kontrollpunkt, sma, ereignis, route, routenbeginn, bemerkung, verbuchkz) values ('b1', '2026-01-01 10:00', '4711', 'C1', '', '', '', '', '', 0)")
+        db.db_schreib("insert into buchungenII (guid, datumuhrzeit, erfassungsgeraet, kontrollpunkt, sma, ereignis, route, routenbeginn, bemerkung, verbuchkz) values ('b2', '2026-01-01 10:00', '0815', 'C1', '', '', '', '', '', 0)")
+        db.db_schreib("insert into fehlerverwaltung values ('f1', '2026-01-01 10:00', 41, '', '', 'b1', '')")
+        db.db_schreib("insert into fehlerverwaltung values ('f2', '2026-01-01 10:00', 42, '', '', 'b2', '')")
+        db.db_schreib("insert into fehlerverwaltung values ('f3', '2026-01-01 10:00', 31, '', '', 'b2', '')")
+        V.globalVerwaltung.aktFehlerKollektor = "1"
+        V.globalVerwaltung.aktFehlerSMA = ""
+        V.globalVerwaltung.aktFehlerEreignis = ""
+        V.globalVerwaltung.aktFehlerKontrollPunkt = ""
+        Dim f = Zeige(New V.FehlerUeberarbeiten)
+        Assert.Equal(2, Zeilen(CType(Feld(f, "DGVFehler"), DataGridView)).Length)
+        Using d As New Dialoge("OK")
+            Klick(Feld(f, "PBAktion"))
+        End Using
+        Assert.Equal("b1", Wert(db, "select group_concat(guid) from buchungen"))
+        Assert.Equal("b2", Wert(db, "select group_concat(guid) from buchungenII"))
+        Assert.Equal("f2,f3", Wert(db, "select group_concat(guid order by guid) from fehlerverwaltung"))
+        f.Close()
+    End Sub
+End Class

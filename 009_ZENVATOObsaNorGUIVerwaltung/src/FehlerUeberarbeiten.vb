@@ -46,7 +46,6 @@ Public Class FehlerUeberarbeiten
     End Sub
 
     Private Sub PBAktion_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PBAktion.Click
-        Dim strSQL As String
         Dim anzahl As Integer = 0
         Dim dsFehler As DataSet = CType(DGVFehler.DataSource, DataTable).DataSet
         If dsFehler Is Nothing Then
@@ -61,29 +60,24 @@ Public Class FehlerUeberarbeiten
             Application.DoEvents()
             Dim fehlerGuid As String = dsFehler.Tables(0).Rows(i0).Item(0).ToString
             Dim buchungII As String = dsFehler.Tables(0).Rows(i0).Item(5).ToString
-            aktdb.int_einlesen("select * from buchungenII where guid = '" & buchungII.Replace("'", "''") & "'", False)
+            aktdb.int_einlesen("select * from buchungenII where guid = ?", False, buchungII)
             Dim dsBuchung As DataSet = aktdb.Ergebnis.Copy
             If dsBuchung.Tables(0).Rows.Count < 1 Then
                 If CBXLoeschen.Checked And Trim(dsFehler.Tables(0).Rows(i0).Item(4).ToString) = "" Then
-                    aktdb.db_schreib("delete from fehlerverwaltung where guid = '" & fehlerGuid.Replace("'", "''") & "'")
+                    aktdb.db_schreib("delete from fehlerverwaltung where guid = ?", fehlerGuid)
                     anzahl += 1
                 End If
                 Continue For
             End If
             ' Nur Buchungen eines inzwischen aktiven Erfassungsgeräts werden freigegeben.
-            aktdb.int_einlesen("select count(*) from erfassungsgeraete where aktiv = 1 and seriennummer = '" & dsBuchung.Tables(0).Rows(0).Item(2).ToString.Replace("'", "''") & "'", False)
+            aktdb.int_einlesen("select count(*) from erfassungsgeraete where aktiv = 1 and seriennummer = ?", False, dsBuchung.Tables(0).Rows(0).Item(2).ToString)
             If CInt(aktdb.Ergebnis.Tables(0).Rows(0)(0)) < 1 Then Continue For
             With dsBuchung.Tables(0).Rows(0)
-                strSQL = "insert into buchungen (guid, datumuhrzeit, erfassungsgeraet, kontrollpunkt, sma, ereignis, route, routenbeginn, bemerkung, verbuchkz) values ('"
-                strSQL = strSQL & .Item(0).ToString.Replace("'", "''") & "'," & machSQLDatum(CDate(.Item(1)), aktdb.Art)
-                For i1 As Integer = 2 To 8
-                    strSQL = strSQL & ",'" & .Item(i1).ToString.Replace("'", "''") & "'"
-                Next
-                strSQL = strSQL & ",'" & .Item(9).ToString.Replace("'", "''") & "')"
+                aktdb.db_schreib("insert into buchungen (guid, datumuhrzeit, erfassungsgeraet, kontrollpunkt, sma, ereignis, route, routenbeginn, bemerkung, verbuchkz) values (?, ?, ?, ?, ?, ?, ?, ?, ?, ?)",
+                                 .Item(0).ToString, CDate(.Item(1)), .Item(2).ToString, .Item(3).ToString, .Item(4).ToString, .Item(5).ToString, .Item(6).ToString, .Item(7).ToString, .Item(8).ToString, CInt(Val(.Item(9).ToString)))
             End With
-            aktdb.db_schreib(strSQL)
-            aktdb.db_schreib("delete from buchungenII where guid = '" & buchungII.Replace("'", "''") & "'")
-            aktdb.db_schreib("delete from fehlerverwaltung where guid = '" & fehlerGuid.Replace("'", "''") & "'")
+            aktdb.db_schreib("delete from buchungenII where guid = ?", buchungII)
+            aktdb.db_schreib("delete from fehlerverwaltung where guid = ?", fehlerGuid)
             anzahl += 1
         Next
         ProgressBar1.Visible = False

@@ -49,7 +49,7 @@ Public Class VerwaltungBuchung
     ''' </summary>
     Private Sub einlesenAnzeigen()
         aktdb.db_oeffnen()
-        aktdb.int_einlesen("select * from " & tabelle & " where guid = '" & Replace(buchungGuid, "'", "''") & "'", False)
+        aktdb.int_einlesen("select * from " & tabelle & " where guid = ?", False, buchungGuid)
         DGVBuchung.DataSource = aktdb.Ergebnis.Copy.Tables(0)
         dgvUeberSetz(DGVBuchung, "ZENVATO.ObsaNor.GUI.Verwaltung")
         DGVBuchung.Columns(0).Visible = False
@@ -75,17 +75,13 @@ Public Class VerwaltungBuchung
     End Sub
 
     Private Sub fehlerErledigt()
-        aktdb.db_schreib("delete from fehlerverwaltung where guid = '" & Replace(aktFehlerGuid, "'", "''") & "'")
+        aktdb.db_schreib("delete from fehlerverwaltung where guid = ?", aktFehlerGuid)
     End Sub
 
     Private Sub PBSpeichern_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PBSpeichern.Click
-        Dim tStr As String
         aktdb.db_oeffnen()
-        tStr = "update " & tabelle & " set datumuhrzeit = " & ganz_global.machSQLDatum(DTPDatum.Value, aktdb.Art)
-        tStr = tStr & ", kontrollpunkt = '" & TBKontrollPunkt.Text.Replace("'", "''") & "', sma = '" & TBSMA.Text.Replace("'", "''")
-        tStr = tStr & "', ereignis = '" & TBEreignis.Text.Replace("'", "''") & "', bemerkung = '" & TBBemerkung.Text.Replace("'", "''")
-        tStr = tStr & "' where guid = '" & Replace(buchungGuid, "'", "''") & "'"
-        aktdb.db_schreib(tStr)
+        aktdb.db_schreib("update " & tabelle & " set datumuhrzeit = ?, kontrollpunkt = ?, sma = ?, ereignis = ?, bemerkung = ? where guid = ?",
+                         DTPDatum.Value, TBKontrollPunkt.Text, TBSMA.Text, TBEreignis.Text, TBBemerkung.Text, buchungGuid)
         If Trim(aktdb.Meldung) <> "" Then
             MsgBox(ueberSetz.GetString("FehlerSchreiben") & vbNewLine & aktdb.Meldung, MsgBoxStyle.Critical)
             Exit Sub
@@ -97,7 +93,7 @@ Public Class VerwaltungBuchung
     Private Sub PBLoeschen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PBLoeschen.Click
         If MsgBox(ueberSetz.GetString("Trotzdem"), MsgBoxStyle.Question + MsgBoxStyle.YesNo) <> MsgBoxResult.Yes Then Exit Sub
         aktdb.db_oeffnen()
-        aktdb.db_schreib("delete from " & tabelle & " where guid = '" & Replace(buchungGuid, "'", "''") & "'")
+        aktdb.db_schreib("delete from " & tabelle & " where guid = ?", buchungGuid)
         fehlerErledigt()
         Me.Close()
     End Sub

@@ -56,7 +56,7 @@ Public Class VerwaltungEreignisse
     ''' Datum der zurückgehaltenen Buchung, damit die neue Zuordnung den Eintrag als gültig findet.
     ''' </summary>
     Private Function fehlerDatum() As Date
-        aktdb.int_einlesen("select datumuhrzeit from buchungenII where guid = '" & Replace(aktFehlerBuchungII, "'", "''") & "'", False)
+        aktdb.int_einlesen("select datumuhrzeit from buchungenII where guid = ?", False, aktFehlerBuchungII)
         If aktdb.Ergebnis.Tables(0).Rows.Count > 0 Then Return CDate(aktdb.Ergebnis.Tables(0).Rows(0)(0)).Date
         Return Now.Date
     End Function
@@ -101,7 +101,6 @@ Public Class VerwaltungEreignisse
     End Sub
 
     Private Sub PBSpeichern_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PBSpeichern.Click
-        Dim meldung As String = ""
         If TBGuid.Text = "" Then
             MsgBox(ueberSetz.GetString("Ereigniswaehlen"), MsgBoxStyle.Critical)
             Exit Sub
@@ -117,20 +116,15 @@ Public Class VerwaltungEreignisse
         End If
         EP1.SetError(DTPbis, String.Empty)
         ' Ein Chip gehört zu genau einem Kontrollpunkt, SMA oder Ereignis.
-        aktdb.int_einlesen("select guid from ereignisse where chipnummer = '" & TBChipNummer.Text.Replace("'", "''") & "' and guid <> '" & TBGuid.Text & "'", False)
-        If aktdb.Ergebnis.Tables(0).Rows.Count > 0 OrElse (chipVorhanden(TBChipNummer.Text, meldung, 0) And Not istEigenerChip()) Then
-            EP1.SetError(TBChipNummer, ueberSetz.GetString("FehlerChip") & " " & meldung)
+        aktdb.int_einlesen("select guid from ereignisse where chipnummer = ? and guid <> ?", False, TBChipNummer.Text, TBGuid.Text)
+        If Trim(TBChipNummer.Text) <> "" And aktdb.Ergebnis.Tables(0).Rows.Count > 0 Then
+            EP1.SetError(TBChipNummer, ueberSetz.GetString("FehlerChip"))
             Exit Sub
         End If
         EP1.SetError(TBChipNummer, String.Empty)
-        Dim tStr As String
         aktdb.db_oeffnen()
-        aktdb.db_schreib("delete from ereignisse where guid = '" & TBGuid.Text & "'")
-        tStr = "insert into ereignisse (guid, bezeichnung, angezeigtenr, chipnummer, gueltigvon, gueltigbis) values ('"
-        tStr = tStr & TBGuid.Text & "','" & TBBezeichnung.Text.Replace("'", "''") & "','"
-        tStr = tStr & TBAngezeigteNummer.Text.Replace("'", "''") & "','" & TBChipNummer.Text.Replace("'", "''") & "',"
-        tStr = tStr & ganz_global.machSQLDatum(DTPvon.Value, aktdb.Art) & "," & ganz_global.machSQLDatum(DTPbis.Value, aktdb.Art) & ")"
-        aktdb.db_schreib(tStr)
+        aktdb.db_schreib("delete from ereignisse where guid = ?", TBGuid.Text)
+        aktdb.db_schreib("insert into ereignisse (guid, bezeichnung, angezeigtenr, chipnummer, gueltigvon, gueltigbis) values (?, ?, ?, ?, ?, ?)", TBGuid.Text, TBBezeichnung.Text, TBAngezeigteNummer.Text, TBChipNummer.Text, DTPvon.Value, DTPbis.Value)
         If Trim(aktdb.Meldung) <> "" Then
             aktHistorie.Eintrag("Fehler beim Schreiben der Ereignisse:" & vbNewLine & aktdb.Meldung)
             MsgBox(ueberSetz.GetString("FehlerSchreiben") & vbNewLine & aktdb.Meldung, MsgBoxStyle.Critical)
@@ -143,11 +137,6 @@ Public Class VerwaltungEreignisse
         machLeer()
     End Sub
 
-    Private Function istEigenerChip() As Boolean
-        aktdb.int_einlesen("select guid from ereignisse where guid = '" & TBGuid.Text & "' and chipnummer = '" & TBChipNummer.Text.Replace("'", "''") & "'", False)
-        Return aktdb.Ergebnis.Tables(0).Rows.Count > 0
-    End Function
-
     Private Sub PBLoeschen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PBLoeschen.Click
         If TBGuid.Text = "" Then
             MsgBox(ueberSetz.GetString("Ereigniswaehlen"), MsgBoxStyle.Critical)
@@ -155,7 +144,7 @@ Public Class VerwaltungEreignisse
         End If
         If MsgBox(ueberSetz.GetString("LoescheEreignis"), MsgBoxStyle.Question + MsgBoxStyle.YesNo) <> MsgBoxResult.Yes Then Exit Sub
         aktdb.db_oeffnen()
-        aktdb.db_schreib("delete from ereignisse where guid = '" & TBGuid.Text & "'")
+        aktdb.db_schreib("delete from ereignisse where guid = ?", TBGuid.Text)
         einlesenAnzeigen()
         machLeer()
     End Sub

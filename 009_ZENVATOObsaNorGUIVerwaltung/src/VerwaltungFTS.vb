@@ -43,7 +43,7 @@ Public Class VerwaltungFTS
 
     Private Sub einlesenTage()
         aktdb.db_oeffnen()
-        aktdb.int_einlesen("select * from ftsdetails where guid = '" & TBGuid.Text & "' order by monat, tag", False)
+        aktdb.int_einlesen("select * from ftsdetails where guid = ? order by monat, tag", False, TBGuid.Text)
         DGVTage.DataSource = aktdb.Ergebnis.Copy.Tables(0)
         dgvUeberSetz(DGVTage, "ZENVATO.ObsaNor.GUI.Verwaltung")
         DGVTage.Columns(0).Visible = False
@@ -94,8 +94,8 @@ Public Class VerwaltungFTS
         If TBGuid.Text = "" Then TBGuid.Text = Guid.NewGuid.ToString
         If Not pruefen() Then Exit Sub
         aktdb.db_oeffnen()
-        aktdb.db_schreib("delete from fts where guid = '" & TBGuid.Text & "'")
-        aktdb.db_schreib("insert into fts (guid, nummer, bezeichnung, jahr) values ('" & TBGuid.Text & "'," & CInt(TBNummer.Text) & ",'" & TBBezeichnung.Text.Replace("'", "''") & "'," & CInt(TBJahr.Text) & ")")
+        aktdb.db_schreib("delete from fts where guid = ?", TBGuid.Text)
+        aktdb.db_schreib("insert into fts (guid, nummer, bezeichnung, jahr) values (?, ?, ?, ?)", TBGuid.Text, CInt(TBNummer.Text), TBBezeichnung.Text, CInt(TBJahr.Text))
         If Trim(aktdb.Meldung) <> "" Then
             MsgBox(ueberSetz.GetString("FehlerSchreiben") & vbNewLine & aktdb.Meldung, MsgBoxStyle.Critical)
             Exit Sub
@@ -113,8 +113,8 @@ Public Class VerwaltungFTS
             Exit Sub
         End If
         aktdb.db_oeffnen()
-        aktdb.db_schreib("delete from ftsdetails where guid = '" & TBGuid.Text & "' and tag = " & DTPTag.Value.Day & " and monat = " & DTPTag.Value.Month)
-        aktdb.db_schreib("insert into ftsdetails (guid, tag, monat, ftklasse) values ('" & TBGuid.Text & "'," & DTPTag.Value.Day & "," & DTPTag.Value.Month & "," & CInt(CBKlasse.Text) & ")")
+        aktdb.db_schreib("delete from ftsdetails where guid = ? and tag = ? and monat = ?", TBGuid.Text, DTPTag.Value.Day, DTPTag.Value.Month)
+        aktdb.db_schreib("insert into ftsdetails (guid, tag, monat, ftklasse) values (?, ?, ?, ?)", TBGuid.Text, DTPTag.Value.Day, DTPTag.Value.Month, CInt(CBKlasse.Text))
         einlesenTage()
     End Sub
 
@@ -122,7 +122,7 @@ Public Class VerwaltungFTS
         If DGVTage.CurrentRow Is Nothing Then Exit Sub
         If MsgBox(ueberSetz.GetString("automatischLoeschen"), MsgBoxStyle.Question + MsgBoxStyle.YesNo) <> MsgBoxResult.Yes Then Exit Sub
         aktdb.db_oeffnen()
-        aktdb.db_schreib("delete from ftsdetails where guid = '" & TBGuid.Text & "' and tag = " & CInt(DGVTage.CurrentRow.Cells(1).Value) & " and monat = " & CInt(DGVTage.CurrentRow.Cells(2).Value))
+        aktdb.db_schreib("delete from ftsdetails where guid = ? and tag = ? and monat = ?", TBGuid.Text, CInt(DGVTage.CurrentRow.Cells(1).Value), CInt(DGVTage.CurrentRow.Cells(2).Value))
         einlesenTage()
     End Sub
 
@@ -133,8 +133,8 @@ Public Class VerwaltungFTS
         End If
         If MsgBox(ueberSetz.GetString("ftsLoesch"), MsgBoxStyle.Question + MsgBoxStyle.YesNo) <> MsgBoxResult.Yes Then Exit Sub
         aktdb.db_oeffnen()
-        aktdb.db_schreib("delete from ftsdetails where guid = '" & TBGuid.Text & "'")
-        aktdb.db_schreib("delete from fts where guid = '" & TBGuid.Text & "'")
+        aktdb.db_schreib("delete from ftsdetails where guid = ?", TBGuid.Text)
+        aktdb.db_schreib("delete from fts where guid = ?", TBGuid.Text)
         If gewGuidKalender = TBGuid.Text Then gewGuidKalender = ""
         einlesenAnzeigen()
         machLeer()

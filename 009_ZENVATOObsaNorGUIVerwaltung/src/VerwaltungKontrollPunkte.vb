@@ -65,7 +65,7 @@ Public Class VerwaltungKontrollPunkte
     ''' Datum der zurückgehaltenen Buchung, damit die neue Zuordnung den Eintrag als gültig findet.
     ''' </summary>
     Private Function fehlerDatum() As Date
-        aktdb.int_einlesen("select datumuhrzeit from buchungenII where guid = '" & Replace(aktFehlerBuchungII, "'", "''") & "'", False)
+        aktdb.int_einlesen("select datumuhrzeit from buchungenII where guid = ?", False, aktFehlerBuchungII)
         If aktdb.Ergebnis.Tables(0).Rows.Count > 0 Then Return CDate(aktdb.Ergebnis.Tables(0).Rows(0)(0)).Date
         Return Now.Date
     End Function
@@ -112,7 +112,6 @@ Public Class VerwaltungKontrollPunkte
     End Sub
 
     Private Sub PBSpeichern_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PBSpeichern.Click
-        Dim meldung As String = ""
         If TBGuid.Text = "" Then
             MsgBox(ueberSetz.GetString("KontrollPunktwaehlen"), MsgBoxStyle.Critical)
             Exit Sub
@@ -133,21 +132,15 @@ Public Class VerwaltungKontrollPunkte
         End If
         EP1.SetError(DTPbis, String.Empty)
         ' Ein Chip gehört zu genau einem Kontrollpunkt, SMA oder Ereignis.
-        aktdb.int_einlesen("select guid from kontrollpunkte where chipnummer = '" & TBChipNummer.Text.Replace("'", "''") & "' and guid <> '" & TBGuid.Text & "'", False)
-        If aktdb.Ergebnis.Tables(0).Rows.Count > 0 OrElse (chipVorhanden(TBChipNummer.Text, meldung, 0) And Not istEigenerChip()) Then
-            EP1.SetError(TBChipNummer, ueberSetz.GetString("FehlerChip") & " " & meldung)
+        aktdb.int_einlesen("select guid from kontrollpunkte where chipnummer = ? and guid <> ?", False, TBChipNummer.Text, TBGuid.Text)
+        If Trim(TBChipNummer.Text) <> "" And aktdb.Ergebnis.Tables(0).Rows.Count > 0 Then
+            EP1.SetError(TBChipNummer, ueberSetz.GetString("FehlerChip"))
             Exit Sub
         End If
         EP1.SetError(TBChipNummer, String.Empty)
-        Dim tStr As String
         aktdb.db_oeffnen()
-        aktdb.db_schreib("delete from kontrollpunkte where guid = '" & TBGuid.Text & "'")
-        tStr = "insert into kontrollpunkte (guid, bezeichnung, kundenzuordnung, chipnummer, angezeigtenummer, gueltigvon, gueltigbis) values ('"
-        tStr = tStr & TBGuid.Text & "','" & TBBezeichnung.Text.Replace("'", "''") & "','"
-        tStr = tStr & dsKunden.Tables(0).Rows(CBKunde.SelectedIndex).Item(0) & "','"
-        tStr = tStr & TBChipNummer.Text.Replace("'", "''") & "','" & TBAngezeigteNummer.Text.Replace("'", "''") & "',"
-        tStr = tStr & ganz_global.machSQLDatum(DTPvon.Value, aktdb.Art) & "," & ganz_global.machSQLDatum(DTPbis.Value, aktdb.Art) & ")"
-        aktdb.db_schreib(tStr)
+        aktdb.db_schreib("delete from kontrollpunkte where guid = ?", TBGuid.Text)
+        aktdb.db_schreib("insert into kontrollpunkte (guid, bezeichnung, kundenzuordnung, chipnummer, angezeigtenummer, gueltigvon, gueltigbis) values (?, ?, ?, ?, ?, ?, ?)", TBGuid.Text, TBBezeichnung.Text, dsKunden.Tables(0).Rows(CBKunde.SelectedIndex).Item(0), TBChipNummer.Text, TBAngezeigteNummer.Text, DTPvon.Value, DTPbis.Value)
         If Trim(aktdb.Meldung) <> "" Then
             aktHistorie.Eintrag("Fehler beim Schreiben der Kontrollpunkte:" & vbNewLine & aktdb.Meldung)
             MsgBox(ueberSetz.GetString("FehlerSchreiben") & vbNewLine & aktdb.Meldung, MsgBoxStyle.Critical)
@@ -160,11 +153,6 @@ Public Class VerwaltungKontrollPunkte
         machLeer()
     End Sub
 
-    Private Function istEigenerChip() As Boolean
-        aktdb.int_einlesen("select guid from kontrollpunkte where guid = '" & TBGuid.Text & "' and chipnummer = '" & TBChipNummer.Text.Replace("'", "''") & "'", False)
-        Return aktdb.Ergebnis.Tables(0).Rows.Count > 0
-    End Function
-
     Private Sub PBLoeschen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PBLoeschen.Click
         If TBGuid.Text = "" Then
             MsgBox(ueberSetz.GetString("KontrollPunktwaehlen"), MsgBoxStyle.Critical)
@@ -172,7 +160,7 @@ Public Class VerwaltungKontrollPunkte
         End If
         If MsgBox(ueberSetz.GetString("KontrollPunktLoeschen"), MsgBoxStyle.Question + MsgBoxStyle.YesNo) <> MsgBoxResult.Yes Then Exit Sub
         aktdb.db_oeffnen()
-        aktdb.db_schreib("delete from kontrollpunkte where guid = '" & TBGuid.Text & "'")
+        aktdb.db_schreib("delete from kontrollpunkte where guid = ?", TBGuid.Text)
         einlesenAnzeigen()
         machLeer()
     End Sub

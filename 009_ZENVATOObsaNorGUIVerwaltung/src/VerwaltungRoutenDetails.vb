@@ -57,9 +57,9 @@ Public Class VerwaltungRoutenDetails
         Dim tStr As String
         tStr = "select routendetails.guid, routendetails.position, kontrollpunkte.angezeigtenummer, kontrollpunkte.bezeichnung, routendetails.anzahl, "
         tStr = tStr & "routendetails.zeitfenster, routendetails.zeitfenstervon, routendetails.zeitfensterbis, routendetails.kontrollpunkt "
-        tStr = tStr & "from routendetails, kontrollpunkte where kontrollpunkte.guid = routendetails.kontrollpunkt and routendetails.routenguid = '" & Replace(aktRouteGuid, "'", "''") & "' order by routendetails.position"
+        tStr = tStr & "from routendetails, kontrollpunkte where kontrollpunkte.guid = routendetails.kontrollpunkt and routendetails.routenguid = ? order by routendetails.position"
         aktdb.db_oeffnen()
-        aktdb.int_einlesen(tStr, False)
+        aktdb.int_einlesen(tStr, False, aktRouteGuid)
         DGVDetails.DataSource = aktdb.Ergebnis.Copy.Tables(0)
         dgvUeberSetz(DGVDetails, "ZENVATO.ObsaNor.GUI.Verwaltung")
         DGVDetails.Columns(0).Visible = False
@@ -95,7 +95,6 @@ Public Class VerwaltungRoutenDetails
     ''' Neue Stationen kommen ans Ende der Route, bearbeitete behalten ihre Position.
     ''' </summary>
     Private Sub PBSpeichern_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PBSpeichern.Click
-        Dim tStr As String
         Dim position As Integer = 0
         If TBGuid.Text = "" Then
             MsgBox(ueberSetz.GetString("PositionWaehlen"), MsgBoxStyle.Critical)
@@ -112,19 +111,17 @@ Public Class VerwaltungRoutenDetails
         End If
         EP1.SetError(TBAnzahl, String.Empty)
         aktdb.db_oeffnen()
-        aktdb.int_einlesen("select position from routendetails where guid = '" & TBGuid.Text & "'", False)
+        aktdb.int_einlesen("select position from routendetails where guid = ?", False, TBGuid.Text)
         If aktdb.Ergebnis.Tables(0).Rows.Count > 0 Then
             position = CInt(aktdb.Ergebnis.Tables(0).Rows(0)(0))
         Else
-            aktdb.int_einlesen("select count(*) from routendetails where routenguid = '" & Replace(aktRouteGuid, "'", "''") & "'", False)
+            aktdb.int_einlesen("select count(*) from routendetails where routenguid = ?", False, aktRouteGuid)
             position = CInt(aktdb.Ergebnis.Tables(0).Rows(0)(0)) + 1
         End If
-        aktdb.db_schreib("delete from routendetails where guid = '" & TBGuid.Text & "'")
-        tStr = "insert into routendetails (routenguid, guid, position, kontrollpunkt, anzahl, zeitfenster, zeitfenstervon, zeitfensterbis) values ('"
-        tStr = tStr & Replace(aktRouteGuid, "'", "''") & "','" & TBGuid.Text & "'," & position & ",'"
-        tStr = tStr & dsKontrollPunkte.Tables(0).Rows(CBKontrollPunkt.SelectedIndex).Item(0) & "'," & CInt(TBAnzahl.Text) & ","
-        tStr = tStr & IIf(CBXZeitfenster.Checked, "1", "0") & "," & (DTPZeitVon.Value.Hour * 60 + DTPZeitVon.Value.Minute) & "," & (DTPZeitBis.Value.Hour * 60 + DTPZeitBis.Value.Minute) & ")"
-        aktdb.db_schreib(tStr)
+        aktdb.db_schreib("delete from routendetails where guid = ?", TBGuid.Text)
+        aktdb.db_schreib("insert into routendetails (routenguid, guid, position, kontrollpunkt, anzahl, zeitfenster, zeitfenstervon, zeitfensterbis) values (?, ?, ?, ?, ?, ?, ?, ?)",
+                         aktRouteGuid, TBGuid.Text, position, dsKontrollPunkte.Tables(0).Rows(CBKontrollPunkt.SelectedIndex).Item(0), CInt(TBAnzahl.Text),
+                         CInt(IIf(CBXZeitfenster.Checked, 1, 0)), DTPZeitVon.Value.Hour * 60 + DTPZeitVon.Value.Minute, DTPZeitBis.Value.Hour * 60 + DTPZeitBis.Value.Minute)
         If Trim(aktdb.Meldung) <> "" Then
             aktHistorie.Eintrag("Fehler beim Schreiben der Routendetails:" & vbNewLine & aktdb.Meldung)
             MsgBox(ueberSetz.GetString("FehlerSchreiben") & vbNewLine & aktdb.Meldung, MsgBoxStyle.Critical)
@@ -140,12 +137,12 @@ Public Class VerwaltungRoutenDetails
         End If
         If MsgBox(ueberSetz.GetString("RoutenPosLoeschen"), MsgBoxStyle.Question + MsgBoxStyle.YesNo) <> MsgBoxResult.Yes Then Exit Sub
         aktdb.db_oeffnen()
-        aktdb.db_schreib("delete from routenanweisung where position = '" & TBGuid.Text & "'")
-        aktdb.db_schreib("delete from routendetails where guid = '" & TBGuid.Text & "'")
+        aktdb.db_schreib("delete from routenanweisung where position = ?", TBGuid.Text)
+        aktdb.db_schreib("delete from routendetails where guid = ?", TBGuid.Text)
         einlesenAnzeigen()
         ' Positionen lückenlos neu nummerieren
         For i0 As Integer = 0 To DGVDetails.RowCount - 1
-            aktdb.db_schreib("update routendetails set position = " & (i0 + 1) & " where guid = '" & DGVDetails.Rows(i0).Cells(0).Value & "'")
+            aktdb.db_schreib("update routendetails set position = ? where guid = ?", i0 + 1, DGVDetails.Rows(i0).Cells(0).Value)
         Next
         einlesenAnzeigen()
         machLeer()
@@ -167,8 +164,8 @@ Public Class VerwaltungRoutenDetails
         Dim posA As String = DGVDetails.Rows(zeile).Cells(1).Value.ToString
         Dim posB As String = DGVDetails.Rows(ziel).Cells(1).Value.ToString
         aktdb.db_oeffnen()
-        aktdb.db_schreib("update routendetails set position = " & posB & " where guid = '" & guidA & "'")
-        aktdb.db_schreib("update routendetails set position = " & posA & " where guid = '" & guidB & "'")
+        aktdb.db_schreib("update routendetails set position = ? where guid = ?", CInt(posB), guidA)
+        aktdb.db_schreib("update routendetails set position = ? where guid = ?", CInt(posA), guidB)
         einlesenAnzeigen()
         DGVDetails.CurrentCell = DGVDetails.Rows(ziel).Cells(1)
     End Sub

@@ -11,7 +11,7 @@ Namespace My
 
         <Global.System.Diagnostics.DebuggerStepThroughAttribute()> _
         Protected Overrides Sub OnCreateMainForm()
-            Me.MainForm = Global.ZENVATO.ObsaNor.GUI.Verwaltung.Form1
+            Me.MainForm = Global.ZENVATO.ObsaNor.GUI.Verwaltung.vorSchaltUni
         End Sub
     End Class
 End Namespace
