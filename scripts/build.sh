@@ -4,6 +4,6 @@ set -euo pipefail
 cd "$(dirname "$0")/.."
 dotnet build ObsaNor.slnx -nologo -v q -clp:ErrorsOnly
 gcc -shared -fPIC -O2 -o bin/libobsanorwin32.so stubs/win32/win32.c
-install -m 755 stubs/7zg/7zg.sh bin/7zg.exe
+install -m 755 stubs/7zg/7zg.sh bin/7zg.exe && ln -sf 7zg.exe 'bin/.\7zg.exe'
 gcc -shared -fPIC -O2 -o bin/libobsanorpty.so stubs/collector/ptyshim.c -ldl
 gcc -shared -fPIC -O2 -o bin/libobsanorbp02sck.so stubs/bp02sck/bp02sck.c

@@ -218,6 +218,8 @@ Friend Class Schliesser(Of T As Form)
     End Sub
     Public Sub Dispose() Implements IDisposable.Dispose
         uhr.Dispose()
+        ' modal gezeigte Formulare gibt das Programm nicht frei; hier auf dem eigenen Thread statt im Finalizer
+        If Gesehen IsNot Nothing Then Gesehen.Dispose()
     End Sub
 End Class
 
@@ -334,7 +336,7 @@ Public Class VerwaltungRoutenTests
             Sub(a)
                 Feld(a, "TBLage").Text = "hinter dem Lager"
                 Feld(a, "TBAnweisung").Text = "Tür prüfen"
-                Using w As New Dateiwahl(bild.Replace("/", "\"))
+                Using w As New Dateiwahl(bild)
                     CType(Feld(a, "Button1"), Button).PerformClick()
                 End Using
                 Klick(Feld(a, "PBSpeichern"))
@@ -567,5 +569,141 @@ Public Class VerwaltungStammdatenTests
         Assert.Equal("b2", Wert(db, "select group_concat(guid) from buchungenII"))
         Assert.Equal("f2,f3", Wert(db, "select group_concat(guid order by guid) from fehlerverwaltung"))
         f.Close()
+    End Sub
+End Class
+
+<Collection("Datenwurzel")>
+Public Class VerwaltungDatenTests
+    ''' <summary>Manuelle Sondereintragung: Buchung auf dem manuellen Kontrollpunkt des Kunden (beim ersten Mal angelegt).</summary>
+    <Fact>
+    Public Sub Manuelle_Sondereintragung_bucht_auf_den_manuellen_Kontrollpunkt()
+        Dim db As CDB = Start()
+        db.db_schreib("insert into kunden (guid, kundennummer, bezeichnung) values ('k1', '1', 'Museum')")
+        Dim f = Zeige(New V.VerwaltungManuelleSondereintragung)
+        Using d As New Dialoge("OK", "OK", "OK", "OK")
+            Klick(Feld(f, "PBSpeichern"))
+            Doppelklick(CType(Feld(f, "DGVKunden"), DataGridView), 0)
+            CType(Feld(f, "DTPmanSonder"), DateTimePicker).Value = Now.AddDays(1)
+            Klick(Feld(f, "PBSpeichern"))
+            CType(Feld(f, "DTPmanSonder"), DateTimePicker).Value = Now.AddHours(-1)
+            Feld(f, "TBBemerkung").Text = "Tür offen"
+            Klick(Feld(f, "PBSpeichern"))
+            Klick(Feld(f, "PBSpeichern"))
+            Assert.Equal({"maSoKundewaehlen", "maSoZukunft", "maSoFertig", "maSoFertig"}.Select(Function(k) V.globalVerwaltung.ueberSetz.GetString(k)), d.Texte)
+        End Using
+        Assert.Equal("1", Wert(db, "select count(*) from kontrollpunkte where kundenzuordnung = 'k1'"))
+        Assert.Equal("2", Wert(db, "select count(*) from buchungen, kontrollpunkte where kontrollpunkte.guid = buchungen.kontrollpunkt and bemerkung = 'Tür offen'"))
+        f.Close()
+    End Sub
+
+    ''' <summary>Export nach einem Schema aus dem Customizing: Buchungen im Zeitraum und Kontrollpunkte (Kunde lesbar).</summary>
+    <Fact>
+    Public Sub Export_nach_Schema()
+        Dim db As CDB = Start()
+        db.db_schreib("insert into kunden (guid, kundennummer, bezeichnung) values ('k1', '4711', 'Museum')")
+        db.db_schreib("insert into kontrollpunkte values ('kp1', 'Tor', 'k1', 'C1', '17', '2020-01-01', '2050-01-01')")
+        db.db_schreib("insert into buchungen (guid, datumuhrzeit, erfassungsgeraet, kontrollpunkt, sma, ereignis, route) values ('b1', '2026-01-10 10:00', '9', 'kp1', '', '', '')")
+        db.db_schreib("insert into buchungen (guid, datumuhrzeit, erfassungsgeraet, kontrollpunkt, sma, ereignis, route) values ('b2', '2025-01-10 10:00', '9', 'kp1', '', '', '')")
+        db.db_schreib("insert into exportschema values ('s1', 'Buchungen', ';', '""', 320)")
+        db.db_schreib("insert into exportdaten values ('s1', 'Zeit', 1, 1), ('s1', 'Punkt', 2, 3)")
+        db.db_schreib("insert into exportschema values ('s2', 'Punkte', '|', '', 220)")
+        db.db_schreib("insert into exportdaten values ('s2', 'Kunde', 1, 2), ('s2', 'Name', 2, 1)")
+        Dim f = Zeige(New V.VerwaltungExport)
+        Dim ziel As String = Wurzel & "Report/export.txt"
+        Feld(f, "TBZielDatei").Text = ziel
+        CType(Feld(f, "DTPvon"), DateTimePicker).Value = New Date(2026, 1, 1)
+        CType(Feld(f, "DTPbis"), DateTimePicker).Value = New Date(2026, 2, 1)
+        Using d As New Dialoge("OK", "Yes", "OK")
+            Feld(f, "CBExportSchema").Text = "Buchungen"
+            Klick(Feld(f, "PictureBox2"))
+            Dim zeilen = File.ReadAllLines(ziel)
+            Assert.Single(zeilen)
+            Assert.StartsWith("""", zeilen(0))
+            Assert.EndsWith(""";""17"";"""";", zeilen(0))
+            Feld(f, "CBExportSchema").Text = "Punkte"
+            Klick(Feld(f, "PictureBox2"))
+        End Using
+        Assert.Equal({"4711|Tor||"}, File.ReadAllLines(ziel))
+        f.Close()
+    End Sub
+
+    ''' <summary>CSV-Export der Buchungen nach Zeitraum und Kunde, mit Kopfzeile aus den Datenfeldern.</summary>
+    <Fact>
+    Public Sub CSV_Export_nach_Kunde()
+        Dim db As CDB = Start()
+        db.db_schreib("insert into kunden (guid, kundennummer, bezeichnung) values ('k1', '1', 'Museum'), ('k2', '2', 'Rathaus')")
+        db.db_schreib("insert into kontrollpunkte values ('kp1', 'Tor', 'k1', 'C1', '17', '2020-01-01', '2050-01-01'), ('kp2', 'Keller', 'k2', 'C2', '18', '2020-01-01', '2050-01-01')")
+        db.db_schreib("insert into buchungen (guid, datumuhrzeit, erfassungsgeraet, kontrollpunkt, sma, ereignis) values ('b1', ?, '9', 'kp1', '', ''), ('b2', ?, '9', 'kp2', '', '')", Now.AddDays(-1), Now.AddDays(-1))
+        Dim f = Zeige(New V.csvExport)
+        CType(Feld(f, "RBKunde"), RadioButton).Checked = True
+        Dim auswahl = CType(Feld(f, "CBSelektion"), ComboBox)
+        auswahl.Text = auswahl.Items.Cast(Of String).First(Function(t) t.StartsWith("Museum"))
+        CType(Feld(f, "CBXNummer"), CheckBox).Checked = True
+        CType(Feld(f, "CBXKollektor"), CheckBox).Checked = True
+        Dim ziel As String = Path.Combine(Path.GetTempPath, "buchungen.csv")
+        File.Delete(ziel)
+        Using d As New Dialoge("OK")
+            Using w As New Dateiwahl(ziel)
+                Klick(Feld(f, "PictureBox1"))
+            End Using
+        End Using
+        Dim zeilen = File.ReadAllLines(ziel)
+        Assert.Equal("Datum/Uhrzeit;Kontrollpunktnummer;Kontrollpunkt;Erfassungsgerät;", zeilen(0))
+        Assert.Equal(2, zeilen.Length)
+        Assert.EndsWith(";17;Tor;9;", zeilen(1))
+        f.Close()
+    End Sub
+
+    ''' <summary>
+    ''' Supportdaten: Daten und Tabellen t001…t023.was, gepackt mit dem 7-Zip-Ersatz; die Wiederherstellung
+    ''' aus dem entpackten Ordner bringt die Tabellen in eine leere Datenbank zurück.
+    ''' </summary>
+    <Fact>
+    Public Sub Support_packt_und_Restore_stellt_wieder_her()
+        Dim db As CDB = Start()
+        db.db_schreib("insert into kunden (guid, kundennummer, bezeichnung) values ('k1', '1', 'Museum')")
+        db.db_schreib("insert into benutzerverwaltung values ('u1', 'wache', 'x')")
+        File.WriteAllText(Wurzel & "DATA/ZENVATO.ObsaNor.BEL.XML", "<x/>")
+        Dim alt As String = Environment.CurrentDirectory
+        Environment.CurrentDirectory = Ausgabe
+        Try
+            Dim f = Zeige(New V.VerwaltungSupport)
+            Using d As New Dialoge("OK")
+                Klick(Feld(f, "PBAktion"))
+                Assert.StartsWith(V.globalVerwaltung.ueberSetz.GetString("DatenFertig"), d.Texte.Single)
+            End Using
+        Finally
+            Environment.CurrentDirectory = alt
+        End Try
+        Dim ordner As String = Path.Combine(Path.GetTempPath, "obsanor-restore")
+        If Directory.Exists(ordner) Then Directory.Delete(ordner, True)
+        Dim p = Process.Start(New ProcessStartInfo("7z", "x -p0815 -o" & ordner & " " & Wurzel & "Report/support.7z") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        p.StandardOutput.ReadToEnd()
+        p.WaitForExit()
+        For Each n As String In {"t001.was", "t013.was", "t023.was", "ZENVATO.ObsaNor.BEL.XML", "ZENVATO.ObsaNor.DB.XML"}
+            Assert.True(File.Exists(Path.Combine(ordner, n)), n)
+        Next
+        db.db_schreib("delete from kunden")
+        db.db_schreib("delete from benutzerverwaltung")
+        File.Delete(Wurzel & "DATA/ZENVATO.ObsaNor.BEL.XML")
+        Dim r = Zeige(New V.VerwaltungRestore)
+        Feld(r, "TBSicherungsPfad").Text = ordner & "/"
+        Dim version As String = File.ReadAllText(Path.Combine(ordner, "t005.was"))
+        File.WriteAllText(Path.Combine(ordner, "t005.was"), version.Replace(">2.1.6.6<", ">2.1.6.5<"))
+        Using d As New Dialoge("OK", "OK", "No")
+            Klick(Feld(r, "PBAktion"))
+            CType(Feld(r, "CBXKlar"), CheckBox).Checked = True
+            Klick(Feld(r, "PBAktion"))
+            Assert.Equal({"OhneZustimmung", "VersionPasstNicht", "Trotzdem"}.Select(Function(k) V.globalVerwaltung.ueberSetz.GetString(k)), d.Texte)
+        End Using
+        Assert.Equal("0", Wert(db, "select count(*) from kunden"))
+        File.WriteAllText(Path.Combine(ordner, "t005.was"), version)
+        Using d As New Dialoge("OK")
+            Klick(Feld(r, "PBAktion"))
+            Assert.Equal({V.globalVerwaltung.ueberSetz.GetString("RestoreDurchgeführt")}, d.Texte)
+        End Using
+        Assert.Equal("Museum", Wert(db, "select bezeichnung from kunden"))
+        Assert.Equal("wache", Wert(db, "select anmeldung from benutzerverwaltung"))
+        Assert.True(File.Exists(Wurzel & "DATA/ZENVATO.ObsaNor.BEL.XML"))
     End Sub
 End Class

@@ -115,7 +115,7 @@ Public Class VerwaltungRestore
             ' which is the file name. For example, "D:\Sicherung\ZENVATO.cfg" becomes "ZENVATO.cfg".
             ' GetFiles returns full paths, so a backslash is always found.
             Do While laenge >= 1
-                If Mid(infoDatei, laenge, 1) = "\" Then
+                If Mid(infoDatei, laenge, 1) = "\" Or Mid(infoDatei, laenge, 1) = IO.Path.DirectorySeparatorChar Then
                     infoDatei = Mid(infoDatei, laenge + 1)
                     Exit Do
                 End If
@@ -144,7 +144,7 @@ Public Class VerwaltungRestore
             infoDatei = foundFile
             laenge = Len(infoDatei)
             Do While laenge >= 1
-                If Mid(infoDatei, laenge, 1) = "\" Then
+                If Mid(infoDatei, laenge, 1) = "\" Or Mid(infoDatei, laenge, 1) = IO.Path.DirectorySeparatorChar Then
                     infoDatei = Mid(infoDatei, laenge + 1)
                     Exit Do
                 End If

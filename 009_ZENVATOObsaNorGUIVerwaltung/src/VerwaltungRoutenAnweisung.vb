@@ -261,7 +261,7 @@ Public Class VerwaltungRoutenAnweisung
         DateiTeil = ""
         ' in TBBild steht der Pfad \ Name der Datei 
         For IX As Integer = Len(TBBild.Text) To 1 Step -1
-            If Mid(TBBild.Text, IX, 1) = "\" Then
+            If Mid(TBBild.Text, IX, 1) = "\" Or Mid(TBBild.Text, IX, 1) = IO.Path.DirectorySeparatorChar Then
                 DateiTeil = Mid(TBBild.Text, IX + 1)
                 Exit For
             End If

@@ -62,7 +62,7 @@ Public Class VerwaltungSupport
             ' All sources land flat in sic, so files with the same name from different folders
             ' overwrite each other and the last one copied wins.
             For i = Len(sicFN) To 1 Step -1
-                If Mid(sicFN, i, 1) = "\" Then
+                If Mid(sicFN, i, 1) = "\" Or Mid(sicFN, i, 1) = IO.Path.DirectorySeparatorChar Then
                     sicFN = Mid(sicFN, i + 1)
                     Exit For
                 End If
@@ -76,7 +76,7 @@ Public Class VerwaltungSupport
             fn = foundFile
             sicFN = fn
             For i = Len(sicFN) To 1 Step -1
-                If Mid(sicFN, i, 1) = "\" Then
+                If Mid(sicFN, i, 1) = "\" Or Mid(sicFN, i, 1) = IO.Path.DirectorySeparatorChar Then
                     sicFN = Mid(sicFN, i + 1)
                     Exit For
                 End If
@@ -98,7 +98,7 @@ Public Class VerwaltungSupport
             fn = foundFile
             sicFN = fn
             For i = Len(sicFN) To 1 Step -1
-                If Mid(sicFN, i, 1) = "\" Then
+                If Mid(sicFN, i, 1) = "\" Or Mid(sicFN, i, 1) = IO.Path.DirectorySeparatorChar Then
                     sicFN = Mid(sicFN, i + 1)
                     Exit For
                 End If
