@@ -39,7 +39,7 @@ Friend Module VerwaltungHilfe
     End Function
 
     ''' <summary>ein Klick auf ein Bild, wie der Benutzer ihn macht</summary>
-    Public Sub Klick(c As Control)
+    Public Sub Klicke(c As Control)
         GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {EventArgs.Empty})
         Application.DoEvents()
     End Sub
@@ -50,7 +50,7 @@ Friend Module VerwaltungHilfe
         Application.DoEvents()
     End Sub
 
-    Public Function Feld(f As Form, name As String) As Control
+    Public Function Element(f As Form, name As String) As Control
         Return f.Controls.Find(name, True).First
     End Function
 End Module
@@ -82,6 +82,36 @@ Public Class VerwaltungStartTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Menü: freigegebene Module schalten die Einträge, die Rechte des Benutzers (Generell des Moduls)
+    ''' entscheiden, ob das Formular sich öffnet.
+    ''' </summary>
+    <Fact>
+    Public Sub Menue_nach_Modulen_und_Rechten()
+        Dim db As CDB = Start()
+        db.db_schreib("insert into benutzerverwaltung values ('u1', 'wache', 'x')")
+        db.db_schreib("insert into benutzerrechte values ('u1', '6274fbac-f9bf-48e8-b23c-71b2ab6c8e79', 1, 1, 1, 1, 1)")
+        Dim frei As New DataSet
+        frei.Tables.Add("Bezeichnung").Columns.Add("GUID")
+        For Each g As String In {"6274fbac-f9bf-48e8-b23c-71b2ab6c8e79", "9d92e4a4-1a83-485e-b699-3f118b3de9fd"}
+            frei.Tables(0).Rows.Add(g)
+        Next
+        Dim haupt As New V.Form1
+        haupt.GetType.GetMethod("schaltAnAus", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(haupt, {frei})
+        Assert.True(haupt.KontrollPunkteToolStripMenuItem.Enabled And haupt.SMAToolStripMenuItem.Enabled)
+        Assert.False(haupt.KundenToolStripMenuItem.Enabled Or haupt.RoutenToolStripMenuItem.Enabled Or haupt.EreignisseToolStripMenuItem.Enabled)
+        V.globalVerwaltung.aktUser = New CBenutzer With {.DatenBank = db, .Anmeldung = "wache"}
+        Using s As New Schliesser(Of V.VerwaltungKontrollPunkte)
+            haupt.KontrollPunkteToolStripMenuItem.PerformClick()
+            Assert.NotNull(s.Gesehen)
+        End Using
+        Using d As New Dialoge("OK")
+            haupt.SMAToolStripMenuItem.PerformClick()
+            Assert.Equal({V.globalVerwaltung.ueberSetz.GetString("KeineModulBerechtigung")}, d.Texte)
+        End Using
+        haupt.Dispose()
+    End Sub
+
     ''' <summary>Anmeldung: admin gegen das Customizing-Passwort (tempDaten), andere gegen die Datenbank</summary>
     <Fact>
     Public Sub Anmeldung_admin_und_Datenbankbenutzer()
@@ -91,16 +121,16 @@ Public Class VerwaltungStartTests
         V.globalVerwaltung.aktUser = New CBenutzer With {.DatenBank = db}
         Dim f = Zeige(New V.anmeldung)
         Dim pruefen = Sub() f.GetType.GetMethod("pruefungAnmeldung", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, Nothing)
-        Feld(f, "TBAnmeldung").Text = "admin"
-        Feld(f, "TBPwd").Text = "falsch"
+        Element(f, "TBAnmeldung").Text = "admin"
+        Element(f, "TBPwd").Text = "falsch"
         Using d As New Dialoge("OK")
             pruefen()
-            Feld(f, "TBAnmeldung").Text = "gast"
+            Element(f, "TBAnmeldung").Text = "gast"
             pruefen()
             Assert.Equal({"FalschesPasswort", "FalscheAnmeldung"}.Select(Function(k) V.globalVerwaltung.ueberSetz.GetString(k)), d.Texte)
         End Using
-        Feld(f, "TBAnmeldung").Text = "wache"
-        Feld(f, "TBPwd").Text = "geheim"
+        Element(f, "TBAnmeldung").Text = "wache"
+        Element(f, "TBPwd").Text = "geheim"
         pruefen()
         Assert.True(V.globalVerwaltung.aktUser.Angemeldet)
         Assert.True(f.IsDisposed Or Not f.Visible)
@@ -113,18 +143,18 @@ Public Class VerwaltungKundenTests
     Public Sub Kunde_neu_speichern_aendern_loeschen()
         Dim db As CDB = Start()
         Dim f = Zeige(New V.VerwaltungKunden)
-        Klick(Feld(f, "PBNeu"))
-        Feld(f, "TBKundenNummer").Text = "100"
-        Feld(f, "TBBezeichnung").Text = "Museum"
-        Feld(f, "TBOrt").Text = "Bonn"
-        Klick(Feld(f, "PBSpeichern"))
+        Klicke(Element(f, "PBNeu"))
+        Element(f, "TBKundenNummer").Text = "100"
+        Element(f, "TBBezeichnung").Text = "Museum"
+        Element(f, "TBOrt").Text = "Bonn"
+        Klicke(Element(f, "PBSpeichern"))
         Assert.Equal("Bonn", Wert(db, "select ort from kunden where kundennummer = '100'"))
-        Dim dgv = CType(Feld(f, "DGVKunden"), DataGridView)
+        Dim dgv = CType(Element(f, "DGVKunden"), DataGridView)
         Assert.Equal(1, dgv.Rows.Cast(Of DataGridViewRow).Count(Function(z) Not z.IsNewRow))
         Doppelklick(dgv, 0)
-        Assert.Equal("Museum", Feld(f, "TBBezeichnung").Text)
-        Feld(f, "TBBezeichnung").Text = "Rathaus"
-        Klick(Feld(f, "PBSpeichern"))
+        Assert.Equal("Museum", Element(f, "TBBezeichnung").Text)
+        Element(f, "TBBezeichnung").Text = "Rathaus"
+        Klicke(Element(f, "PBSpeichern"))
         Assert.Equal("Rathaus", Wert(db, "select bezeichnung from kunden where kundennummer = '100'"))
         Dim kunde As String = Wert(db, "select guid from kunden")
         db.db_schreib("insert into kontrollpunkte (guid, bezeichnung, kundenzuordnung, chipnummer) values ('kp1', 'Tor', '" & kunde & "', 'C1')")
@@ -132,7 +162,7 @@ Public Class VerwaltungKundenTests
         db.db_schreib("insert into fehlerverwaltung (guid, datumuhrzeit, fehlerart, buchung) values ('f1', '2026-01-01 10:00', 31, 'b1')")
         Doppelklick(dgv, 0)
         Using d As New Dialoge("Yes")
-            Klick(Feld(f, "PBLoeschen"))
+            Klicke(Element(f, "PBLoeschen"))
         End Using
         For Each tabelle As String In {"kunden", "kontrollpunkte", "buchungen", "fehlerverwaltung"}
             Assert.Equal("0", Wert(db, "select count(*) from " & tabelle))
@@ -145,7 +175,7 @@ Public Class VerwaltungKundenTests
         Dim db As CDB = Start("1")
         db.db_schreib("insert into kunden (guid, kundennummer, bezeichnung) values ('k1', '1', 'A')")
         Dim f = Zeige(New V.VerwaltungKunden)
-        Assert.False(Feld(f, "PBNeu").Visible)
+        Assert.False(Element(f, "PBNeu").Visible)
         f.Close()
     End Sub
 End Class
@@ -163,18 +193,18 @@ Public Class VerwaltungErfassungsgeraetTests
         db.db_schreib("insert into fehlerverwaltung (guid, datumuhrzeit, fehlerart, buchungII) values ('f1', '2026-01-01 10:00', 41, 'b1')")
         db.db_schreib("insert into fehlerverwaltung (guid, datumuhrzeit, fehlerart, buchungII) values ('f2', '2026-01-01 10:00', 32, 'b9')")
         Dim f = Zeige(New V.VerwaltungErfassungsgeraet)
-        Klick(Feld(f, "PBNeu"))
-        Feld(f, "TBSeriennummer").Text = "4711"
-        Feld(f, "CBModell").Text = V.globalVerwaltung.ueberSetz.GetString("ESModell3000")
+        Klicke(Element(f, "PBNeu"))
+        Element(f, "TBSeriennummer").Text = "4711"
+        Element(f, "CBModell").Text = V.globalVerwaltung.ueberSetz.GetString("ESModell3000")
         Using d As New Dialoge("1", "OK")
-            CType(Feld(f, "CBXaktiviert"), CheckBox).Checked = True
+            CType(Element(f, "CBXaktiviert"), CheckBox).Checked = True
             Assert.Equal(V.globalVerwaltung.ueberSetz.GetString("PinFalsch"), d.Texte.Last)
         End Using
-        Assert.False(CType(Feld(f, "CBXaktiviert"), CheckBox).Checked)
+        Assert.False(CType(Element(f, "CBXaktiviert"), CheckBox).Checked)
         Using d As New Dialoge(V.globalVerwaltung.berechnePin("4711"))
-            CType(Feld(f, "CBXaktiviert"), CheckBox).Checked = True
+            CType(Element(f, "CBXaktiviert"), CheckBox).Checked = True
         End Using
-        Klick(Feld(f, "PBSpeichern"))
+        Klicke(Element(f, "PBSpeichern"))
         Assert.Equal("1", Wert(db, "select aktiv from erfassungsgeraete where seriennummer = '4711'"))
         Assert.Equal("4", Wert(db, "select modell from erfassungsgeraete where seriennummer = '4711'"))
         Assert.Equal("C1", Wert(db, "select kontrollpunkt from buchungen where guid = 'b1'"))
@@ -191,7 +221,7 @@ Public Class VerwaltungErfassungsgeraetTests
         Dim db As CDB = Start("1")
         db.db_schreib("insert into erfassungsgeraete values ('1', 1, 4)")
         Dim f = Zeige(New V.VerwaltungErfassungsgeraet)
-        Assert.False(Feld(f, "PBNeu").Visible)
+        Assert.False(Element(f, "PBNeu").Visible)
         f.Close()
     End Sub
 End Class
@@ -238,17 +268,17 @@ Public Class VerwaltungFehlerTests
     Public Sub Liste_nach_Zeitraum_und_Art()
         Dim db As CDB = Start()
         Dim f = Fehlerliste(db)
-        Dim dgv = CType(Feld(f, "DGVFehler"), DataGridView)
+        Dim dgv = CType(Element(f, "DGVFehler"), DataGridView)
         Dim zeilen = Function() dgv.Rows.Cast(Of DataGridViewRow).Where(Function(z) Not z.IsNewRow).Select(Function(z) CStr(z.Cells(0).Value)).ToArray
         Assert.Equal({"f2", "f1"}, zeilen())
         Assert.EndsWith("(73)", CStr(dgv.Rows(0).Cells(2).Value))
-        Dim art = CType(Feld(f, "CBArt"), ComboBox)
+        Dim art = CType(Element(f, "CBArt"), ComboBox)
         art.Text = art.Items.Cast(Of String).First(Function(t) t.EndsWith("(31)"))
-        Klick(Feld(f, "PBSpeichern"))
+        Klicke(Element(f, "PBSpeichern"))
         Assert.Equal({"f1"}, zeilen())
-        CType(Feld(f, "DTPvon"), DateTimePicker).Value = Now.AddDays(-40)
+        CType(Element(f, "DTPvon"), DateTimePicker).Value = Now.AddDays(-40)
         art.Text = ""
-        Klick(Feld(f, "PBSpeichern"))
+        Klicke(Element(f, "PBSpeichern"))
         Assert.Equal(3, zeilen().Length)
         f.Close()
     End Sub
@@ -258,17 +288,17 @@ Public Class VerwaltungFehlerTests
     Public Sub Routenfehler_oeffnet_die_Route()
         Dim db As CDB = Start()
         Dim f = Fehlerliste(db)
-        Dim dgv = CType(Feld(f, "DGVFehler"), DataGridView)
+        Dim dgv = CType(Element(f, "DGVFehler"), DataGridView)
         Dim nummer As String = ""
-        Using s As New Schliesser(Of V.VerwaltungRouten)(Sub(r) nummer = Feld(r, "TBNummer").Text)
+        Using s As New Schliesser(Of V.VerwaltungRouten)(Sub(r) nummer = Element(r, "TBNummer").Text)
             dgv.CurrentCell = dgv.Rows(0).Cells(1)
-            Klick(Feld(f, "PBRouten"))
+            Klicke(Element(f, "PBRouten"))
             Assert.NotNull(s.Gesehen)
         End Using
         Assert.Equal("7", nummer)
         Using d As New Dialoge("OK")
             dgv.CurrentCell = dgv.Rows(1).Cells(1)
-            Klick(Feld(f, "PBRouten"))
+            Klicke(Element(f, "PBRouten"))
             Assert.Equal({V.globalVerwaltung.ueberSetz.GetString("keineFehlerRoute")}, d.Texte)
         End Using
         f.Close()
@@ -292,40 +322,40 @@ Public Class VerwaltungRoutenTests
         db.db_schreib("insert into kontrollpunkte values ('kp2', 'Keller', '', 'C2', '2', '2020-01-01', '2050-01-01')")
         db.db_schreib("insert into kontrollpunkte values ('kp3', 'Dach', '', 'C3', '3', '2020-01-01', '2050-01-01')")
         Dim f = Zeige(New V.VerwaltungRouten)
-        Klick(Feld(f, "PBNeu"))
-        Feld(f, "TBNummer").Text = "7"
-        Feld(f, "TBBezeichnung").Text = "Nachtrunde"
-        Feld(f, "CBStartChip").Text = "(1) Tor"
-        Klick(Feld(f, "PBSpeichern"))
+        Klicke(Element(f, "PBNeu"))
+        Element(f, "TBNummer").Text = "7"
+        Element(f, "TBBezeichnung").Text = "Nachtrunde"
+        Element(f, "CBStartChip").Text = "(1) Tor"
+        Klicke(Element(f, "PBSpeichern"))
         Assert.Equal("kp1", Wert(db, "select startchip from routenkopf where nummer = 7"))
         Dim route As String = Wert(db, "select guid from routenkopf")
-        Dim dgvRoute = CType(Feld(f, "DGVRoute"), DataGridView)
+        Dim dgvRoute = CType(Element(f, "DGVRoute"), DataGridView)
         Doppelklick(dgvRoute, 0)
         Using s As New Schliesser(Of V.VerwaltungRoutenDetails)(
             Sub(r)
-                Dim dgv = CType(Feld(r, "DGVDetails"), DataGridView)
-                Dim kp = CType(Feld(r, "CBKontrollPunkt"), ComboBox)
+                Dim dgv = CType(Element(r, "DGVDetails"), DataGridView)
+                Dim kp = CType(Element(r, "CBKontrollPunkt"), ComboBox)
                 For Each i As Integer In {0, 1, 2}
-                    Klick(Feld(r, "PBNeu"))
+                    Klicke(Element(r, "PBNeu"))
                     kp.SelectedIndex = i
-                    Klick(Feld(r, "PBSpeichern"))
+                    Klicke(Element(r, "PBSpeichern"))
                 Next
                 Assert.Equal({"Tor", "Keller", "Dach"}, Zeilen(dgv).Select(Function(z) CStr(z.Cells(3).Value)))
                 dgv.CurrentCell = dgv.Rows(2).Cells(1)
-                Klick(Feld(r, "PBRauf"))
+                Klicke(Element(r, "PBRauf"))
                 Assert.Equal({"Tor", "Dach", "Keller"}, Zeilen(dgv).Select(Function(z) CStr(z.Cells(3).Value)))
                 Doppelklick(dgv, 1)
-                Feld(r, "TBAnzahl").Text = "2"
-                CType(Feld(r, "CBXZeitfenster"), CheckBox).Checked = True
-                CType(Feld(r, "DTPZeitVon"), DateTimePicker).Value = Now.Date.AddHours(22)
-                CType(Feld(r, "DTPZeitBis"), DateTimePicker).Value = Now.Date.AddHours(23).AddMinutes(30)
-                Klick(Feld(r, "PBSpeichern"))
+                Element(r, "TBAnzahl").Text = "2"
+                CType(Element(r, "CBXZeitfenster"), CheckBox).Checked = True
+                CType(Element(r, "DTPZeitVon"), DateTimePicker).Value = Now.Date.AddHours(22)
+                CType(Element(r, "DTPZeitBis"), DateTimePicker).Value = Now.Date.AddHours(23).AddMinutes(30)
+                Klicke(Element(r, "PBSpeichern"))
                 Doppelklick(dgv, 0)
                 Using d As New Dialoge("Yes")
-                    Klick(Feld(r, "PBLoeschen"))
+                    Klicke(Element(r, "PBLoeschen"))
                 End Using
             End Sub)
-            Klick(Feld(f, "PBRoutenDetails"))
+            Klicke(Element(f, "PBRoutenDetails"))
             Assert.NotNull(s.Gesehen)
         End Using
         Assert.Equal("Dach 1 2 True 1320 1410|Keller 2 1 False 0 0", String.Join("|", From z In Zeilen2(db, route) Select z))
@@ -334,21 +364,21 @@ Public Class VerwaltungRoutenTests
         Using b As New Bitmap(2, 2) : b.Save(bild, Imaging.ImageFormat.Png) : End Using
         Using s As New Schliesser(Of V.VerwaltungRoutenAnweisung)(
             Sub(a)
-                Feld(a, "TBLage").Text = "hinter dem Lager"
-                Feld(a, "TBAnweisung").Text = "Tür prüfen"
+                Element(a, "TBLage").Text = "hinter dem Lager"
+                Element(a, "TBAnweisung").Text = "Tür prüfen"
                 Using w As New Dateiwahl(bild)
-                    CType(Feld(a, "Button1"), Button).PerformClick()
+                    CType(Element(a, "Button1"), Button).PerformClick()
                 End Using
-                Klick(Feld(a, "PBSpeichern"))
+                Klicke(Element(a, "PBSpeichern"))
             End Sub)
-            Klick(Feld(f, "PBAnweisung"))
+            Klicke(Element(f, "PBAnweisung"))
             Assert.NotNull(s.Gesehen)
         End Using
         Assert.Equal("hinter dem Lager|Tür prüfen|wache.png", Wert(db, "select concat(lagebeschreibung, '|', anweisung, '|', bild) from routenanweisung, routendetails where routendetails.guid = routenanweisung.position and routendetails.position = 1"))
         Assert.True(File.Exists(Wurzel & "Pic/wache.png"))
         Assert.Equal("2", Wert(db, "select count(*) from routenanweisung"))
         Using d As New Dialoge("Yes")
-            Klick(Feld(f, "PBLoeschen"))
+            Klicke(Element(f, "PBLoeschen"))
         End Using
         Assert.Equal("0", Wert(db, "select count(*) from routenkopf"))
         Assert.Equal("0", Wert(db, "select count(*) from routendetails"))
@@ -410,16 +440,16 @@ Public Class VerwaltungStammdatenTests
         db.db_schreib("insert into buchungenII (guid, datumuhrzeit, erfassungsgeraet, kontrollpunkt, sma, ereignis) values ('b1', ?, '4711', 'C9', '', '')", tag)
         db.db_schreib("insert into fehlerverwaltung values ('f1', ?, 32, 'unbekannt', '', 'b1', '')", tag)
         Dim f = Zeige(New V.VerwaltungFehler)
-        CType(Feld(f, "DGVFehler"), DataGridView).CurrentCell = CType(Feld(f, "DGVFehler"), DataGridView).Rows(0).Cells(1)
+        CType(Element(f, "DGVFehler"), DataGridView).CurrentCell = CType(Element(f, "DGVFehler"), DataGridView).Rows(0).Cells(1)
         Dim chip As String = ""
         Using s As New Schliesser(Of V.VerwaltungKontrollPunkte)(
             Sub(k)
-                chip = Feld(k, "TBChipNummer").Text
-                Feld(k, "TBBezeichnung").Text = "Hintertür"
-                CType(Feld(k, "CBKunde"), ComboBox).SelectedIndex = 0
-                Klick(Feld(k, "PBSpeichern"))
+                chip = Element(k, "TBChipNummer").Text
+                Element(k, "TBBezeichnung").Text = "Hintertür"
+                CType(Element(k, "CBKunde"), ComboBox).SelectedIndex = 0
+                Klicke(Element(k, "PBSpeichern"))
             End Sub)
-            Klick(Feld(f, "PBKontrollPunkte"))
+            Klicke(Element(f, "PBKontrollPunkte"))
             Assert.NotNull(s.Gesehen)
         End Using
         Assert.Equal("C9", chip)
@@ -436,24 +466,24 @@ Public Class VerwaltungStammdatenTests
         Dim db As CDB = Start()
         Dim f = Zeige(New V.VerwaltungSMA)
         For Each n As String In {"Meier", "Schulz"}
-            Klick(Feld(f, "PBNeu"))
-            Feld(f, "TBName").Text = n
-            Feld(f, "TBChipNummer").Text = "S-" & n
-            Klick(Feld(f, "PBSpeichern"))
+            Klicke(Element(f, "PBNeu"))
+            Element(f, "TBName").Text = n
+            Element(f, "TBChipNummer").Text = "S-" & n
+            Klicke(Element(f, "PBSpeichern"))
         Next
-        Dim dgv = CType(Feld(f, "DGVSMA"), DataGridView)
+        Dim dgv = CType(Element(f, "DGVSMA"), DataGridView)
         Assert.Equal(2, Zeilen(dgv).Length)
         Doppelklick(dgv, Array.FindIndex(Zeilen(dgv), Function(z) CStr(z.Cells(1).Value) = "Meier"))
-        Feld(f, "TBVorname").Text = "Eva"
-        Feld(f, "TBChipNummer").Text = "S-Schulz"
-        Klick(Feld(f, "PBSpeichern"))
-        Assert.Equal(V.globalVerwaltung.ueberSetz.GetString("FehlerChip"), CType(f.GetType.GetField("_EP1", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f), ErrorProvider).GetError(Feld(f, "TBChipNummer")))
-        Feld(f, "TBChipNummer").Text = "S-Meier"
-        Klick(Feld(f, "PBSpeichern"))
+        Element(f, "TBVorname").Text = "Eva"
+        Element(f, "TBChipNummer").Text = "S-Schulz"
+        Klicke(Element(f, "PBSpeichern"))
+        Assert.Equal(V.globalVerwaltung.ueberSetz.GetString("FehlerChip"), CType(f.GetType.GetField("_EP1", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f), ErrorProvider).GetError(Element(f, "TBChipNummer")))
+        Element(f, "TBChipNummer").Text = "S-Meier"
+        Klicke(Element(f, "PBSpeichern"))
         Assert.Equal("Eva", Wert(db, "select vorname from sma where name = 'Meier'"))
         Doppelklick(dgv, Array.FindIndex(Zeilen(dgv), Function(z) CStr(z.Cells(1).Value) = "Schulz"))
         Using d As New Dialoge("Yes")
-            Klick(Feld(f, "PBLoeschen"))
+            Klicke(Element(f, "PBLoeschen"))
         End Using
         Assert.Equal("Meier", Wert(db, "select group_concat(name) from sma"))
         f.Close()
@@ -467,15 +497,15 @@ Public Class VerwaltungStammdatenTests
         db.db_schreib("insert into buchungenII (guid, datumuhrzeit, erfassungsgeraet, kontrollpunkt, sma, ereignis) values ('b1', ?, '4711', '', '', 'E5')", Now.AddDays(-1))
         db.db_schreib("insert into fehlerverwaltung values ('f1', ?, 21, 'abgelaufen', '', 'b1', '')", Now.AddDays(-1))
         Dim f = Zeige(New V.VerwaltungFehler)
-        CType(Feld(f, "DGVFehler"), DataGridView).CurrentCell = CType(Feld(f, "DGVFehler"), DataGridView).Rows(0).Cells(1)
+        CType(Element(f, "DGVFehler"), DataGridView).CurrentCell = CType(Element(f, "DGVFehler"), DataGridView).Rows(0).Cells(1)
         Using d As New Dialoge("OK")
             Using s As New Schliesser(Of V.VerwaltungEreignisse)(
                 Sub(e)
-                    Assert.Equal("Brand", Feld(e, "TBBezeichnung").Text)
-                    CType(Feld(e, "DTPbis"), DateTimePicker).Value = New Date(2030, 1, 1)
-                    Klick(Feld(e, "PBSpeichern"))
+                    Assert.Equal("Brand", Element(e, "TBBezeichnung").Text)
+                    CType(Element(e, "DTPbis"), DateTimePicker).Value = New Date(2030, 1, 1)
+                    Klicke(Element(e, "PBSpeichern"))
                 End Sub)
-                Klick(Feld(f, "PBEreignisse"))
+                Klicke(Element(f, "PBEreignisse"))
                 Assert.NotNull(s.Gesehen)
             End Using
             Assert.Contains(V.globalVerwaltung.ueberSetz.GetString("abgelaufenesEreignis"), d.Texte)
@@ -492,16 +522,16 @@ Public Class VerwaltungStammdatenTests
         db.db_schreib("insert into buchungenII (guid, datumuhrzeit, erfassungsgeraet, kontrollpunkt, sma, ereignis, bemerkung) values ('b1', ?, '4711', 'C9', '', '', '')", Now.AddDays(-1))
         db.db_schreib("insert into fehlerverwaltung values ('f1', ?, 33, 'Chip', '', 'b1', '')", Now.AddDays(-1))
         Dim f = Zeige(New V.VerwaltungFehler)
-        CType(Feld(f, "DGVFehler"), DataGridView).CurrentCell = CType(Feld(f, "DGVFehler"), DataGridView).Rows(0).Cells(1)
+        CType(Element(f, "DGVFehler"), DataGridView).CurrentCell = CType(Element(f, "DGVFehler"), DataGridView).Rows(0).Cells(1)
         Using s As New Schliesser(Of V.VerwaltungBuchung)(
             Sub(b)
-                Assert.Equal("C9", Feld(b, "TBKontrollPunkt").Text)
-                Assert.Equal(V.globalVerwaltung.ueberSetz.GetString("Buchungstabelle2"), Feld(b, "TBTabelle").Text)
-                Feld(b, "TBKontrollPunkt").Text = "C1"
-                Feld(b, "TBBemerkung").Text = "geprüft"
-                Klick(Feld(b, "PBSpeichern"))
+                Assert.Equal("C9", Element(b, "TBKontrollPunkt").Text)
+                Assert.Equal(V.globalVerwaltung.ueberSetz.GetString("Buchungstabelle2"), Element(b, "TBTabelle").Text)
+                Element(b, "TBKontrollPunkt").Text = "C1"
+                Element(b, "TBBemerkung").Text = "geprüft"
+                Klicke(Element(b, "PBSpeichern"))
             End Sub)
-            Klick(Feld(f, "PBBuchungen"))
+            Klicke(Element(f, "PBBuchungen"))
             Assert.NotNull(s.Gesehen)
         End Using
         Assert.Equal("C1 geprüft", Wert(db, "select concat(kontrollpunkt, ' ', bemerkung) from buchungenII"))
@@ -516,32 +546,32 @@ Public Class VerwaltungStammdatenTests
         Dim f = Zeige(New V.AuswahlFTS)
         Using s As New Schliesser(Of V.VerwaltungFTS)(
             Sub(k)
-                Klick(Feld(k, "PBNeu"))
-                Feld(k, "TBNummer").Text = "1"
-                Feld(k, "TBBezeichnung").Text = "Bayern"
-                Feld(k, "TBJahr").Text = "20x6"
-                Klick(Feld(k, "PBSpeichern"))
-                Feld(k, "TBJahr").Text = "2026"
+                Klicke(Element(k, "PBNeu"))
+                Element(k, "TBNummer").Text = "1"
+                Element(k, "TBBezeichnung").Text = "Bayern"
+                Element(k, "TBJahr").Text = "20x6"
+                Klicke(Element(k, "PBSpeichern"))
+                Element(k, "TBJahr").Text = "2026"
                 Using d As New Dialoge("OK", "Yes")
-                    Klick(Feld(k, "PBSpeichern"))
+                    Klicke(Element(k, "PBSpeichern"))
                     For Each t As Date In {New Date(2026, 1, 6), New Date(2026, 12, 25), New Date(2026, 8, 15)}
-                        CType(Feld(k, "DTPTag"), DateTimePicker).Value = t
-                        CType(Feld(k, "CBKlasse"), ComboBox).SelectedIndex = If(t.Month = 12, 2, 0)
-                        Klick(Feld(k, "PBTage"))
+                        CType(Element(k, "DTPTag"), DateTimePicker).Value = t
+                        CType(Element(k, "CBKlasse"), ComboBox).SelectedIndex = If(t.Month = 12, 2, 0)
+                        Klicke(Element(k, "PBTage"))
                     Next
-                    Doppelklick(CType(Feld(k, "DGVTage"), DataGridView), 1)
+                    Doppelklick(CType(Element(k, "DGVTage"), DataGridView), 1)
                     Assert.Equal({"ftsGespeichert", "automatischLoeschen"}.Select(Function(x) V.globalVerwaltung.ueberSetz.GetString(x)), d.Texte)
                 End Using
             End Sub)
-            Klick(Feld(f, "PictureBox3"))
+            Klicke(Element(f, "PictureBox3"))
             Assert.NotNull(s.Gesehen)
         End Using
         Assert.Equal("1 Bayern 2026", Wert(db, "select concat(nummer, ' ', bezeichnung, ' ', jahr) from fts"))
         Assert.Equal("6.1.1,25.12.3", Wert(db, "select group_concat(concat(tag, '.', monat, '.', ftklasse) order by monat) from ftsdetails"))
-        Dim dgv = CType(Feld(f, "DGVFTS"), DataGridView)
+        Dim dgv = CType(Element(f, "DGVFTS"), DataGridView)
         Assert.Equal("Bayern", CStr(Zeilen(dgv)(0).Cells(2).Value))
         Doppelklick(dgv, 0)
-        Klick(Feld(f, "PictureBox2"))
+        Klicke(Element(f, "PictureBox2"))
         Assert.Equal("(1) Bayern", V.globalFeiertagKalender.gewKalenderLesbar)
         Assert.Equal(Wert(db, "select guid from fts"), V.globalFeiertagKalender.gewGuidKalender)
     End Sub
@@ -561,9 +591,9 @@ Public Class VerwaltungStammdatenTests
         V.globalVerwaltung.aktFehlerEreignis = ""
         V.globalVerwaltung.aktFehlerKontrollPunkt = ""
         Dim f = Zeige(New V.FehlerUeberarbeiten)
-        Assert.Equal(2, Zeilen(CType(Feld(f, "DGVFehler"), DataGridView)).Length)
+        Assert.Equal(2, Zeilen(CType(Element(f, "DGVFehler"), DataGridView)).Length)
         Using d As New Dialoge("OK")
-            Klick(Feld(f, "PBAktion"))
+            Klicke(Element(f, "PBAktion"))
         End Using
         Assert.Equal("b1", Wert(db, "select group_concat(guid) from buchungen"))
         Assert.Equal("b2", Wert(db, "select group_concat(guid) from buchungenII"))
@@ -581,14 +611,14 @@ Public Class VerwaltungDatenTests
         db.db_schreib("insert into kunden (guid, kundennummer, bezeichnung) values ('k1', '1', 'Museum')")
         Dim f = Zeige(New V.VerwaltungManuelleSondereintragung)
         Using d As New Dialoge("OK", "OK", "OK", "OK")
-            Klick(Feld(f, "PBSpeichern"))
-            Doppelklick(CType(Feld(f, "DGVKunden"), DataGridView), 0)
-            CType(Feld(f, "DTPmanSonder"), DateTimePicker).Value = Now.AddDays(1)
-            Klick(Feld(f, "PBSpeichern"))
-            CType(Feld(f, "DTPmanSonder"), DateTimePicker).Value = Now.AddHours(-1)
-            Feld(f, "TBBemerkung").Text = "Tür offen"
-            Klick(Feld(f, "PBSpeichern"))
-            Klick(Feld(f, "PBSpeichern"))
+            Klicke(Element(f, "PBSpeichern"))
+            Doppelklick(CType(Element(f, "DGVKunden"), DataGridView), 0)
+            CType(Element(f, "DTPmanSonder"), DateTimePicker).Value = Now.AddDays(1)
+            Klicke(Element(f, "PBSpeichern"))
+            CType(Element(f, "DTPmanSonder"), DateTimePicker).Value = Now.AddHours(-1)
+            Element(f, "TBBemerkung").Text = "Tür offen"
+            Klicke(Element(f, "PBSpeichern"))
+            Klicke(Element(f, "PBSpeichern"))
             Assert.Equal({"maSoKundewaehlen", "maSoZukunft", "maSoFertig", "maSoFertig"}.Select(Function(k) V.globalVerwaltung.ueberSetz.GetString(k)), d.Texte)
         End Using
         Assert.Equal("1", Wert(db, "select count(*) from kontrollpunkte where kundenzuordnung = 'k1'"))
@@ -610,18 +640,18 @@ Public Class VerwaltungDatenTests
         db.db_schreib("insert into exportdaten values ('s2', 'Kunde', 1, 2), ('s2', 'Name', 2, 1)")
         Dim f = Zeige(New V.VerwaltungExport)
         Dim ziel As String = Wurzel & "Report/export.txt"
-        Feld(f, "TBZielDatei").Text = ziel
-        CType(Feld(f, "DTPvon"), DateTimePicker).Value = New Date(2026, 1, 1)
-        CType(Feld(f, "DTPbis"), DateTimePicker).Value = New Date(2026, 2, 1)
+        Element(f, "TBZielDatei").Text = ziel
+        CType(Element(f, "DTPvon"), DateTimePicker).Value = New Date(2026, 1, 1)
+        CType(Element(f, "DTPbis"), DateTimePicker).Value = New Date(2026, 2, 1)
         Using d As New Dialoge("OK", "Yes", "OK")
-            Feld(f, "CBExportSchema").Text = "Buchungen"
-            Klick(Feld(f, "PictureBox2"))
+            Element(f, "CBExportSchema").Text = "Buchungen"
+            Klicke(Element(f, "PictureBox2"))
             Dim zeilen = File.ReadAllLines(ziel)
             Assert.Single(zeilen)
             Assert.StartsWith("""", zeilen(0))
             Assert.EndsWith(""";""17"";"""";", zeilen(0))
-            Feld(f, "CBExportSchema").Text = "Punkte"
-            Klick(Feld(f, "PictureBox2"))
+            Element(f, "CBExportSchema").Text = "Punkte"
+            Klicke(Element(f, "PictureBox2"))
         End Using
         Assert.Equal({"4711|Tor||"}, File.ReadAllLines(ziel))
         f.Close()
@@ -635,16 +665,16 @@ Public Class VerwaltungDatenTests
         db.db_schreib("insert into kontrollpunkte values ('kp1', 'Tor', 'k1', 'C1', '17', '2020-01-01', '2050-01-01'), ('kp2', 'Keller', 'k2', 'C2', '18', '2020-01-01', '2050-01-01')")
         db.db_schreib("insert into buchungen (guid, datumuhrzeit, erfassungsgeraet, kontrollpunkt, sma, ereignis) values ('b1', ?, '9', 'kp1', '', ''), ('b2', ?, '9', 'kp2', '', '')", Now.AddDays(-1), Now.AddDays(-1))
         Dim f = Zeige(New V.csvExport)
-        CType(Feld(f, "RBKunde"), RadioButton).Checked = True
-        Dim auswahl = CType(Feld(f, "CBSelektion"), ComboBox)
+        CType(Element(f, "RBKunde"), RadioButton).Checked = True
+        Dim auswahl = CType(Element(f, "CBSelektion"), ComboBox)
         auswahl.Text = auswahl.Items.Cast(Of String).First(Function(t) t.StartsWith("Museum"))
-        CType(Feld(f, "CBXNummer"), CheckBox).Checked = True
-        CType(Feld(f, "CBXKollektor"), CheckBox).Checked = True
+        CType(Element(f, "CBXNummer"), CheckBox).Checked = True
+        CType(Element(f, "CBXKollektor"), CheckBox).Checked = True
         Dim ziel As String = Path.Combine(Path.GetTempPath, "buchungen.csv")
         File.Delete(ziel)
         Using d As New Dialoge("OK")
             Using w As New Dateiwahl(ziel)
-                Klick(Feld(f, "PictureBox1"))
+                Klicke(Element(f, "PictureBox1"))
             End Using
         End Using
         Dim zeilen = File.ReadAllLines(ziel)
@@ -669,7 +699,7 @@ Public Class VerwaltungDatenTests
         Try
             Dim f = Zeige(New V.VerwaltungSupport)
             Using d As New Dialoge("OK")
-                Klick(Feld(f, "PBAktion"))
+                Klicke(Element(f, "PBAktion"))
                 Assert.StartsWith(V.globalVerwaltung.ueberSetz.GetString("DatenFertig"), d.Texte.Single)
             End Using
         Finally
@@ -687,19 +717,19 @@ Public Class VerwaltungDatenTests
         db.db_schreib("delete from benutzerverwaltung")
         File.Delete(Wurzel & "DATA/ZENVATO.ObsaNor.BEL.XML")
         Dim r = Zeige(New V.VerwaltungRestore)
-        Feld(r, "TBSicherungsPfad").Text = ordner & "/"
+        Element(r, "TBSicherungsPfad").Text = ordner & "/"
         Dim version As String = File.ReadAllText(Path.Combine(ordner, "t005.was"))
         File.WriteAllText(Path.Combine(ordner, "t005.was"), version.Replace(">2.1.6.6<", ">2.1.6.5<"))
         Using d As New Dialoge("OK", "OK", "No")
-            Klick(Feld(r, "PBAktion"))
-            CType(Feld(r, "CBXKlar"), CheckBox).Checked = True
-            Klick(Feld(r, "PBAktion"))
+            Klicke(Element(r, "PBAktion"))
+            CType(Element(r, "CBXKlar"), CheckBox).Checked = True
+            Klicke(Element(r, "PBAktion"))
             Assert.Equal({"OhneZustimmung", "VersionPasstNicht", "Trotzdem"}.Select(Function(k) V.globalVerwaltung.ueberSetz.GetString(k)), d.Texte)
         End Using
         Assert.Equal("0", Wert(db, "select count(*) from kunden"))
         File.WriteAllText(Path.Combine(ordner, "t005.was"), version)
         Using d As New Dialoge("OK")
-            Klick(Feld(r, "PBAktion"))
+            Klicke(Element(r, "PBAktion"))
             Assert.Equal({V.globalVerwaltung.ueberSetz.GetString("RestoreDurchgeführt")}, d.Texte)
         End Using
         Assert.Equal("Museum", Wert(db, "select bezeichnung from kunden"))
