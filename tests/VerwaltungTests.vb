@@ -210,8 +210,11 @@ Public Class VerwaltungErfassungsgeraetTests
         Assert.Equal("C1", Wert(db, "select kontrollpunkt from buchungen where guid = 'b1'"))
         Assert.Equal("0", Wert(db, "select count(*) from buchungenII"))
         Assert.Equal("f2", Wert(db, "select guid from fehlerverwaltung"))
-        Using d As New Dialoge("No")
-            f.Close()
+        Using d As New Dialoge("Yes")
+            Using s As New Schliesser(Of V.FehlerUeberarbeiten)
+                f.Close()
+                Assert.NotNull(s.Gesehen)
+            End Using
             Assert.Equal({V.globalVerwaltung.ueberSetz.GetString("FehlerUeberarbeiten")}, d.Texte)
         End Using
     End Sub
