@@ -238,35 +238,47 @@ Public Class Form1
                     SMAToolStripMenuItem_Click(Nothing, New System.EventArgs)
                     Exit Select
                 Case "RoutenAnweisung"
-                    dsAuswertung = New System.Data.DataSet
-                    selectString = "select routenkopf.nummer, routenkopf.bezeichnung, kontrollpunkte.angezeigtenummer, kontrollpunkte.bezeichnung as beschreibung, routenanweisung.lagebeschreibung, "
-                    selectString = selectString + "routenanweisung.anweisung, routenanweisung.bild from routenkopf, routenanweisung, kontrollpunkte where routenanweisung.routenguid = '" + Trim(externSelektion).Replace("'", "''")
-                    selectString = selectString + "'" + vbTab + "and routenkopf.guid = routenanweisung.routenguid and kontrollpunkte.guid = (select kontrollpunkt from routendetails where guid = routenanweisung.position)"
-                    aktdb.db_oeffnen()
-                    aktdb.int_einlesen(selectString, False)
-                    dsAuswertung = aktdb.Ergebnis.Copy
-                    If dsAuswertung.Tables(0).Rows.Count < 1 Then
-                        MsgBox(ueberSetz.GetString("keineDaten"), MsgBoxStyle.Critical)
-                        ende_gelaende()
-                        Exit Sub
-                    End If
-                    aktAuswertung = New CPDFDruck("", "")
-                    aktAuswertung.ausgabeRoutenAnweisung(dsAuswertung)
-                    If Trim(aktAuswertung.Datei) <> "" Then
-                        startInfo = New ProcessStartInfo(System.Environment.GetFolderPath(Environment.SpecialFolder.CommonDocuments) + "\ZENVATO.ObsaNor\Report\" + aktAuswertung.Datei)
-                        Try
-                            prozess = Process.Start(startInfo)
-                        Catch ex As Exception
-                            MessageBox.Show(ex.Message)
-                        End Try
-                    Else
-                        MsgBox(ueberSetz.GetString("FehlerDatei"), MsgBoxStyle.Critical)
-                    End If
-                    ende_gelaende()
-                    Exit Sub
+                    druckRoutenAnweisung()
             End Select
         End If
 
+    End Sub
+    ''' <summary>
+    ''' Prints the route instructions of the route in externSelektion (command line "~ RoutenAnweisung <guid>")
+    ''' and ends the program.
+    ''' </summary>
+    Friend Sub druckRoutenAnweisung()
+        Dim selectString As String
+        Dim dsAuswertung As System.Data.DataSet
+        Dim startInfo As System.Diagnostics.ProcessStartInfo
+        Dim prozess As System.Diagnostics.Process
+        Dim aktAuswertung As CPDFDruck
+        dsAuswertung = New System.Data.DataSet
+        selectString = "select routenkopf.nummer, routenkopf.bezeichnung, kontrollpunkte.angezeigtenummer, kontrollpunkte.bezeichnung as beschreibung, routenanweisung.lagebeschreibung, "
+        selectString = selectString + "routenanweisung.anweisung, routenanweisung.bild from routenkopf, routenanweisung, kontrollpunkte where routenanweisung.routenguid = '" + Trim(externSelektion).Replace("'", "''")
+        selectString = selectString + "'" + vbTab + "and routenkopf.guid = routenanweisung.routenguid and kontrollpunkte.guid = (select kontrollpunkt from routendetails where guid = routenanweisung.position)"
+        aktdb.db_oeffnen()
+        aktdb.int_einlesen(selectString, False)
+        dsAuswertung = aktdb.Ergebnis.Copy
+        If dsAuswertung.Tables(0).Rows.Count < 1 Then
+            MsgBox(ueberSetz.GetString("keineDaten"), MsgBoxStyle.Critical)
+            ende_gelaende()
+            Exit Sub
+        End If
+        aktAuswertung = New CPDFDruck("", "")
+        aktAuswertung.ausgabeRoutenAnweisung(dsAuswertung)
+        If Trim(aktAuswertung.Datei) <> "" Then
+            startInfo = New ProcessStartInfo(System.Environment.GetFolderPath(Environment.SpecialFolder.CommonDocuments) + "\ZENVATO.ObsaNor\Report\" + aktAuswertung.Datei)
+            Try
+                prozess = Process.Start(startInfo)
+            Catch ex As Exception
+                MessageBox.Show(ex.Message)
+            End Try
+        Else
+            MsgBox(ueberSetz.GetString("FehlerDatei"), MsgBoxStyle.Critical)
+        End If
+        ende_gelaende()
+        Exit Sub
     End Sub
     Private Sub ende_gelaende()
         Me.Close()
