@@ -362,3 +362,95 @@ Public Class AuswertungListenTests
             Sub(f) Assert.Equal("2.1.6.6", f.LAVersion.Text)))
     End Sub
 End Class
+
+<Collection("Datenwurzel")>
+Public Class AuswertungBerichteTests
+    Private Function Vorbereiten() As CDB
+        NeueWurzel()
+        Dim db As CDB = NeueMySQLDatenbank()
+        Testdaten(db)
+        db.db_schreib("insert into fehlerverwaltung values ('f1', '" & Format(Today.AddMinutes(2), "yyyy-MM-dd HH:mm") & "', 33, 'Chip CHIPX unbekannt', 'b2', ' ', ' ')")
+        Hinter_der_Lizenz(db)
+        Return db
+    End Function
+
+    Private Shared Function KeineDaten(d As Dialoge) As Integer
+        Return d.Texte.Where(Function(t) t = "Für diese Auswahl sind keine Daten vorhanden.").Count
+    End Function
+
+    <Fact>
+    Public Sub Kundenliste_mit_Kontrollpunkten_und_Bereich()
+        Vorbereiten()
+        Using d As New Dialoge()
+            Assert.True(Geoeffnet(Of KundenListe)(Sub() Call New Form1().KundenVerwaltungToolStripMenuItem.PerformClick(),
+                Sub(f)
+                    Assert.Equal(1, Drucken(f))
+                    f.CBXKontrollPunkte.Checked = True
+                    f.CBSortierung.SelectedIndex = 1
+                    Assert.Equal(1, Drucken(f))
+                    f.RBNummer.Checked = True
+                    Assert.Equal({"100"}, f.CBVon.Items.Cast(Of String).ToArray)
+                    f.CBVon.Text = "200"
+                    f.CBBis.Text = "300"
+                    Assert.Equal(0, Drucken(f))
+                End Sub))
+            Assert.Equal(1, KeineDaten(d))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Kontrollpunktliste_nach_Kunde_und_Chip()
+        Vorbereiten()
+        Using d As New Dialoge()
+            Assert.True(Geoeffnet(Of KontrollPunktListe)(Sub() Call New Form1().KontrollPunkteToolStripMenuItem.PerformClick(),
+                Sub(f)
+                    f.RBKunde.Checked = True
+                    Assert.Equal({"(100) Werk Nord"}, f.CBVon.Items.Cast(Of String).ToArray)
+                    f.CBVon.Text = "(100) Werk Nord"
+                    f.CBBis.Text = "(100) Werk Nord"
+                    Assert.Equal(1, Drucken(f))
+                    f.RBChip.Checked = True
+                    f.CBVon.Text = "X1"
+                    f.CBBis.Text = "X9"
+                    Assert.Equal(0, Drucken(f))
+                End Sub))
+            Assert.Equal(1, KeineDaten(d))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Fehlerliste_nach_Fehlerart()
+        Vorbereiten()
+        Using d As New Dialoge()
+            Assert.True(Geoeffnet(Of FehlerListe)(Sub() Call New Form1().FehlerToolStripMenuItem.PerformClick(),
+                Sub(f)
+                    Assert.Equal(1, Drucken(f))
+                    f.RBArt.Checked = True
+                    Assert.Contains("Unbekannter Chip (33)", f.CBVon.Items.Cast(Of String))
+                    f.CBVon.Text = "Unbekanntes Erfassungsgerät (41)"
+                    f.CBBis.Text = "Ungültiges Erfassungsgerät (42)"
+                    Assert.Equal(0, Drucken(f))
+                    f.CBVon.Text = "Unbekannter Chip (33)"
+                    f.CBBis.Text = "Unbekannter Chip (33)"
+                    Assert.Equal(1, Drucken(f))
+                End Sub))
+            Assert.Equal(1, KeineDaten(d))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Berichte_ohne_Druckrecht_sind_nicht_erlaubt()
+        Dim db As CDB = Vorbereiten()
+        db.db_schreib("insert into benutzerverwaltung values ('u1', 'wache', 'E8636EA013E682FAF61F56CE1CB1AB5C')")
+        ' wie "wache ~ KundenListe" aus der Verwaltung: der Benutzer ohne Anmeldung, ohne Rechte
+        Hinter_der_Lizenz(db, New CBenutzer With {.Anmeldung = "wache"})
+        Dim start As New Form1
+        Dim menue As ToolStripMenuItem() = {start.KundenVerwaltungToolStripMenuItem, start.KontrollPunkteToolStripMenuItem, start.FehlerToolStripMenuItem}
+        Using d As New Dialoge()
+            For Each punkt As ToolStripMenuItem In menue
+                Assert.False(Geoeffnet(Of Form)(Sub() punkt.PerformClick(), Sub(f) Return))
+            Next
+            Assert.Equal(Enumerable.Repeat("Diese Funktion ist für Sie nicht freigegeben.", menue.Length), d.Texte)
+        End Using
+    End Sub
+End Class

@@ -1,8 +1,5 @@
 ' Report forms that are not written yet (their menu items are hidden in Form1.resx); each class
 ' leaves this file when its form is written.
-Public Class KundenListe : Inherits Form : End Class
-Public Class KontrollPunktListe : Inherits Form : End Class
-Public Class FehlerListe : Inherits Form : End Class
 Public Class StandardAuswertung : Inherits Form : End Class
 Public Class KundenAuswertung : Inherits Form : End Class
 Public Class RoutenAuswertung : Inherits Form : End Class

@@ -87,4 +87,46 @@ Module globalAuswertung
         If unbekannt = "" Then Return schluessel
         Return ueberSetz.GetString(unbekannt) + " (" + schluessel + ")"
     End Function
+
+    ''' <summary>Die Lizenzzeile, die jeder Bericht druckt.</summary>
+    Public Function lizenzStreifen() As String
+        Return lizFirma1 & ", " & lizFirma2 & ", " & lizStrasse & ", " & lizPLZ & ", " & lizOrt & " (" & lizGuid & ")"
+    End Function
+
+    ''' <summary>
+    ''' Füllt Von- und Bis-Liste gleich: mit einer Spalte deren Wert, mit zwei Spalten "(Wert) Text".
+    ''' </summary>
+    Public Sub fuelleBereich(ByVal von As ComboBox, ByVal bis As ComboBox, ByVal sql As String)
+        von.Items.Clear()
+        von.Text = ""
+        bis.Items.Clear()
+        bis.Text = ""
+        aktdb.db_oeffnen()
+        aktdb.int_einlesen(sql, False)
+        For Each zeile As DataRow In aktdb.Ergebnis.Tables(0).Rows
+            Dim eintrag As String = CStr(zeile(0))
+            If zeile.Table.Columns.Count > 1 Then
+                eintrag = "(" + eintrag + ") " + CStr(zeile(1))
+            End If
+            von.Items.Add(eintrag)
+            bis.Items.Add(eintrag)
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Öffnet den geschriebenen Bericht aus dem Report-Ordner mit dem zugeordneten Programm; ohne
+    ''' Datei meldet es FehlerDatei.
+    ''' </summary>
+    Public Sub zeigeBericht(ByVal bericht As DLL.Util.CPDFDruck)
+        If Trim(bericht.Datei) <> "" Then
+            Dim psi As New ProcessStartInfo(Environment.GetFolderPath(Environment.SpecialFolder.CommonDocuments) + "\ZENVATO.ObsaNor\Report\" + bericht.Datei)
+            Try
+                Process.Start(psi)
+            Catch ex As Exception
+                MessageBox.Show(ex.Message)
+            End Try
+        Else
+            MsgBox(ueberSetz.GetString("FehlerDatei"), MsgBoxStyle.Critical)
+        End If
+    End Sub
 End Module
