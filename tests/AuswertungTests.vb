@@ -439,13 +439,63 @@ Public Class AuswertungBerichteTests
     End Sub
 
     <Fact>
+    Public Sub Standardauswertung_nach_Route_und_Kunde()
+        Vorbereiten()
+        Using d As New Dialoge()
+            Assert.True(Geoeffnet(Of StandardAuswertung)(Sub() Call New Form1().StandardAuswertungToolStripMenuItem.PerformClick(),
+                Sub(f)
+                    f.CBSortierung.SelectedIndex = 1
+                    f.CBXNeueSeite.Checked = True
+                    Assert.Equal(1, Drucken(f))
+                    f.RBRoute.Checked = True
+                    f.CBVon.Text = "(5) Nachtrunde"
+                    f.CBBis.Text = "(5) Nachtrunde"
+                    Assert.Equal(1, Drucken(f))
+                    f.RBKunde.Checked = True
+                    f.CBVon.Text = "(200) X"
+                    f.CBBis.Text = "(300) Y"
+                    Assert.Equal(0, Drucken(f))
+                End Sub))
+            Assert.Equal(1, KeineDaten(d))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Kundenauswertung_und_Kontrollpunkt_SMA_Auswertung()
+        Vorbereiten()
+        Using d As New Dialoge()
+            Assert.True(Geoeffnet(Of KundenAuswertung)(Sub() Call New Form1().KundenAuswertungToolStripMenuItem.PerformClick(),
+                Sub(f)
+                    f.RBKunde.Checked = True
+                    f.CBVon.Text = "(100) Werk Nord"
+                    f.CBBis.Text = "(100) Werk Nord"
+                    f.CBXEreignis.Checked = True
+                    Assert.Equal(1, Drucken(f))
+                    f.DTPvonDatum.Value = Today.AddDays(-9)
+                    f.DTPbisDatum.Value = Today.AddDays(-8)
+                    Assert.Equal(0, Drucken(f))
+                End Sub))
+            Assert.True(Geoeffnet(Of KoPuSMAAuswertung)(Sub() Call New Form1().KontrollPunktSMAAuswertungToolStripMenuItem.PerformClick(),
+                Sub(f)
+                    Assert.Equal({"(100) Werk Nord"}, f.CBVon.Items.Cast(Of String).ToArray)
+                    f.CBVon.SelectedIndex = 0
+                    Assert.Equal(1, Drucken(f))
+                    f.DTPvonDatum.Value = Today.AddDays(-9)
+                    f.DTPbisDatum.Value = Today.AddDays(-8)
+                    Assert.Equal(0, Drucken(f))
+                End Sub))
+            Assert.Equal(2, KeineDaten(d))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Berichte_ohne_Druckrecht_sind_nicht_erlaubt()
         Dim db As CDB = Vorbereiten()
         db.db_schreib("insert into benutzerverwaltung values ('u1', 'wache', 'E8636EA013E682FAF61F56CE1CB1AB5C')")
         ' wie "wache ~ KundenListe" aus der Verwaltung: der Benutzer ohne Anmeldung, ohne Rechte
         Hinter_der_Lizenz(db, New CBenutzer With {.Anmeldung = "wache"})
         Dim start As New Form1
-        Dim menue As ToolStripMenuItem() = {start.KundenVerwaltungToolStripMenuItem, start.KontrollPunkteToolStripMenuItem, start.FehlerToolStripMenuItem}
+        Dim menue As ToolStripMenuItem() = {start.KundenVerwaltungToolStripMenuItem, start.KontrollPunkteToolStripMenuItem, start.FehlerToolStripMenuItem, start.StandardAuswertungToolStripMenuItem, start.KundenAuswertungToolStripMenuItem}
         Using d As New Dialoge()
             For Each punkt As ToolStripMenuItem In menue
                 Assert.False(Geoeffnet(Of Form)(Sub() punkt.PerformClick(), Sub(f) Return))

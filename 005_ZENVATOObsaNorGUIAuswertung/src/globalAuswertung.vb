@@ -13,6 +13,7 @@ Module globalAuswertung
     Private ereignisText As Dictionary(Of String, String)
     Private routenText As Dictionary(Of String, String)
     Private kollektoren As HashSet(Of String)
+    Private kundeZuKontrollPunkt As Dictionary(Of String, String)
 
     ''' <summary>
     ''' Zeitraum vorbelegen: heute von 00:00 bis 23:59, angezeigt im Datums- und Zeitformat der
@@ -37,6 +38,7 @@ Module globalAuswertung
         smaText = ladeTexte("select guid, angezeigtenummer, name, vorname from sma")
         ereignisText = ladeTexte("select guid, angezeigtenr, bezeichnung from ereignisse")
         routenText = ladeTexte("select guid, nummer, bezeichnung from routenkopf")
+        kundeZuKontrollPunkt = ladeTexte("select kontrollpunkte.guid, kunden.kundennummer, kunden.bezeichnung from kontrollpunkte, kunden where kontrollpunkte.kundenzuordnung = kunden.guid")
         kollektoren = New HashSet(Of String)
         aktdb.int_einlesen("select seriennummer from erfassungsgeraete", False)
         For Each zeile As DataRow In aktdb.Ergebnis.Tables(0).Rows
@@ -78,6 +80,19 @@ Module globalAuswertung
         If route Then
             zeile(6) = suchText(routenText, zeile(6), "")
         End If
+    End Sub
+
+    ''' <summary>
+    ''' Bereitet Buchungen (select * from buchungen) für die Auswertungen auf: Spalte 10 wird der Kunde
+    ''' des Kontrollpunkts "(Kundennummer) Bezeichnung", danach werden die Verweise zu Texten.
+    ''' </summary>
+    Public Sub buchungenAuswerten(ByVal buchungen As DataSet)
+        datenLaden()
+        For Each zeile As DataRow In buchungen.Tables(0).Rows
+            zeile(10) = suchText(kundeZuKontrollPunkt, zeile(3), "")
+            If zeile(10) = Trim(zeile(3)) Then zeile(10) = " "
+            suchAllesRaus2(zeile, False, True, True, True)
+        Next
     End Sub
 
     Private Function suchText(ByVal texte As Dictionary(Of String, String), ByVal verweis As Object, ByVal unbekannt As String) As String
