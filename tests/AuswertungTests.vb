@@ -489,13 +489,31 @@ Public Class AuswertungBerichteTests
     End Sub
 
     <Fact>
+    Public Sub Routenauswertung_mit_Fehlern_der_Route()
+        Dim db As CDB = Vorbereiten()
+        db.db_schreib("insert into fehlerverwaltung values ('f2', '" & Format(Today.AddMinutes(2), "yyyy-MM-dd HH:mm") & "', 73, 'Reihenfolge', 'b1', ' ', 'r1')")
+        Using d As New Dialoge()
+            Assert.True(Geoeffnet(Of RoutenAuswertung)(Sub() Call New Form1().RoutenAuswertungToolStripMenuItem.PerformClick(),
+                Sub(f)
+                    f.CBXFehler.Checked = True
+                    Assert.Equal(1, Drucken(f))
+                    f.RBRoute.Checked = True
+                    f.CBVon.Text = "(6) X"
+                    f.CBBis.Text = "(9) Y"
+                    Assert.Equal(0, Drucken(f))
+                End Sub))
+            Assert.Equal(1, KeineDaten(d))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Berichte_ohne_Druckrecht_sind_nicht_erlaubt()
         Dim db As CDB = Vorbereiten()
         db.db_schreib("insert into benutzerverwaltung values ('u1', 'wache', 'E8636EA013E682FAF61F56CE1CB1AB5C')")
         ' wie "wache ~ KundenListe" aus der Verwaltung: der Benutzer ohne Anmeldung, ohne Rechte
         Hinter_der_Lizenz(db, New CBenutzer With {.Anmeldung = "wache"})
         Dim start As New Form1
-        Dim menue As ToolStripMenuItem() = {start.KundenVerwaltungToolStripMenuItem, start.KontrollPunkteToolStripMenuItem, start.FehlerToolStripMenuItem, start.StandardAuswertungToolStripMenuItem, start.KundenAuswertungToolStripMenuItem}
+        Dim menue As ToolStripMenuItem() = {start.KundenVerwaltungToolStripMenuItem, start.KontrollPunkteToolStripMenuItem, start.FehlerToolStripMenuItem, start.StandardAuswertungToolStripMenuItem, start.KundenAuswertungToolStripMenuItem, start.RoutenAuswertungToolStripMenuItem}
         Using d As New Dialoge()
             For Each punkt As ToolStripMenuItem In menue
                 Assert.False(Geoeffnet(Of Form)(Sub() punkt.PerformClick(), Sub(f) Return))
