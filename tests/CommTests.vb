@@ -252,6 +252,153 @@ Public Class Terminal3000PlusTests
         Assert.False(belegt.oeffnen())
         comm.schliessen()
         File.WriteAllText(daten, "")
-        Assert.Equal(commZustand.lastmemory, CType(Auslesen(5, Port.ToString, station).Zustand, commZustand))
+        Dim leer As CBTUComm = Auslesen(5, Port.ToString, station)
+        leer.schliessen()
+        Assert.Equal(commZustand.lastmemory, CType(leer.Zustand, commZustand))
+    End Sub
+End Class
+
+''' <summary>
+''' Bedient die Fenster des Comm-Programms im Test: ein Timer wartet auf das Fenster jedes Schritts
+''' (in der Reihenfolge) und führt den Schritt darin aus; Fehler schließen alle Fenster.
+''' </summary>
+Public Module CommBedienung
+    Public Function Schritt(Of T As Form)(tun As Action(Of T)) As KeyValuePair(Of Type, Action(Of Form))
+        Return New KeyValuePair(Of Type, Action(Of Form))(GetType(T), Sub(f) tun(CType(f, T)))
+    End Function
+
+    Public Sub Bedienen(start As Action, ParamArray schritte As KeyValuePair(Of Type, Action(Of Form))())
+        Dim fehler As Exception = Nothing
+        Dim nummer As Integer = 0
+        Dim bis As Date = Now.AddSeconds(90)
+        Dim uhr As New System.Windows.Forms.Timer With {.Interval = 100}
+        AddHandler uhr.Tick,
+            Sub()
+                If nummer >= schritte.Length Then uhr.Stop() : Exit Sub
+                If Now > bis Then fehler = New TimeoutException("Schritt " & nummer) : uhr.Stop() : AllesSchliessen() : Exit Sub
+                Dim f As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(x) x.GetType Is schritte(nummer).Key AndAlso x.Visible)
+                If f Is Nothing Then Exit Sub
+                uhr.Stop()
+                Try
+                    schritte(nummer).Value.Invoke(f)
+                    nummer += 1
+                    uhr.Start()
+                Catch ex As Exception
+                    fehler = ex
+                    AllesSchliessen()
+                End Try
+            End Sub
+        uhr.Start()
+        start()
+        uhr.Dispose()
+        If fehler IsNot Nothing Then Throw New Exception(fehler.ToString, fehler)
+        Assert.Equal(schritte.Length, nummer)
+    End Sub
+
+    Private Sub AllesSchliessen()
+        For Each f As Form In Application.OpenForms.Cast(Of Form).Reverse.ToArray()
+            f.Dispose()
+        Next
+    End Sub
+
+    ''' <summary>pumpt Nachrichten, bis bedingung gilt (höchstens sekunden)</summary>
+    Public Function Warten(bedingung As Func(Of Boolean), Optional sekunden As Integer = 30) As Boolean
+        Dim bis As Date = Now.AddSeconds(sekunden)
+        Do Until bedingung() OrElse Now > bis
+            Application.DoEvents()
+            Thread.Sleep(20)
+        Loop
+        Return bedingung()
+    End Function
+
+    Public Function Feld(Of T As Control)(f As Form, name As String) As T
+        Return CType(f.Controls.Find(name, True).Single(), T)
+    End Function
+
+    Public Sub Klick(f As Form, name As String)
+        For Each leiste As ToolStrip In f.Controls.OfType(Of ToolStrip)()
+            If leiste.Items.ContainsKey(name) Then leiste.Items(name).PerformClick() : Exit Sub
+        Next
+        Dim c As Control = f.Controls.Find(name, True).Single()
+        GetType(Control).GetMethod("OnClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(c, {EventArgs.Empty})
+    End Sub
+
+    ''' <summary>Kommandozeile des Comm-Programms (My.Application.CommandLineArgs) im Testprozess</summary>
+    Public Sub Kommandozeile(ParamArray argumente As String())
+        Dim projekt As Type = GetType(ZENVATO.ObsaNor.GUI.Comm.Form1).Assembly.GetType("ZENVATO.ObsaNor.GUI.Comm.My.MyProject")
+        Dim anwendung As Object = projekt.GetProperty("Application", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing)
+        GetType(ApplicationServices.ConsoleApplicationBase).GetProperty("InternalCommandLine", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(anwendung, New ObjectModel.ReadOnlyCollection(Of String)(argumente.ToList))
+    End Sub
+
+    ''' <summary>Daten, Einstellungen (MySQL), Datenbank und eine leere Liste freigegebener Module</summary>
+    Public Function NeueCommUmgebung(Optional passwort As String = "") As DLL.DB.CDB
+        NeueWurzel()
+        Dim db As DLL.DB.CDB = NeueMySQLDatenbank()
+        Einstellungen("MySQL", MySQLVerbindung(), passwort)
+        Dim moduln As New DataSet
+        moduln.Tables.Add("Bezeichnung").Columns.Add("GUID")
+        moduln.WriteXml(Wurzel & "DATA/ZENVATO.ObsaNor.freiModul.XML", XmlWriteMode.WriteSchema)
+        Return db
+    End Function
+
+    Public Sub Starten()
+        Using v As New ZENVATO.ObsaNor.GUI.Comm.vorSchaltUni
+            v.ShowDialog()
+        End Using
+    End Sub
+End Module
+
+<Collection("Datenwurzel")>
+Public Class CommProgrammTests
+    Private Shared Function Schemata(db As DLL.DB.CDB) As String()
+        db.int_einlesen("select bezeichnung, modell, anschluss from kommunikationsschema order by bezeichnung")
+        Return db.Ergebnis.Tables(0).Rows.Cast(Of DataRow).Select(Function(r) CStr(r(0)) & "|" & CStr(r(1)) & "|" & CStr(r(2))).ToArray()
+    End Function
+
+    Private Shared Sub Eintragen(f As Form, bezeichnung As String, modell As Integer, anschluss As String)
+        Feld(Of TextBox)(f, "TBBezeichnung").Text = bezeichnung
+        Feld(Of ComboBox)(f, "CBArt").SelectedIndex = modell
+        Feld(Of ComboBox)(f, "CBAnschluss").Text = anschluss
+        Klick(f, "TSBSpeichern")
+    End Sub
+
+    <Fact>
+    Public Sub Schemata_anlegen_aendern_loeschen_und_Pflichtfelder()
+        Dim db As DLL.DB.CDB = NeueCommUmgebung()
+        Kommandozeile("meier")
+        Dim modelle As String() = {"Modell 800", "Modell 1000", "Proxy", "Modell 3000", "Modell 3000 GSM", "Modell 3000+", "Modell 3000+ Ethernet", "Datei", "NFC"}
+        Using d As New Dialoge("OK", "OK", "OK", "No", "Yes")
+            Bedienen(AddressOf Starten, Schritt(Of ZENVATO.ObsaNor.GUI.Comm.Form1)(
+                Sub(f)
+                    Assert.Equal(modelle, Feld(Of ComboBox)(f, "CBArt").Items.Cast(Of String).ToArray())
+                    For i As Integer = 0 To 8
+                        Klick(f, "TSBNeu")
+                        Eintragen(f, "Schema " & i, i, "Anschluss " & i)
+                    Next
+                    Assert.Equal(9, Schemata(db).Length)
+                    Assert.Equal("Schema 4|Modell 3000 GSM|Anschluss 4", Schemata(db)(4))
+                    ' ändern: Zeile 2 der Liste
+                    f.GetType.GetMethod("zeigeSchema").Invoke(f, {2})
+                    Assert.Equal("Schema 2", Feld(Of TextBox)(f, "TBBezeichnung").Text)
+                    Eintragen(f, "Schema 2b", 7, "/daten/a.800")
+                    Assert.Equal("Schema 2b|Datei|/daten/a.800", Schemata(db)(2))
+                    ' Pflichtfelder
+                    Klick(f, "TSBNeu")
+                    Eintragen(f, "", 0, "COM1")
+                    Eintragen(f, "X", -1, "COM1")
+                    Eintragen(f, "X", 0, "")
+                    Assert.Equal(9, Schemata(db).Length)
+                    ' löschen: erst Nein, dann Ja
+                    f.GetType.GetMethod("zeigeSchema").Invoke(f, {0})
+                    Klick(f, "TSBLoeschen")
+                    Assert.Equal(9, Schemata(db).Length)
+                    Klick(f, "TSBLoeschen")
+                    Assert.Equal(8, Schemata(db).Length)
+                    Assert.DoesNotContain("Schema 0|Modell 800|Anschluss 0", Schemata(db))
+                    f.Close()
+                End Sub))
+            Assert.Equal({"Bitte eine Bezeichnung angeben.", "Bitte ein Modell wählen.", "Bitte einen Anschluss angeben.",
+                          "Soll das Schema wirklich gelöscht werden?", "Soll das Schema wirklich gelöscht werden?"}, d.Texte.ToArray())
+        End Using
     End Sub
 End Class

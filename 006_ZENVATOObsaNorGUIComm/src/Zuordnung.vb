@@ -47,7 +47,7 @@ Module Zuordnung
 
         ' AAE handling is only turned on for MSSQL, and only when the table AAEEinstellungen
         ' exists.
-        If aktdb.Art = enDbArt.MSSQL Then
+        If aktdb.Art = GEDbArt.MSSQLServer Then
             aktdb.int_einlesen("select count(*) from sys.tables WHERE name = 'AAEEinstellungen'", False)
             If CInt(aktdb.Ergebnis.Tables(0).Rows(0).Item(0)) <> 0 Then
                 isAAE = True
@@ -445,7 +445,7 @@ Module Zuordnung
             sql += sqlText(dsDaten.Tables(0).Rows(i).Item(5)) + "','"
             ' On Oracle the start flag goes in as an unquoted true/false literal. On other
             ' databases column 7 goes in as quoted text.
-            If aktdb.Art = enDbArt.ORACLE Then
+            If aktdb.Art = GEDbArt.OracleServer Then
                 'keine text felder
                 sql += sqlText(dsDaten.Tables(0).Rows(i).Item(6)) + "',"
                 If dsDaten.Tables(0).Rows(i).Item(7) Then

@@ -1,3 +1,5 @@
+Imports ZENVATO.ObsaNor.DLL.DB
+Imports ZENVATO.ObsaNor.DLL.All
 Module ZuordnungAAE
 
     ''' <summary>

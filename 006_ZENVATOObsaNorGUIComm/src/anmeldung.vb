@@ -30,11 +30,11 @@ Public Class anmeldung
             globalComm.aktUser.PWD = TBPwd.Text
             ' A status other than the three handled leaves the dialog open with no message.
             Select Case globalComm.aktUser.anmelden
-                Case cModelComm.enumAnmeldestatus.OK
+                Case DLL.All.DConst.DBErgebnis.ok
                     Me.Close()
-                Case cModelComm.enumAnmeldestatus.AnmeldungFalsch
+                Case DLL.All.DConst.DBErgebnis.kenneBenutzerNamen
                     MsgBox(ueberSetz.GetString("FalscheAnmeldung"), MsgBoxStyle.Critical)
-                Case cModelComm.enumAnmeldestatus.PasswortFalsch
+                Case DLL.All.DConst.DBErgebnis.kenneBenutzerPasswort
                     MsgBox(ueberSetz.GetString("FalschesPasswort"), MsgBoxStyle.Critical)
             End Select
         End If
@@ -58,7 +58,7 @@ Public Class anmeldung
     Private Sub anmeldung_Load(sender As System.Object, e As System.EventArgs) Handles Me.Load
         groessenAnpassung = New ZENVATO.ObsaNor.DLL.Util.CResizer(Me)
         Me.Text = Me.Text & " 2.1.6.6"
-        ueberSetz = New System.Resources.ResourceManager("ZENVATO.ObsaNor.GUI.Verwaltung.ZENVATO.ObsaNor.GUI.Verwaltung", GetType(Form1).Assembly)
+        ueberSetz = New System.Resources.ResourceManager("ZENVATO.ObsaNor.GUI.Comm.ZENVATO.ObsaNor.GUI.Comm", GetType(Form1).Assembly)
 
         eintragenHotKey()
     End Sub
