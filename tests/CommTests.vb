@@ -401,4 +401,100 @@ Public Class CommProgrammTests
                           "Soll das Schema wirklich gelöscht werden?", "Soll das Schema wirklich gelöscht werden?"}, d.Texte.ToArray())
         End Using
     End Sub
+
+    <Fact>
+    Public Sub Start_mit_Anmeldung_oder_Benutzer_der_Kommandozeile()
+        Dim db As DLL.DB.CDB = NeueCommUmgebung("Ja")
+        Dim md5 As String = BitConverter.ToString(New Security.Cryptography.MD5CryptoServiceProvider().ComputeHash(Text.Encoding.ASCII.GetBytes("geheim"))).Replace("-", "")
+        db.db_schreib("insert into benutzerverwaltung (guid, anmeldung, passwort) values ('u1', 'meier', '" & md5 & "')")
+        Kommandozeile()
+        Using d As New Dialoge("OK", "OK")
+            Bedienen(AddressOf Starten,
+                Schritt(Of ZENVATO.ObsaNor.GUI.Comm.anmeldung)(
+                    Sub(f)
+                        Feld(Of TextBox)(f, "TBAnmeldung").Text = "meier"
+                        Feld(Of TextBox)(f, "TBPwd").Text = "falsch"
+                        Klick(f, "PictureBox1")
+                        Feld(Of TextBox)(f, "TBAnmeldung").Text = "mueller"
+                        Klick(f, "PictureBox1")
+                        Assert.True(f.Visible)
+                        Feld(Of TextBox)(f, "TBAnmeldung").Text = "meier"
+                        Feld(Of TextBox)(f, "TBPwd").Text = "geheim"
+                        Klick(f, "PictureBox1")
+                    End Sub),
+                Schritt(Of ZENVATO.ObsaNor.GUI.Comm.Form1)(Sub(f) f.Close()))
+            Assert.Equal({"Das Passwort ist falsch.", "Die Anmeldung ist unbekannt."}, d.Texte.ToArray())
+        End Using
+        ' Benutzer von der Kommandozeile: keine Anmeldung
+        Kommandozeile("meier")
+        Bedienen(AddressOf Starten, Schritt(Of ZENVATO.ObsaNor.GUI.Comm.Form1)(
+            Sub(f)
+                Assert.Empty(Application.OpenForms.OfType(Of ZENVATO.ObsaNor.GUI.Comm.anmeldung))
+                f.Close()
+            End Sub))
+    End Sub
+
+    ''' <summary>legt ein Schema an, startet es und wartet, bis sein Fenster Kommunikation zu ist</summary>
+    Private Shared Sub LesenUeberSchema(modell As Integer, anschluss As String)
+        Kommandozeile("meier")
+        Dim alt As CultureInfo = CultureInfo.DefaultThreadCurrentCulture
+        ' die Zuordnung läuft in BackgroundWorkern: das Betriebssystem des Rechners ist deutsch
+        CultureInfo.DefaultThreadCurrentCulture = New CultureInfo("de-DE")
+        Try
+            Bedienen(AddressOf Starten, Schritt(Of ZENVATO.ObsaNor.GUI.Comm.Form1)(
+                Sub(f)
+                    Eintragen(f, "Lesen", modell, anschluss)
+                    f.GetType.GetMethod("zeigeSchema").Invoke(f, {0})
+                    Klick(f, "TSBStarten")
+                    Assert.True(Warten(Function() Application.OpenForms.OfType(Of ZENVATO.ObsaNor.GUI.Comm.Kommunikation).Any()))
+                    Assert.True(Warten(Function() Not Application.OpenForms.OfType(Of ZENVATO.ObsaNor.GUI.Comm.Kommunikation).Any(), 60))
+                    f.Close()
+                End Sub))
+        Finally
+            CultureInfo.DefaultThreadCurrentCulture = alt
+        End Try
+    End Sub
+
+    Private Shared Sub Stammdaten(db As DLL.DB.CDB, kollektor As String)
+        db.db_schreib("insert into erfassungsgeraete (seriennummer, aktiv, modell) values ('" & kollektor & "', 1, 0)")
+        db.db_schreib("insert into kontrollpunkte (guid, bezeichnung, kundenzuordnung, chipnummer, angezeigtenummer, gueltigvon, gueltigbis) values ('kp1', 'Tor', 'k1', '0000A1B2C3', '1', '2026-01-01 00:00', '2026-12-31 23:59')")
+    End Sub
+
+    <Fact>
+    Public Sub Datei_Import_liest_ordnet_zu_und_schliesst()
+        Dim db As DLL.DB.CDB = NeueCommUmgebung()
+        Stammdaten(db, "778877")
+        ' Kopf 2026-03-01 10:30, +5 min bekannter Chip 0000A1B2C3, +10 min unbekannter Chip 0001020304
+        File.WriteAllText(Wurzel & "auslesung.800", "1A03010A1E00050000A1B2C30A0001020304FF")
+        LesenUeberSchema(7, Wurzel & "auslesung.800")
+        Assert.Single(Directory.GetFiles(Wurzel & "DATA/ORG", "*.org"))
+        Assert.Equal("kp1", Wert(db, "select kontrollpunkt from buchungen"))
+        Assert.Equal("778877", Wert(db, "select erfassungsgeraet from buchungen"))
+        Assert.Equal("1", Wert(db, "select count(*) from buchungen"))
+        Assert.Equal("1", Wert(db, "select count(*) from buchungenII"))
+        Assert.Equal("0001020304", Wert(db, "select kontrollpunkt from buchungenII"))
+        Assert.Equal("32", Wert(db, "select fehlerart from fehlerverwaltung"))
+        ' nach dem Lesen ist das Schema erledigt
+        Assert.Equal("0", Wert(db, "select count(*) from kommunikationsschema"))
+    End Sub
+
+    <Fact>
+    Public Sub Serieller_Kollektor_liest_und_die_Uhr_wird_beim_Schliessen_gestellt()
+        Dim db As DLL.DB.CDB = NeueCommUmgebung()
+        Stammdaten(db, "K123")
+        Dim ordner As String = Path.GetFullPath(Wurzel & "seriell")
+        Directory.CreateDirectory(ordner)
+        File.WriteAllText(Path.Combine(ordner, "antwort.txt"), "K123;1A03010A1E00050000A1B2C3FF")
+        Dim p As Process = Process.Start(New ProcessStartInfo("socat", "pty,raw,echo=0,link=" & ordner & "/tty ""EXEC:python3 " &
+            Path.Combine(Stubs, "collector", "kollektor.py") & " " & ordner & "/antwort.txt " & ordner & "/uhr.txt""") With {.UseShellExecute = False})
+        Try
+            Assert.True(Warten(Function() File.Exists(ordner & "/tty"), 5))
+            LesenUeberSchema(0, ordner & "/tty")
+            Assert.Equal("kp1", Wert(db, "select kontrollpunkt from buchungen"))
+            Assert.Equal("K123", Wert(db, "select erfassungsgeraet from buchungen"))
+            Assert.Matches("^\d{12}\n$", Inhalt(ordner & "/uhr.txt"))
+        Finally
+            If Not p.HasExited Then p.Kill()
+        End Try
+    End Sub
 End Class
