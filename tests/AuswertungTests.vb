@@ -105,15 +105,6 @@ Public Module AuswertungUmgebung
         Next
     End Sub
 
-    Public Sub Klick(formular As Form, name As String)
-        Dim ctl As Control = formular.Controls.Find(name, True)(0)
-        GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(ctl, {EventArgs.Empty})
-    End Sub
-
-    Public Function Feld(Of T As Control)(formular As Form, name As String) As T
-        Return CType(formular.Controls.Find(name, True)(0), T)
-    End Function
-
     ''' <summary>
     ''' nimmt die Beenden-Nachrichten aus der Warteschlange, die Application.Exit und ExitThread (Form1.ende_gelaende)
     ''' hinterlassen; sonst endet der nächste modale Dialog des Testlaufs sofort

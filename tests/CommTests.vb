@@ -311,18 +311,6 @@ Public Module CommBedienung
         Return bedingung()
     End Function
 
-    Public Function Feld(Of T As Control)(f As Form, name As String) As T
-        Return CType(f.Controls.Find(name, True).Single(), T)
-    End Function
-
-    Public Sub Klick(f As Form, name As String)
-        For Each leiste As ToolStrip In f.Controls.OfType(Of ToolStrip)()
-            If leiste.Items.ContainsKey(name) Then leiste.Items(name).PerformClick() : Exit Sub
-        Next
-        Dim c As Control = f.Controls.Find(name, True).Single()
-        GetType(Control).GetMethod("OnClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(c, {EventArgs.Empty})
-    End Sub
-
     ''' <summary>Kommandozeile des Comm-Programms (My.Application.CommandLineArgs) im Testprozess</summary>
     Public Sub Kommandozeile(ParamArray argumente As String())
         Dim projekt As Type = GetType(ZENVATO.ObsaNor.GUI.Comm.Form1).Assembly.GetType("ZENVATO.ObsaNor.GUI.Comm.My.MyProject")

@@ -75,4 +75,31 @@ Public Module Umgebung
         If Not p.HasExited Then p.Kill()
         Return bestaetigt
     End Function
+
+    ''' <summary>
+    ''' Bedienung der Formulare im Test (von Comm, Verwaltung und Auswertung gemeinsam benutzt; in einem
+    ''' Modul, damit die Überladungen sich nicht gegenseitig verdecken).
+    ''' </summary>
+    Public Function Feld(Of T As Control)(f As Form, name As String) As T
+        Return CType(f.Controls.Find(name, True).Single(), T)
+    End Function
+
+    Public Function Feld(f As Form, name As String) As Control
+        Return f.Controls.Find(name, True).First
+    End Function
+
+    ''' <summary>Klick auf ein Steuerelement oder einen Menüpunkt des Formulars, wie der Benutzer ihn macht</summary>
+    Public Sub Klick(f As Form, name As String)
+        For Each leiste As ToolStrip In f.Controls.OfType(Of ToolStrip)()
+            If leiste.Items.ContainsKey(name) Then leiste.Items(name).PerformClick() : Exit Sub
+        Next
+        Dim c As Control = f.Controls.Find(name, True).Single()
+        GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(c, {EventArgs.Empty})
+    End Sub
+
+    ''' <summary>ein Klick auf ein Bild, wie der Benutzer ihn macht</summary>
+    Public Sub Klick(c As Control)
+        GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(c, {EventArgs.Empty})
+        Application.DoEvents()
+    End Sub
 End Module

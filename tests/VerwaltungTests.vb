@@ -38,21 +38,11 @@ Friend Module VerwaltungHilfe
         Return f
     End Function
 
-    ''' <summary>ein Klick auf ein Bild, wie der Benutzer ihn macht</summary>
-    Public Sub Klick(c As Control)
-        GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {EventArgs.Empty})
-        Application.DoEvents()
-    End Sub
-
     Public Sub Doppelklick(dgv As DataGridView, zeile As Integer)
         dgv.CurrentCell = dgv.Rows(zeile).Cells(dgv.Columns.Cast(Of DataGridViewColumn).First(Function(s) s.Visible).Index)
         GetType(Control).GetMethod("OnDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(dgv, {EventArgs.Empty})
         Application.DoEvents()
     End Sub
-
-    Public Function Feld(f As Form, name As String) As Control
-        Return f.Controls.Find(name, True).First
-    End Function
 End Module
 
 <Collection("Datenwurzel")>
