@@ -38,21 +38,11 @@ Friend Module VerwaltungHilfe
         Return f
     End Function
 
-    ''' <summary>ein Klick auf ein Bild, wie der Benutzer ihn macht</summary>
-    Public Sub Klicke(c As Control)
-        GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {EventArgs.Empty})
-        Application.DoEvents()
-    End Sub
-
     Public Sub Doppelklick(dgv As DataGridView, zeile As Integer)
         dgv.CurrentCell = dgv.Rows(zeile).Cells(dgv.Columns.Cast(Of DataGridViewColumn).First(Function(s) s.Visible).Index)
         GetType(Control).GetMethod("OnDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(dgv, {EventArgs.Empty})
         Application.DoEvents()
     End Sub
-
-    Public Function Element(f As Form, name As String) As Control
-        Return f.Controls.Find(name, True).First
-    End Function
 End Module
 
 <Collection("Datenwurzel")>
@@ -121,16 +111,16 @@ Public Class VerwaltungStartTests
         V.globalVerwaltung.aktUser = New CBenutzer With {.DatenBank = db}
         Dim f = Zeige(New V.anmeldung)
         Dim pruefen = Sub() f.GetType.GetMethod("pruefungAnmeldung", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, Nothing)
-        Element(f, "TBAnmeldung").Text = "admin"
-        Element(f, "TBPwd").Text = "falsch"
+        Feld(f, "TBAnmeldung").Text = "admin"
+        Feld(f, "TBPwd").Text = "falsch"
         Using d As New Dialoge("OK")
             pruefen()
-            Element(f, "TBAnmeldung").Text = "gast"
+            Feld(f, "TBAnmeldung").Text = "gast"
             pruefen()
             Assert.Equal({"FalschesPasswort", "FalscheAnmeldung"}.Select(Function(k) V.globalVerwaltung.ueberSetz.GetString(k)), d.Texte)
         End Using
-        Element(f, "TBAnmeldung").Text = "wache"
-        Element(f, "TBPwd").Text = "geheim"
+        Feld(f, "TBAnmeldung").Text = "wache"
+        Feld(f, "TBPwd").Text = "geheim"
         pruefen()
         Assert.True(V.globalVerwaltung.aktUser.Angemeldet)
         Assert.True(f.IsDisposed Or Not f.Visible)
@@ -143,18 +133,18 @@ Public Class VerwaltungKundenTests
     Public Sub Kunde_neu_speichern_aendern_loeschen()
         Dim db As CDB = Start()
         Dim f = Zeige(New V.VerwaltungKunden)
-        Klicke(Element(f, "PBNeu"))
-        Element(f, "TBKundenNummer").Text = "100"
-        Element(f, "TBBezeichnung").Text = "Museum"
-        Element(f, "TBOrt").Text = "Bonn"
-        Klicke(Element(f, "PBSpeichern"))
+        Klick(Feld(f, "PBNeu"))
+        Feld(f, "TBKundenNummer").Text = "100"
+        Feld(f, "TBBezeichnung").Text = "Museum"
+        Feld(f, "TBOrt").Text = "Bonn"
+        Klick(Feld(f, "PBSpeichern"))
         Assert.Equal("Bonn", Wert(db, "select ort from kunden where kundennummer = '100'"))
-        Dim dgv = CType(Element(f, "DGVKunden"), DataGridView)
+        Dim dgv = CType(Feld(f, "DGVKunden"), DataGridView)
         Assert.Equal(1, dgv.Rows.Cast(Of DataGridViewRow).Count(Function(z) Not z.IsNewRow))
         Doppelklick(dgv, 0)
-        Assert.Equal("Museum", Element(f, "TBBezeichnung").Text)
-        Element(f, "TBBezeichnung").Text = "Rathaus"
-        Klicke(Element(f, "PBSpeichern"))
+        Assert.Equal("Museum", Feld(f, "TBBezeichnung").Text)
+        Feld(f, "TBBezeichnung").Text = "Rathaus"
+        Klick(Feld(f, "PBSpeichern"))
         Assert.Equal("Rathaus", Wert(db, "select bezeichnung from kunden where kundennummer = '100'"))
         Dim kunde As String = Wert(db, "select guid from kunden")
         db.db_schreib("insert into kontrollpunkte (guid, bezeichnung, kundenzuordnung, chipnummer) values ('kp1', 'Tor', '" & kunde & "', 'C1')")
@@ -162,7 +152,7 @@ Public Class VerwaltungKundenTests
         db.db_schreib("insert into fehlerverwaltung (guid, datumuhrzeit, fehlerart, buchung) values ('f1', '2026-01-01 10:00', 31, 'b1')")
         Doppelklick(dgv, 0)
         Using d As New Dialoge("Yes")
-            Klicke(Element(f, "PBLoeschen"))
+            Klick(Feld(f, "PBLoeschen"))
         End Using
         For Each tabelle As String In {"kunden", "kontrollpunkte", "buchungen", "fehlerverwaltung"}
             Assert.Equal("0", Wert(db, "select count(*) from " & tabelle))
@@ -175,7 +165,7 @@ Public Class VerwaltungKundenTests
         Dim db As CDB = Start("1")
         db.db_schreib("insert into kunden (guid, kundennummer, bezeichnung) values ('k1', '1', 'A')")
         Dim f = Zeige(New V.VerwaltungKunden)
-        Assert.False(Element(f, "PBNeu").Visible)
+        Assert.False(Feld(f, "PBNeu").Visible)
         f.Close()
     End Sub
 End Class
@@ -193,18 +183,18 @@ Public Class VerwaltungErfassungsgeraetTests
         db.db_schreib("insert into fehlerverwaltung (guid, datumuhrzeit, fehlerart, buchungII) values ('f1', '2026-01-01 10:00', 41, 'b1')")
         db.db_schreib("insert into fehlerverwaltung (guid, datumuhrzeit, fehlerart, buchungII) values ('f2', '2026-01-01 10:00', 32, 'b9')")
         Dim f = Zeige(New V.VerwaltungErfassungsgeraet)
-        Klicke(Element(f, "PBNeu"))
-        Element(f, "TBSeriennummer").Text = "4711"
-        Element(f, "CBModell").Text = V.globalVerwaltung.ueberSetz.GetString("ESModell3000")
+        Klick(Feld(f, "PBNeu"))
+        Feld(f, "TBSeriennummer").Text = "4711"
+        Feld(f, "CBModell").Text = V.globalVerwaltung.ueberSetz.GetString("ESModell3000")
         Using d As New Dialoge("1", "OK")
-            CType(Element(f, "CBXaktiviert"), CheckBox).Checked = True
+            CType(Feld(f, "CBXaktiviert"), CheckBox).Checked = True
             Assert.Equal(V.globalVerwaltung.ueberSetz.GetString("PinFalsch"), d.Texte.Last)
         End Using
-        Assert.False(CType(Element(f, "CBXaktiviert"), CheckBox).Checked)
+        Assert.False(CType(Feld(f, "CBXaktiviert"), CheckBox).Checked)
         Using d As New Dialoge(V.globalVerwaltung.berechnePin("4711"))
-            CType(Element(f, "CBXaktiviert"), CheckBox).Checked = True
+            CType(Feld(f, "CBXaktiviert"), CheckBox).Checked = True
         End Using
-        Klicke(Element(f, "PBSpeichern"))
+        Klick(Feld(f, "PBSpeichern"))
         Assert.Equal("1", Wert(db, "select aktiv from erfassungsgeraete where seriennummer = '4711'"))
         Assert.Equal("4", Wert(db, "select modell from erfassungsgeraete where seriennummer = '4711'"))
         Assert.Equal("C1", Wert(db, "select kontrollpunkt from buchungen where guid = 'b1'"))
@@ -224,7 +214,7 @@ Public Class VerwaltungErfassungsgeraetTests
         Dim db As CDB = Start("1")
         db.db_schreib("insert into erfassungsgeraete values ('1', 1, 4)")
         Dim f = Zeige(New V.VerwaltungErfassungsgeraet)
-        Assert.False(Element(f, "PBNeu").Visible)
+        Assert.False(Feld(f, "PBNeu").Visible)
         f.Close()
     End Sub
 End Class
@@ -271,17 +261,17 @@ Public Class VerwaltungFehlerTests
     Public Sub Liste_nach_Zeitraum_und_Art()
         Dim db As CDB = Start()
         Dim f = Fehlerliste(db)
-        Dim dgv = CType(Element(f, "DGVFehler"), DataGridView)
+        Dim dgv = CType(Feld(f, "DGVFehler"), DataGridView)
         Dim zeilen = Function() dgv.Rows.Cast(Of DataGridViewRow).Where(Function(z) Not z.IsNewRow).Select(Function(z) CStr(z.Cells(0).Value)).ToArray
         Assert.Equal({"f2", "f1"}, zeilen())
         Assert.EndsWith("(73)", CStr(dgv.Rows(0).Cells(2).Value))
-        Dim art = CType(Element(f, "CBArt"), ComboBox)
+        Dim art = CType(Feld(f, "CBArt"), ComboBox)
         art.Text = art.Items.Cast(Of String).First(Function(t) t.EndsWith("(31)"))
-        Klicke(Element(f, "PBSpeichern"))
+        Klick(Feld(f, "PBSpeichern"))
         Assert.Equal({"f1"}, zeilen())
-        CType(Element(f, "DTPvon"), DateTimePicker).Value = Now.AddDays(-40)
+        CType(Feld(f, "DTPvon"), DateTimePicker).Value = Now.AddDays(-40)
         art.Text = ""
-        Klicke(Element(f, "PBSpeichern"))
+        Klick(Feld(f, "PBSpeichern"))
         Assert.Equal(3, zeilen().Length)
         f.Close()
     End Sub
@@ -291,17 +281,17 @@ Public Class VerwaltungFehlerTests
     Public Sub Routenfehler_oeffnet_die_Route()
         Dim db As CDB = Start()
         Dim f = Fehlerliste(db)
-        Dim dgv = CType(Element(f, "DGVFehler"), DataGridView)
+        Dim dgv = CType(Feld(f, "DGVFehler"), DataGridView)
         Dim nummer As String = ""
-        Using s As New Schliesser(Of V.VerwaltungRouten)(Sub(r) nummer = Element(r, "TBNummer").Text)
+        Using s As New Schliesser(Of V.VerwaltungRouten)(Sub(r) nummer = Feld(r, "TBNummer").Text)
             dgv.CurrentCell = dgv.Rows(0).Cells(1)
-            Klicke(Element(f, "PBRouten"))
+            Klick(Feld(f, "PBRouten"))
             Assert.NotNull(s.Gesehen)
         End Using
         Assert.Equal("7", nummer)
         Using d As New Dialoge("OK")
             dgv.CurrentCell = dgv.Rows(1).Cells(1)
-            Klicke(Element(f, "PBRouten"))
+            Klick(Feld(f, "PBRouten"))
             Assert.Equal({V.globalVerwaltung.ueberSetz.GetString("keineFehlerRoute")}, d.Texte)
         End Using
         f.Close()
@@ -325,40 +315,40 @@ Public Class VerwaltungRoutenTests
         db.db_schreib("insert into kontrollpunkte values ('kp2', 'Keller', '', 'C2', '2', '2020-01-01', '2050-01-01')")
         db.db_schreib("insert into kontrollpunkte values ('kp3', 'Dach', '', 'C3', '3', '2020-01-01', '2050-01-01')")
         Dim f = Zeige(New V.VerwaltungRouten)
-        Klicke(Element(f, "PBNeu"))
-        Element(f, "TBNummer").Text = "7"
-        Element(f, "TBBezeichnung").Text = "Nachtrunde"
-        Element(f, "CBStartChip").Text = "(1) Tor"
-        Klicke(Element(f, "PBSpeichern"))
+        Klick(Feld(f, "PBNeu"))
+        Feld(f, "TBNummer").Text = "7"
+        Feld(f, "TBBezeichnung").Text = "Nachtrunde"
+        Feld(f, "CBStartChip").Text = "(1) Tor"
+        Klick(Feld(f, "PBSpeichern"))
         Assert.Equal("kp1", Wert(db, "select startchip from routenkopf where nummer = 7"))
         Dim route As String = Wert(db, "select guid from routenkopf")
-        Dim dgvRoute = CType(Element(f, "DGVRoute"), DataGridView)
+        Dim dgvRoute = CType(Feld(f, "DGVRoute"), DataGridView)
         Doppelklick(dgvRoute, 0)
         Using s As New Schliesser(Of V.VerwaltungRoutenDetails)(
             Sub(r)
-                Dim dgv = CType(Element(r, "DGVDetails"), DataGridView)
-                Dim kp = CType(Element(r, "CBKontrollPunkt"), ComboBox)
+                Dim dgv = CType(Feld(r, "DGVDetails"), DataGridView)
+                Dim kp = CType(Feld(r, "CBKontrollPunkt"), ComboBox)
                 For Each i As Integer In {0, 1, 2}
-                    Klicke(Element(r, "PBNeu"))
+                    Klick(Feld(r, "PBNeu"))
                     kp.SelectedIndex = i
-                    Klicke(Element(r, "PBSpeichern"))
+                    Klick(Feld(r, "PBSpeichern"))
                 Next
                 Assert.Equal({"Tor", "Keller", "Dach"}, Zeilen(dgv).Select(Function(z) CStr(z.Cells(3).Value)))
                 dgv.CurrentCell = dgv.Rows(2).Cells(1)
-                Klicke(Element(r, "PBRauf"))
+                Klick(Feld(r, "PBRauf"))
                 Assert.Equal({"Tor", "Dach", "Keller"}, Zeilen(dgv).Select(Function(z) CStr(z.Cells(3).Value)))
                 Doppelklick(dgv, 1)
-                Element(r, "TBAnzahl").Text = "2"
-                CType(Element(r, "CBXZeitfenster"), CheckBox).Checked = True
-                CType(Element(r, "DTPZeitVon"), DateTimePicker).Value = Now.Date.AddHours(22)
-                CType(Element(r, "DTPZeitBis"), DateTimePicker).Value = Now.Date.AddHours(23).AddMinutes(30)
-                Klicke(Element(r, "PBSpeichern"))
+                Feld(r, "TBAnzahl").Text = "2"
+                CType(Feld(r, "CBXZeitfenster"), CheckBox).Checked = True
+                CType(Feld(r, "DTPZeitVon"), DateTimePicker).Value = Now.Date.AddHours(22)
+                CType(Feld(r, "DTPZeitBis"), DateTimePicker).Value = Now.Date.AddHours(23).AddMinutes(30)
+                Klick(Feld(r, "PBSpeichern"))
                 Doppelklick(dgv, 0)
                 Using d As New Dialoge("Yes")
-                    Klicke(Element(r, "PBLoeschen"))
+                    Klick(Feld(r, "PBLoeschen"))
                 End Using
             End Sub)
-            Klicke(Element(f, "PBRoutenDetails"))
+            Klick(Feld(f, "PBRoutenDetails"))
             Assert.NotNull(s.Gesehen)
         End Using
         Assert.Equal("Dach 1 2 True 1320 1410|Keller 2 1 False 0 0", String.Join("|", From z In Zeilen2(db, route) Select z))
@@ -367,21 +357,21 @@ Public Class VerwaltungRoutenTests
         Using b As New Bitmap(2, 2) : b.Save(bild, Imaging.ImageFormat.Png) : End Using
         Using s As New Schliesser(Of V.VerwaltungRoutenAnweisung)(
             Sub(a)
-                Element(a, "TBLage").Text = "hinter dem Lager"
-                Element(a, "TBAnweisung").Text = "Tür prüfen"
+                Feld(a, "TBLage").Text = "hinter dem Lager"
+                Feld(a, "TBAnweisung").Text = "Tür prüfen"
                 Using w As New Dateiwahl(bild)
-                    CType(Element(a, "Button1"), Button).PerformClick()
+                    CType(Feld(a, "Button1"), Button).PerformClick()
                 End Using
-                Klicke(Element(a, "PBSpeichern"))
+                Klick(Feld(a, "PBSpeichern"))
             End Sub)
-            Klicke(Element(f, "PBAnweisung"))
+            Klick(Feld(f, "PBAnweisung"))
             Assert.NotNull(s.Gesehen)
         End Using
         Assert.Equal("hinter dem Lager|Tür prüfen|wache.png", Wert(db, "select concat(lagebeschreibung, '|', anweisung, '|', bild) from routenanweisung, routendetails where routendetails.guid = routenanweisung.position and routendetails.position = 1"))
         Assert.True(File.Exists(Wurzel & "Pic/wache.png"))
         Assert.Equal("2", Wert(db, "select count(*) from routenanweisung"))
         Using d As New Dialoge("Yes")
-            Klicke(Element(f, "PBLoeschen"))
+            Klick(Feld(f, "PBLoeschen"))
         End Using
         Assert.Equal("0", Wert(db, "select count(*) from routenkopf"))
         Assert.Equal("0", Wert(db, "select count(*) from routendetails"))
@@ -443,16 +433,16 @@ Public Class VerwaltungStammdatenTests
         db.db_schreib("insert into buchungenII (guid, datumuhrzeit, erfassungsgeraet, kontrollpunkt, sma, ereignis) values ('b1', ?, '4711', 'C9', '', '')", tag)
         db.db_schreib("insert into fehlerverwaltung values ('f1', ?, 32, 'unbekannt', '', 'b1', '')", tag)
         Dim f = Zeige(New V.VerwaltungFehler)
-        CType(Element(f, "DGVFehler"), DataGridView).CurrentCell = CType(Element(f, "DGVFehler"), DataGridView).Rows(0).Cells(1)
+        CType(Feld(f, "DGVFehler"), DataGridView).CurrentCell = CType(Feld(f, "DGVFehler"), DataGridView).Rows(0).Cells(1)
         Dim chip As String = ""
         Using s As New Schliesser(Of V.VerwaltungKontrollPunkte)(
             Sub(k)
-                chip = Element(k, "TBChipNummer").Text
-                Element(k, "TBBezeichnung").Text = "Hintertür"
-                CType(Element(k, "CBKunde"), ComboBox).SelectedIndex = 0
-                Klicke(Element(k, "PBSpeichern"))
+                chip = Feld(k, "TBChipNummer").Text
+                Feld(k, "TBBezeichnung").Text = "Hintertür"
+                CType(Feld(k, "CBKunde"), ComboBox).SelectedIndex = 0
+                Klick(Feld(k, "PBSpeichern"))
             End Sub)
-            Klicke(Element(f, "PBKontrollPunkte"))
+            Klick(Feld(f, "PBKontrollPunkte"))
             Assert.NotNull(s.Gesehen)
         End Using
         Assert.Equal("C9", chip)
@@ -469,24 +459,24 @@ Public Class VerwaltungStammdatenTests
         Dim db As CDB = Start()
         Dim f = Zeige(New V.VerwaltungSMA)
         For Each n As String In {"Meier", "Schulz"}
-            Klicke(Element(f, "PBNeu"))
-            Element(f, "TBName").Text = n
-            Element(f, "TBChipNummer").Text = "S-" & n
-            Klicke(Element(f, "PBSpeichern"))
+            Klick(Feld(f, "PBNeu"))
+            Feld(f, "TBName").Text = n
+            Feld(f, "TBChipNummer").Text = "S-" & n
+            Klick(Feld(f, "PBSpeichern"))
         Next
-        Dim dgv = CType(Element(f, "DGVSMA"), DataGridView)
+        Dim dgv = CType(Feld(f, "DGVSMA"), DataGridView)
         Assert.Equal(2, Zeilen(dgv).Length)
         Doppelklick(dgv, Array.FindIndex(Zeilen(dgv), Function(z) CStr(z.Cells(1).Value) = "Meier"))
-        Element(f, "TBVorname").Text = "Eva"
-        Element(f, "TBChipNummer").Text = "S-Schulz"
-        Klicke(Element(f, "PBSpeichern"))
-        Assert.Equal(V.globalVerwaltung.ueberSetz.GetString("FehlerChip"), CType(f.GetType.GetField("_EP1", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f), ErrorProvider).GetError(Element(f, "TBChipNummer")))
-        Element(f, "TBChipNummer").Text = "S-Meier"
-        Klicke(Element(f, "PBSpeichern"))
+        Feld(f, "TBVorname").Text = "Eva"
+        Feld(f, "TBChipNummer").Text = "S-Schulz"
+        Klick(Feld(f, "PBSpeichern"))
+        Assert.Equal(V.globalVerwaltung.ueberSetz.GetString("FehlerChip"), CType(f.GetType.GetField("_EP1", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f), ErrorProvider).GetError(Feld(f, "TBChipNummer")))
+        Feld(f, "TBChipNummer").Text = "S-Meier"
+        Klick(Feld(f, "PBSpeichern"))
         Assert.Equal("Eva", Wert(db, "select vorname from sma where name = 'Meier'"))
         Doppelklick(dgv, Array.FindIndex(Zeilen(dgv), Function(z) CStr(z.Cells(1).Value) = "Schulz"))
         Using d As New Dialoge("Yes")
-            Klicke(Element(f, "PBLoeschen"))
+            Klick(Feld(f, "PBLoeschen"))
         End Using
         Assert.Equal("Meier", Wert(db, "select group_concat(name) from sma"))
         f.Close()
@@ -500,15 +490,15 @@ Public Class VerwaltungStammdatenTests
         db.db_schreib("insert into buchungenII (guid, datumuhrzeit, erfassungsgeraet, kontrollpunkt, sma, ereignis) values ('b1', ?, '4711', '', '', 'E5')", Now.AddDays(-1))
         db.db_schreib("insert into fehlerverwaltung values ('f1', ?, 21, 'abgelaufen', '', 'b1', '')", Now.AddDays(-1))
         Dim f = Zeige(New V.VerwaltungFehler)
-        CType(Element(f, "DGVFehler"), DataGridView).CurrentCell = CType(Element(f, "DGVFehler"), DataGridView).Rows(0).Cells(1)
+        CType(Feld(f, "DGVFehler"), DataGridView).CurrentCell = CType(Feld(f, "DGVFehler"), DataGridView).Rows(0).Cells(1)
         Using d As New Dialoge("OK")
             Using s As New Schliesser(Of V.VerwaltungEreignisse)(
                 Sub(e)
-                    Assert.Equal("Brand", Element(e, "TBBezeichnung").Text)
-                    CType(Element(e, "DTPbis"), DateTimePicker).Value = New Date(2030, 1, 1)
-                    Klicke(Element(e, "PBSpeichern"))
+                    Assert.Equal("Brand", Feld(e, "TBBezeichnung").Text)
+                    CType(Feld(e, "DTPbis"), DateTimePicker).Value = New Date(2030, 1, 1)
+                    Klick(Feld(e, "PBSpeichern"))
                 End Sub)
-                Klicke(Element(f, "PBEreignisse"))
+                Klick(Feld(f, "PBEreignisse"))
                 Assert.NotNull(s.Gesehen)
             End Using
             Assert.Contains(V.globalVerwaltung.ueberSetz.GetString("abgelaufenesEreignis"), d.Texte)
@@ -525,16 +515,16 @@ Public Class VerwaltungStammdatenTests
         db.db_schreib("insert into buchungenII (guid, datumuhrzeit, erfassungsgeraet, kontrollpunkt, sma, ereignis, bemerkung) values ('b1', ?, '4711', 'C9', '', '', '')", Now.AddDays(-1))
         db.db_schreib("insert into fehlerverwaltung values ('f1', ?, 33, 'Chip', '', 'b1', '')", Now.AddDays(-1))
         Dim f = Zeige(New V.VerwaltungFehler)
-        CType(Element(f, "DGVFehler"), DataGridView).CurrentCell = CType(Element(f, "DGVFehler"), DataGridView).Rows(0).Cells(1)
+        CType(Feld(f, "DGVFehler"), DataGridView).CurrentCell = CType(Feld(f, "DGVFehler"), DataGridView).Rows(0).Cells(1)
         Using s As New Schliesser(Of V.VerwaltungBuchung)(
             Sub(b)
-                Assert.Equal("C9", Element(b, "TBKontrollPunkt").Text)
-                Assert.Equal(V.globalVerwaltung.ueberSetz.GetString("Buchungstabelle2"), Element(b, "TBTabelle").Text)
-                Element(b, "TBKontrollPunkt").Text = "C1"
-                Element(b, "TBBemerkung").Text = "geprüft"
-                Klicke(Element(b, "PBSpeichern"))
+                Assert.Equal("C9", Feld(b, "TBKontrollPunkt").Text)
+                Assert.Equal(V.globalVerwaltung.ueberSetz.GetString("Buchungstabelle2"), Feld(b, "TBTabelle").Text)
+                Feld(b, "TBKontrollPunkt").Text = "C1"
+                Feld(b, "TBBemerkung").Text = "geprüft"
+                Klick(Feld(b, "PBSpeichern"))
             End Sub)
-            Klicke(Element(f, "PBBuchungen"))
+            Klick(Feld(f, "PBBuchungen"))
             Assert.NotNull(s.Gesehen)
         End Using
         Assert.Equal("C1 geprüft", Wert(db, "select concat(kontrollpunkt, ' ', bemerkung) from buchungenII"))
@@ -549,32 +539,32 @@ Public Class VerwaltungStammdatenTests
         Dim f = Zeige(New V.AuswahlFTS)
         Using s As New Schliesser(Of V.VerwaltungFTS)(
             Sub(k)
-                Klicke(Element(k, "PBNeu"))
-                Element(k, "TBNummer").Text = "1"
-                Element(k, "TBBezeichnung").Text = "Bayern"
-                Element(k, "TBJahr").Text = "20x6"
-                Klicke(Element(k, "PBSpeichern"))
-                Element(k, "TBJahr").Text = "2026"
+                Klick(Feld(k, "PBNeu"))
+                Feld(k, "TBNummer").Text = "1"
+                Feld(k, "TBBezeichnung").Text = "Bayern"
+                Feld(k, "TBJahr").Text = "20x6"
+                Klick(Feld(k, "PBSpeichern"))
+                Feld(k, "TBJahr").Text = "2026"
                 Using d As New Dialoge("OK", "Yes")
-                    Klicke(Element(k, "PBSpeichern"))
+                    Klick(Feld(k, "PBSpeichern"))
                     For Each t As Date In {New Date(2026, 1, 6), New Date(2026, 12, 25), New Date(2026, 8, 15)}
-                        CType(Element(k, "DTPTag"), DateTimePicker).Value = t
-                        CType(Element(k, "CBKlasse"), ComboBox).SelectedIndex = If(t.Month = 12, 2, 0)
-                        Klicke(Element(k, "PBTage"))
+                        CType(Feld(k, "DTPTag"), DateTimePicker).Value = t
+                        CType(Feld(k, "CBKlasse"), ComboBox).SelectedIndex = If(t.Month = 12, 2, 0)
+                        Klick(Feld(k, "PBTage"))
                     Next
-                    Doppelklick(CType(Element(k, "DGVTage"), DataGridView), 1)
+                    Doppelklick(CType(Feld(k, "DGVTage"), DataGridView), 1)
                     Assert.Equal({"ftsGespeichert", "automatischLoeschen"}.Select(Function(x) V.globalVerwaltung.ueberSetz.GetString(x)), d.Texte)
                 End Using
             End Sub)
-            Klicke(Element(f, "PictureBox3"))
+            Klick(Feld(f, "PictureBox3"))
             Assert.NotNull(s.Gesehen)
         End Using
         Assert.Equal("1 Bayern 2026", Wert(db, "select concat(nummer, ' ', bezeichnung, ' ', jahr) from fts"))
         Assert.Equal("6.1.1,25.12.3", Wert(db, "select group_concat(concat(tag, '.', monat, '.', ftklasse) order by monat) from ftsdetails"))
-        Dim dgv = CType(Element(f, "DGVFTS"), DataGridView)
+        Dim dgv = CType(Feld(f, "DGVFTS"), DataGridView)
         Assert.Equal("Bayern", CStr(Zeilen(dgv)(0).Cells(2).Value))
         Doppelklick(dgv, 0)
-        Klicke(Element(f, "PictureBox2"))
+        Klick(Feld(f, "PictureBox2"))
         Assert.Equal("(1) Bayern", V.globalFeiertagKalender.gewKalenderLesbar)
         Assert.Equal(Wert(db, "select guid from fts"), V.globalFeiertagKalender.gewGuidKalender)
     End Sub
@@ -594,9 +584,9 @@ Public Class VerwaltungStammdatenTests
         V.globalVerwaltung.aktFehlerEreignis = ""
         V.globalVerwaltung.aktFehlerKontrollPunkt = ""
         Dim f = Zeige(New V.FehlerUeberarbeiten)
-        Assert.Equal(2, Zeilen(CType(Element(f, "DGVFehler"), DataGridView)).Length)
+        Assert.Equal(2, Zeilen(CType(Feld(f, "DGVFehler"), DataGridView)).Length)
         Using d As New Dialoge("OK")
-            Klicke(Element(f, "PBAktion"))
+            Klick(Feld(f, "PBAktion"))
         End Using
         Assert.Equal("b1", Wert(db, "select group_concat(guid) from buchungen"))
         Assert.Equal("b2", Wert(db, "select group_concat(guid) from buchungenII"))
@@ -614,14 +604,14 @@ Public Class VerwaltungDatenTests
         db.db_schreib("insert into kunden (guid, kundennummer, bezeichnung) values ('k1', '1', 'Museum')")
         Dim f = Zeige(New V.VerwaltungManuelleSondereintragung)
         Using d As New Dialoge("OK", "OK", "OK", "OK")
-            Klicke(Element(f, "PBSpeichern"))
-            Doppelklick(CType(Element(f, "DGVKunden"), DataGridView), 0)
-            CType(Element(f, "DTPmanSonder"), DateTimePicker).Value = Now.AddDays(1)
-            Klicke(Element(f, "PBSpeichern"))
-            CType(Element(f, "DTPmanSonder"), DateTimePicker).Value = Now.AddHours(-1)
-            Element(f, "TBBemerkung").Text = "Tür offen"
-            Klicke(Element(f, "PBSpeichern"))
-            Klicke(Element(f, "PBSpeichern"))
+            Klick(Feld(f, "PBSpeichern"))
+            Doppelklick(CType(Feld(f, "DGVKunden"), DataGridView), 0)
+            CType(Feld(f, "DTPmanSonder"), DateTimePicker).Value = Now.AddDays(1)
+            Klick(Feld(f, "PBSpeichern"))
+            CType(Feld(f, "DTPmanSonder"), DateTimePicker).Value = Now.AddHours(-1)
+            Feld(f, "TBBemerkung").Text = "Tür offen"
+            Klick(Feld(f, "PBSpeichern"))
+            Klick(Feld(f, "PBSpeichern"))
             Assert.Equal({"maSoKundewaehlen", "maSoZukunft", "maSoFertig", "maSoFertig"}.Select(Function(k) V.globalVerwaltung.ueberSetz.GetString(k)), d.Texte)
         End Using
         Assert.Equal("1", Wert(db, "select count(*) from kontrollpunkte where kundenzuordnung = 'k1'"))
@@ -643,18 +633,18 @@ Public Class VerwaltungDatenTests
         db.db_schreib("insert into exportdaten values ('s2', 'Kunde', 1, 2), ('s2', 'Name', 2, 1)")
         Dim f = Zeige(New V.VerwaltungExport)
         Dim ziel As String = Wurzel & "Report/export.txt"
-        Element(f, "TBZielDatei").Text = ziel
-        CType(Element(f, "DTPvon"), DateTimePicker).Value = New Date(2026, 1, 1)
-        CType(Element(f, "DTPbis"), DateTimePicker).Value = New Date(2026, 2, 1)
+        Feld(f, "TBZielDatei").Text = ziel
+        CType(Feld(f, "DTPvon"), DateTimePicker).Value = New Date(2026, 1, 1)
+        CType(Feld(f, "DTPbis"), DateTimePicker).Value = New Date(2026, 2, 1)
         Using d As New Dialoge("OK", "Yes", "OK")
-            Element(f, "CBExportSchema").Text = "Buchungen"
-            Klicke(Element(f, "PictureBox2"))
+            Feld(f, "CBExportSchema").Text = "Buchungen"
+            Klick(Feld(f, "PictureBox2"))
             Dim zeilen = File.ReadAllLines(ziel)
             Assert.Single(zeilen)
             Assert.StartsWith("""", zeilen(0))
             Assert.EndsWith(""";""17"";"""";", zeilen(0))
-            Element(f, "CBExportSchema").Text = "Punkte"
-            Klicke(Element(f, "PictureBox2"))
+            Feld(f, "CBExportSchema").Text = "Punkte"
+            Klick(Feld(f, "PictureBox2"))
         End Using
         Assert.Equal({"4711|Tor||"}, File.ReadAllLines(ziel))
         f.Close()
@@ -668,16 +658,16 @@ Public Class VerwaltungDatenTests
         db.db_schreib("insert into kontrollpunkte values ('kp1', 'Tor', 'k1', 'C1', '17', '2020-01-01', '2050-01-01'), ('kp2', 'Keller', 'k2', 'C2', '18', '2020-01-01', '2050-01-01')")
         db.db_schreib("insert into buchungen (guid, datumuhrzeit, erfassungsgeraet, kontrollpunkt, sma, ereignis) values ('b1', ?, '9', 'kp1', '', ''), ('b2', ?, '9', 'kp2', '', '')", Now.AddDays(-1), Now.AddDays(-1))
         Dim f = Zeige(New V.csvExport)
-        CType(Element(f, "RBKunde"), RadioButton).Checked = True
-        Dim auswahl = CType(Element(f, "CBSelektion"), ComboBox)
+        CType(Feld(f, "RBKunde"), RadioButton).Checked = True
+        Dim auswahl = CType(Feld(f, "CBSelektion"), ComboBox)
         auswahl.Text = auswahl.Items.Cast(Of String).First(Function(t) t.StartsWith("Museum"))
-        CType(Element(f, "CBXNummer"), CheckBox).Checked = True
-        CType(Element(f, "CBXKollektor"), CheckBox).Checked = True
+        CType(Feld(f, "CBXNummer"), CheckBox).Checked = True
+        CType(Feld(f, "CBXKollektor"), CheckBox).Checked = True
         Dim ziel As String = Path.Combine(Path.GetTempPath, "buchungen.csv")
         File.Delete(ziel)
         Using d As New Dialoge("OK")
             Using w As New Dateiwahl(ziel)
-                Klicke(Element(f, "PictureBox1"))
+                Klick(Feld(f, "PictureBox1"))
             End Using
         End Using
         Dim zeilen = File.ReadAllLines(ziel)
@@ -702,7 +692,7 @@ Public Class VerwaltungDatenTests
         Try
             Dim f = Zeige(New V.VerwaltungSupport)
             Using d As New Dialoge("OK")
-                Klicke(Element(f, "PBAktion"))
+                Klick(Feld(f, "PBAktion"))
                 Assert.StartsWith(V.globalVerwaltung.ueberSetz.GetString("DatenFertig"), d.Texte.Single)
             End Using
         Finally
@@ -720,19 +710,19 @@ Public Class VerwaltungDatenTests
         db.db_schreib("delete from benutzerverwaltung")
         File.Delete(Wurzel & "DATA/ZENVATO.ObsaNor.BEL.XML")
         Dim r = Zeige(New V.VerwaltungRestore)
-        Element(r, "TBSicherungsPfad").Text = ordner & "/"
+        Feld(r, "TBSicherungsPfad").Text = ordner & "/"
         Dim version As String = File.ReadAllText(Path.Combine(ordner, "t005.was"))
         File.WriteAllText(Path.Combine(ordner, "t005.was"), version.Replace(">2.1.6.6<", ">2.1.6.5<"))
         Using d As New Dialoge("OK", "OK", "No")
-            Klicke(Element(r, "PBAktion"))
-            CType(Element(r, "CBXKlar"), CheckBox).Checked = True
-            Klicke(Element(r, "PBAktion"))
+            Klick(Feld(r, "PBAktion"))
+            CType(Feld(r, "CBXKlar"), CheckBox).Checked = True
+            Klick(Feld(r, "PBAktion"))
             Assert.Equal({"OhneZustimmung", "VersionPasstNicht", "Trotzdem"}.Select(Function(k) V.globalVerwaltung.ueberSetz.GetString(k)), d.Texte)
         End Using
         Assert.Equal("0", Wert(db, "select count(*) from kunden"))
         File.WriteAllText(Path.Combine(ordner, "t005.was"), version)
         Using d As New Dialoge("OK")
-            Klicke(Element(r, "PBAktion"))
+            Klick(Feld(r, "PBAktion"))
             Assert.Equal({V.globalVerwaltung.ueberSetz.GetString("RestoreDurchgeführt")}, d.Texte)
         End Using
         Assert.Equal("Museum", Wert(db, "select bezeichnung from kunden"))

@@ -13,6 +13,7 @@ Module globalAuswertung
     Private ereignisText As Dictionary(Of String, String)
     Private routenText As Dictionary(Of String, String)
     Private kollektoren As HashSet(Of String)
+    Private kundeZuKontrollPunkt As Dictionary(Of String, String)
 
     ''' <summary>
     ''' Zeitraum vorbelegen: heute von 00:00 bis 23:59, angezeigt im Datums- und Zeitformat der
@@ -37,6 +38,7 @@ Module globalAuswertung
         smaText = ladeTexte("select guid, angezeigtenummer, name, vorname from sma")
         ereignisText = ladeTexte("select guid, angezeigtenr, bezeichnung from ereignisse")
         routenText = ladeTexte("select guid, nummer, bezeichnung from routenkopf")
+        kundeZuKontrollPunkt = ladeTexte("select kontrollpunkte.guid, kunden.kundennummer, kunden.bezeichnung from kontrollpunkte, kunden where kontrollpunkte.kundenzuordnung = kunden.guid")
         kollektoren = New HashSet(Of String)
         aktdb.int_einlesen("select seriennummer from erfassungsgeraete", False)
         For Each zeile As DataRow In aktdb.Ergebnis.Tables(0).Rows
@@ -80,6 +82,19 @@ Module globalAuswertung
         End If
     End Sub
 
+    ''' <summary>
+    ''' Bereitet Buchungen (select * from buchungen) für die Auswertungen auf: Spalte 10 wird der Kunde
+    ''' des Kontrollpunkts "(Kundennummer) Bezeichnung", danach werden die Verweise zu Texten.
+    ''' </summary>
+    Public Sub buchungenAuswerten(ByVal buchungen As DataSet)
+        datenLaden()
+        For Each zeile As DataRow In buchungen.Tables(0).Rows
+            zeile(10) = suchText(kundeZuKontrollPunkt, zeile(3), "")
+            If zeile(10) = Trim(zeile(3)) Then zeile(10) = " "
+            suchAllesRaus2(zeile, False, True, True, True)
+        Next
+    End Sub
+
     Private Function suchText(ByVal texte As Dictionary(Of String, String), ByVal verweis As Object, ByVal unbekannt As String) As String
         Dim schluessel As String = Trim(CStr(verweis))
         If schluessel = "" Then Return " "
@@ -87,4 +102,46 @@ Module globalAuswertung
         If unbekannt = "" Then Return schluessel
         Return ueberSetz.GetString(unbekannt) + " (" + schluessel + ")"
     End Function
+
+    ''' <summary>Die Lizenzzeile, die jeder Bericht druckt.</summary>
+    Public Function lizenzStreifen() As String
+        Return lizFirma1 & ", " & lizFirma2 & ", " & lizStrasse & ", " & lizPLZ & ", " & lizOrt & " (" & lizGuid & ")"
+    End Function
+
+    ''' <summary>
+    ''' Füllt Von- und Bis-Liste gleich: mit einer Spalte deren Wert, mit zwei Spalten "(Wert) Text".
+    ''' </summary>
+    Public Sub fuelleBereich(ByVal von As ComboBox, ByVal bis As ComboBox, ByVal sql As String)
+        von.Items.Clear()
+        von.Text = ""
+        bis.Items.Clear()
+        bis.Text = ""
+        aktdb.db_oeffnen()
+        aktdb.int_einlesen(sql, False)
+        For Each zeile As DataRow In aktdb.Ergebnis.Tables(0).Rows
+            Dim eintrag As String = CStr(zeile(0))
+            If zeile.Table.Columns.Count > 1 Then
+                eintrag = "(" + eintrag + ") " + CStr(zeile(1))
+            End If
+            von.Items.Add(eintrag)
+            bis.Items.Add(eintrag)
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Öffnet den geschriebenen Bericht aus dem Report-Ordner mit dem zugeordneten Programm; ohne
+    ''' Datei meldet es FehlerDatei.
+    ''' </summary>
+    Public Sub zeigeBericht(ByVal bericht As DLL.Util.CPDFDruck)
+        If Trim(bericht.Datei) <> "" Then
+            Dim psi As New ProcessStartInfo(Environment.GetFolderPath(Environment.SpecialFolder.CommonDocuments) + "\ZENVATO.ObsaNor\Report\" + bericht.Datei)
+            Try
+                Process.Start(psi)
+            Catch ex As Exception
+                MessageBox.Show(ex.Message)
+            End Try
+        Else
+            MsgBox(ueberSetz.GetString("FehlerDatei"), MsgBoxStyle.Critical)
+        End If
+    End Sub
 End Module
