@@ -8,11 +8,14 @@ export MONO_IOMAP=all DISPLAY="${DISPLAY:-:99}"
 # Mono opens the serial collectors' pty stand-ins only with this shim (stubs/collector/ptyshim.c)
 export LD_PRELOAD="$PWD/bin/libobsanorpty.so"
 runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe)
+rm -f bin/testergebnis.xml
 (cd bin && mono "$runner" ZENVATO.ObsaNor.Tests.dll -noshadow -noappdomain -parallel none -xml testergebnis.xml)
-rc=$?
+# The verdict is the runner's result file: Mono's finalizers may still throw while the runner
+# process shuts down after the last test (a disposed dialog's layout), which changes its exit code.
 python3 - <<'PY'
-import xml.etree.ElementTree as ET
+import sys, xml.etree.ElementTree as ET
 a = ET.parse('bin/testergebnis.xml').getroot().find('assembly')
-print(f"{a.get('passed')} passed, {int(a.get('failed')) + int(a.get('errors', 0))} failed, {a.get('skipped')} skipped")
+failed = int(a.get('failed')) + int(a.get('errors', 0))
+print(f"{a.get('passed')} passed, {failed} failed, {a.get('skipped')} skipped")
+sys.exit(1 if failed or int(a.get('total')) == 0 else 0)
 PY
-exit $rc
