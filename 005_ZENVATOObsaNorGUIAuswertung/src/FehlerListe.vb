@@ -47,14 +47,16 @@ Public Class FehlerListe
 
         PB1.Visible = True
         Application.DoEvents()
-        Dim sql As String = "select * from fehlerverwaltung where datumuhrzeit >= " + machSQLDatum(DTPvonDatum.Value, aktdb.Art) + " and datumuhrzeit <= " + machSQLDatum(DTPbisDatum.Value, aktdb.Art)
+        Dim sql As String = "select * from fehlerverwaltung where datumuhrzeit >= ? and datumuhrzeit <= ?"
+        Dim werte As New List(Of Object) From {DTPvonDatum.Value, DTPbisDatum.Value}
         If RBArt.Checked And (Trim(CBVon.Text) <> "" Or Trim(CBBis.Text) <> "") Then
-            sql = sql + " and fehlerart >= " + Val(fummelRaus(CBVon.Text, "", "(")).ToString(Globalization.CultureInfo.InvariantCulture) + " and fehlerart <= " + Val(fummelRaus(CBBis.Text, "", "(")).ToString(Globalization.CultureInfo.InvariantCulture)
+            sql = sql + " and fehlerart >= ? and fehlerart <= ?"
+            werte.AddRange({CInt(Val(fummelRaus(CBVon.Text, "", "("))), CInt(Val(fummelRaus(CBBis.Text, "", "(")))})
             auswahlText = RBArt.Text
         End If
         sql = sql + " order by datumuhrzeit"
         aktdb.db_oeffnen()
-        aktdb.int_einlesen(sql, False)
+        aktdb.int_einlesen(sql, False, werte.ToArray)
         fehler = aktdb.Ergebnis.Copy
         If fehler.Tables(0).Rows.Count < 1 Then
             MsgBox(ueberSetz.GetString("keineDaten"), MsgBoxStyle.Information)
@@ -73,7 +75,7 @@ Public Class FehlerListe
                 guid = Trim(zeile(5))
             End If
             If guid <> "" Then
-                aktdb.int_einlesen("select * from " + tabelle + " where guid = '" + Replace(guid, "'", "''") + "'", False)
+                aktdb.int_einlesen("select * from " + tabelle + " where guid = ?", False, guid)
                 If aktdb.Ergebnis.Tables(0).Rows.Count > 0 Then
                     Dim buchung As DataRow = aktdb.Ergebnis.Tables(0).Rows(0)
                     suchAllesRaus2(buchung, False, True, True, False)

@@ -33,11 +33,10 @@ Public Class KoPuSMAAuswertung
         PB1.Visible = True
         Application.DoEvents()
         Dim sql As String = "select buchungen.* from buchungen, kontrollpunkte, kunden where buchungen.kontrollpunkt = kontrollpunkte.guid and kontrollpunkte.kundenzuordnung = kunden.guid"
-        sql = sql + " and kundennummer = '" + Replace(fummelRaus(CBVon.Text, "", "("), "'", "''") + "'"
-        sql = sql + " and datumuhrzeit >= " + machSQLDatum(DTPvonDatum.Value, aktdb.Art) + " and datumuhrzeit <= " + machSQLDatum(DTPbisDatum.Value, aktdb.Art)
+        sql = sql + " and kundennummer = ? and datumuhrzeit >= ? and datumuhrzeit <= ?"
         sql = sql + " order by datumuhrzeit"
         aktdb.db_oeffnen()
-        aktdb.int_einlesen(sql, False)
+        aktdb.int_einlesen(sql, False, fummelRaus(CBVon.Text, "", "("), DTPvonDatum.Value, DTPbisDatum.Value)
         buchungen = aktdb.Ergebnis.Copy
         If buchungen.Tables(0).Rows.Count < 1 Then
             MsgBox(ueberSetz.GetString("keineDaten"), MsgBoxStyle.Information)

@@ -53,6 +53,7 @@ Public Class KontrollPunktListe
         PB1.Visible = True
         Application.DoEvents()
         Dim sql As String = "select * from kontrollpunkte"
+        Dim werte As New List(Of Object)
         If Trim(CBVon.Text) <> "" Or Trim(CBBis.Text) <> "" Then
             Dim spalte As String = ""
             Dim von As String = CBVon.Text
@@ -74,15 +75,18 @@ Public Class KontrollPunktListe
                 bis = fummelRaus(CBBis.Text, "", "(")
             End If
             If spalte = "kundenzuordnung" Then
-                sql = sql + " where kundenzuordnung in (select guid from kunden where kundennummer >= '" + Replace(von, "'", "''") + "' and kundennummer <= '" + Replace(bis, "'", "''") + "')"
+                sql = sql + " where kundenzuordnung in (select guid from kunden where kundennummer >= ? and kundennummer <= ?)"
+                werte.AddRange({von, bis})
                 mitWhere = True
             ElseIf spalte <> "" Then
-                sql = sql + " where " + spalte + " >= '" + Replace(von, "'", "''") + "' and " + spalte + " <= '" + Replace(bis, "'", "''") + "'"
+                sql = sql + " where " + spalte + " >= ? and " + spalte + " <= ?"
+                werte.AddRange({von, bis})
                 mitWhere = True
             End If
         End If
         If Not CBXungueltig.Checked Then
-            sql = sql + IIf(mitWhere, " and ", " where ") + " gueltigvon <= " + machSQLDatum(Now, aktdb.Art) + " and gueltigbis >= " + machSQLDatum(Now, aktdb.Art)
+            sql = sql + IIf(mitWhere, " and ", " where ") + " gueltigvon <= ? and gueltigbis >= ?"
+            werte.AddRange({Now, Now})
         End If
         Select Case CBSortierung.SelectedIndex
             Case 0
@@ -93,7 +97,7 @@ Public Class KontrollPunktListe
                 sql = sql + " order by chipnummer"
         End Select
         aktdb.db_oeffnen()
-        aktdb.int_einlesen(sql, False)
+        aktdb.int_einlesen(sql, False, werte.ToArray)
         punkte = aktdb.Ergebnis.Copy
         If punkte.Tables(0).Rows.Count < 1 Then
             MsgBox(ueberSetz.GetString("keineDaten"), MsgBoxStyle.Information)

@@ -43,14 +43,16 @@ Public Class KundenAuswertung
         PB1.Visible = True
         Application.DoEvents()
         Dim sql As String = "select buchungen.* from buchungen, kontrollpunkte, kunden where buchungen.kontrollpunkt = kontrollpunkte.guid and kontrollpunkte.kundenzuordnung = kunden.guid"
-        sql = sql + " and datumuhrzeit >= " + machSQLDatum(DTPvonDatum.Value, aktdb.Art) + " and datumuhrzeit <= " + machSQLDatum(DTPbisDatum.Value, aktdb.Art)
+        sql = sql + " and datumuhrzeit >= ? and datumuhrzeit <= ?"
+        Dim werte As New List(Of Object) From {DTPvonDatum.Value, DTPbisDatum.Value}
         If RBKunde.Checked And (Trim(CBVon.Text) <> "" Or Trim(CBBis.Text) <> "") Then
-            sql = sql + " and kundennummer >= '" + Replace(fummelRaus(CBVon.Text, "", "("), "'", "''") + "' and kundennummer <= '" + Replace(fummelRaus(CBBis.Text, "", "("), "'", "''") + "'"
+            sql = sql + " and kundennummer >= ? and kundennummer <= ?"
+            werte.AddRange({fummelRaus(CBVon.Text, "", "("), fummelRaus(CBBis.Text, "", "(")})
             auswahlText = RBKunde.Text
         End If
         sql = sql + " order by kundennummer, datumuhrzeit"
         aktdb.db_oeffnen()
-        aktdb.int_einlesen(sql, False)
+        aktdb.int_einlesen(sql, False, werte.ToArray)
         buchungen = aktdb.Ergebnis.Copy
         If buchungen.Tables(0).Rows.Count < 1 Then
             MsgBox(ueberSetz.GetString("keineDaten"), MsgBoxStyle.Information)

@@ -47,10 +47,10 @@ Public Class KundenListe
         Dim sql As String = "select * from kunden"
         If Trim(CBVon.Text) <> "" Or Trim(CBBis.Text) <> "" Then
             If RBNummer.Checked Then
-                sql = sql + " where kundennummer >= '" + Replace(CBVon.Text, "'", "''") + "' and kundennummer <= '" + Replace(CBBis.Text, "'", "''") + "'"
+                sql = sql + " where kundennummer >= ? and kundennummer <= ?"
                 auswahlText = RBNummer.Text
             ElseIf RBBezeichnung.Checked Then
-                sql = sql + " where bezeichnung >= '" + Replace(CBVon.Text, "'", "''") + "' and bezeichnung <= '" + Replace(CBBis.Text, "'", "''") + "'"
+                sql = sql + " where bezeichnung >= ? and bezeichnung <= ?"
                 auswahlText = RBBezeichnung.Text
             End If
         End If
@@ -61,7 +61,7 @@ Public Class KundenListe
                 sql = sql + " order by bezeichnung"
         End Select
         aktdb.db_oeffnen()
-        aktdb.int_einlesen(sql, False)
+        If sql.Contains("?") Then aktdb.int_einlesen(sql, False, CBVon.Text, CBBis.Text) Else aktdb.int_einlesen(sql, False)
         kunden = aktdb.Ergebnis.Copy
         If kunden.Tables(0).Rows.Count < 1 Then
             MsgBox(ueberSetz.GetString("keineDaten"), MsgBoxStyle.Information)

@@ -44,13 +44,16 @@ Public Class RoutenAuswertung
         PB1.Visible = True
         Application.DoEvents()
         Dim routen As String = "select guid from routenkopf"
+        Dim werte As New List(Of Object)
         If RBRoute.Checked And (Trim(CBVon.Text) <> "" Or Trim(CBBis.Text) <> "") Then
-            routen = routen + " where nummer >= " + Val(fummelRaus(CBVon.Text, "", "(")).ToString(Globalization.CultureInfo.InvariantCulture) + " and nummer <= " + Val(fummelRaus(CBBis.Text, "", "(")).ToString(Globalization.CultureInfo.InvariantCulture)
+            routen = routen + " where nummer >= ? and nummer <= ?"
+            werte.AddRange({CInt(Val(fummelRaus(CBVon.Text, "", "("))), CInt(Val(fummelRaus(CBBis.Text, "", "(")))})
             auswahlText = RBRoute.Text
         End If
-        Dim zeitraum As String = " datumuhrzeit >= " + machSQLDatum(DTPvonDatum.Value, aktdb.Art) + " and datumuhrzeit <= " + machSQLDatum(DTPbisDatum.Value, aktdb.Art)
+        Dim zeitraum As String = " datumuhrzeit >= ? and datumuhrzeit <= ?"
+        werte.AddRange({DTPvonDatum.Value, DTPbisDatum.Value})
         aktdb.db_oeffnen()
-        aktdb.int_einlesen("select * from buchungen where route in (" + routen + ") and" + zeitraum + " order by route, datumuhrzeit", False)
+        aktdb.int_einlesen("select * from buchungen where route in (" + routen + ") and" + zeitraum + " order by route, datumuhrzeit", False, werte.ToArray)
         buchungen = aktdb.Ergebnis.Copy
         If buchungen.Tables(0).Rows.Count < 1 Then
             MsgBox(ueberSetz.GetString("keineDaten"), MsgBoxStyle.Information)
@@ -58,7 +61,7 @@ Public Class RoutenAuswertung
             Exit Sub
         End If
         ' The faults of these bookings: the report matches column 4 (buchung) with booking column 0.
-        aktdb.int_einlesen("select * from fehlerverwaltung where buchung in (select guid from buchungen where route in (" + routen + ") and" + zeitraum + ")", False)
+        aktdb.int_einlesen("select * from fehlerverwaltung where buchung in (select guid from buchungen where route in (" + routen + ") and" + zeitraum + ")", False, werte.ToArray)
         fehler = aktdb.Ergebnis.Copy
         For Each zeile As DataRow In buchungen.Tables(0).Rows
             ' A route start is written as 'True' (or '1'); the statistics look for "1".

@@ -38,7 +38,7 @@ Public Class SollIstAuswertung
         CBSchema.Text = ""
         CBSchema.Enabled = RBAuswahl.Checked
         If CBKunde.SelectedIndex < 0 Then Exit Sub
-        aktdb.int_einlesen("select guid, nummer, bezeichnung from sollkontrolle where kunde = '" + Replace(kunden.Tables(0).Rows(CBKunde.SelectedIndex)(0), "'", "''") + "' order by nummer", False)
+        aktdb.int_einlesen("select guid, nummer, bezeichnung from sollkontrolle where kunde = ? order by nummer", False, kunden.Tables(0).Rows(CBKunde.SelectedIndex)(0))
         schemata = aktdb.Ergebnis.Copy
         For Each zeile As DataRow In schemata.Tables(0).Rows
             CBSchema.Items.Add("(" + zeile(1) + ") " + zeile(2))

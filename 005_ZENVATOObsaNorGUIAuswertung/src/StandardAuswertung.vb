@@ -53,18 +53,22 @@ Public Class StandardAuswertung
 
         PB1.Visible = True
         Application.DoEvents()
-        Dim sql As String = "select * from buchungen where datumuhrzeit >= " + machSQLDatum(DTPvonDatum.Value, aktdb.Art) + " and datumuhrzeit <= " + machSQLDatum(DTPbisDatum.Value, aktdb.Art)
+        Dim sql As String = "select * from buchungen where datumuhrzeit >= ? and datumuhrzeit <= ?"
+        Dim werte As New List(Of Object) From {DTPvonDatum.Value, DTPbisDatum.Value}
         If Trim(CBVon.Text) <> "" Or Trim(CBBis.Text) <> "" Then
-            Dim von As String = Replace(fummelRaus(CBVon.Text, "", "("), "'", "''")
-            Dim bis As String = Replace(fummelRaus(CBBis.Text, "", "("), "'", "''")
+            Dim von As String = fummelRaus(CBVon.Text, "", "(")
+            Dim bis As String = fummelRaus(CBBis.Text, "", "(")
             If RBKontrollPunkt.Checked Then
-                sql = sql + " and kontrollpunkt in (select guid from kontrollpunkte where angezeigtenummer >= '" + von + "' and angezeigtenummer <= '" + bis + "')"
+                sql = sql + " and kontrollpunkt in (select guid from kontrollpunkte where angezeigtenummer >= ? and angezeigtenummer <= ?)"
+                werte.AddRange({von, bis})
                 auswahlText = RBKontrollPunkt.Text
             ElseIf RBKunde.Checked Then
-                sql = sql + " and kontrollpunkt in (select kontrollpunkte.guid from kontrollpunkte, kunden where kontrollpunkte.kundenzuordnung = kunden.guid and kundennummer >= '" + von + "' and kundennummer <= '" + bis + "')"
+                sql = sql + " and kontrollpunkt in (select kontrollpunkte.guid from kontrollpunkte, kunden where kontrollpunkte.kundenzuordnung = kunden.guid and kundennummer >= ? and kundennummer <= ?)"
+                werte.AddRange({von, bis})
                 auswahlText = RBKunde.Text
             ElseIf RBRoute.Checked Then
-                sql = sql + " and route in (select guid from routenkopf where nummer >= " + Val(von).ToString(Globalization.CultureInfo.InvariantCulture) + " and nummer <= " + Val(bis).ToString(Globalization.CultureInfo.InvariantCulture) + ")"
+                sql = sql + " and route in (select guid from routenkopf where nummer >= ? and nummer <= ?)"
+                werte.AddRange({CInt(Val(von)), CInt(Val(bis))})
                 auswahlText = RBRoute.Text
             End If
         End If
@@ -83,7 +87,7 @@ Public Class StandardAuswertung
                 sql = sql + " order by datumuhrzeit"
         End Select
         aktdb.db_oeffnen()
-        aktdb.int_einlesen(sql, False)
+        aktdb.int_einlesen(sql, False, werte.ToArray)
         buchungen = aktdb.Ergebnis.Copy
         If buchungen.Tables(0).Rows.Count < 1 Then
             MsgBox(ueberSetz.GetString("keineDaten"), MsgBoxStyle.Information)
