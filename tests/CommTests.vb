@@ -289,7 +289,10 @@ Public Module CommBedienung
                 End Try
             End Sub
         uhr.Start()
-        start()
+        Try
+            start()
+        Catch ex As ObjectDisposedException When fehler IsNot Nothing
+        End Try
         uhr.Dispose()
         If fehler IsNot Nothing Then Throw New Exception(fehler.ToString, fehler)
         Assert.Equal(schritte.Length, nummer)
@@ -313,6 +316,10 @@ Public Module CommBedienung
 
     Public Function Feld(Of T As Control)(f As Form, name As String) As T
         Return CType(f.Controls.Find(name, True).Single(), T)
+    End Function
+
+    Public Function Menue(f As Form, name As String) As ToolStripMenuItem
+        Return f.MainMenuStrip.Items.OfType(Of ToolStripMenuItem).SelectMany(Function(m) m.DropDownItems.OfType(Of ToolStripMenuItem)).Single(Function(m) m.Name = name)
     End Function
 
     Public Sub Klick(f As Form, name As String)
@@ -496,5 +503,30 @@ Public Class CommProgrammTests
         Finally
             If Not p.HasExited Then p.Kill()
         End Try
+    End Sub
+
+    <Fact>
+    Public Sub Info_und_Ethernet_Station_oeffnen_aus_dem_Menue()
+        NeueCommUmgebung()
+        Kommandozeile("meier")
+        Bedienen(AddressOf Starten,
+            Schritt(Of ZENVATO.ObsaNor.GUI.Comm.Form1)(
+                Sub(f)
+                    Assert.Equal("Ethernet-Station 3000+ einrichten", Menue(f, "MSEth3000").Text)
+                    f.BeginInvoke(Sub() Menue(f, "MSInfo").PerformClick())
+                End Sub),
+            Schritt(Of ZENVATO.ObsaNor.GUI.Comm.InfoUeber)(
+                Sub(f)
+                    Assert.Equal("2.1.6.6", Feld(Of Label)(f, "LAVersion").Text)
+                    Klick(f, "PictureBox2")
+                End Sub),
+            Schritt(Of ZENVATO.ObsaNor.GUI.Comm.Form1)(
+                Sub(f) f.BeginInvoke(Sub() Menue(f, "MSEth3000").PerformClick())),
+            Schritt(Of ZENVATO.ObsaNor.GUI.Comm.lokalKonfig6000)(
+                Sub(f)
+                    Assert.NotEqual("", Feld(Of TextBox)(f, "TBIpServer").Text)
+                    f.Close()
+                End Sub),
+            Schritt(Of ZENVATO.ObsaNor.GUI.Comm.Form1)(Sub(f) f.Close()))
     End Sub
 End Class
