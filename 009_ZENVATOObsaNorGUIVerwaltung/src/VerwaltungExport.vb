@@ -1,5 +1,5 @@
 Imports System.IO
-Imports ZENVATO.ObsaNor.DLL.All.ganz_global
+Imports ZENVATO.ObsaNor.GUI.Verwaltung.ganz_global
 Imports ZENVATO.ObsaNor.DLL.Util
 
 Public Class VerwaltungExport
@@ -117,7 +117,7 @@ Public Class VerwaltungExport
             Case "230"
                 hauptdatenquelle = "SMA"
             Case "220"
-                hauptdatenquelle = "KontrollPunkte"
+                hauptdatenquelle = "Kontrollpunkte"
             Case "210"
                 hauptdatenquelle = "Kunden"
             Case "240"
