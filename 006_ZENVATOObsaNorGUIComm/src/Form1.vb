@@ -197,7 +197,6 @@ Public Class Form1
     End Sub
 
     Private Sub TSBSpeichern_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles TSBSpeichern.Click
-        Dim sql As String
         If Trim(TBBezeichnung.Text) = "" Then
             MsgBox(ueberSetz.GetString("fehltBezeichnung"), MsgBoxStyle.Exclamation)
             Exit Sub
@@ -210,17 +209,15 @@ Public Class Form1
             MsgBox(ueberSetz.GetString("fehltAnschluss"), MsgBoxStyle.Exclamation)
             Exit Sub
         End If
+        aktdb.db_oeffnen()
         If aktGuid = "" Then
             aktGuid = Guid.NewGuid.ToString
-            sql = "insert into kommunikationsschema (guid, bezeichnung, modell, anschluss, passiv, nachverbuchungskz, gestartetam, beendetam) values ('" &
-                aktGuid & "', '" & sqlText(Trim(TBBezeichnung.Text)) & "', '" & sqlText(CBArt.Text) & "', '" & sqlText(Trim(CBAnschluss.Text)) & "', 0, 0, " &
-                machSQLDatum(CDate("01.01.1900 00:00"), aktdb.Art) & ", " & machSQLDatum(CDate("01.01.1900 00:00"), aktdb.Art) & ")"
+            aktdb.db_schreib("insert into kommunikationsschema (guid, bezeichnung, modell, anschluss, passiv, nachverbuchungskz, gestartetam, beendetam) values (?, ?, ?, ?, 0, 0, ?, ?)",
+                aktGuid, Trim(TBBezeichnung.Text), CBArt.Text, Trim(CBAnschluss.Text), New Date(1900, 1, 1), New Date(1900, 1, 1))
         Else
-            sql = "update kommunikationsschema set bezeichnung = '" & sqlText(Trim(TBBezeichnung.Text)) & "', modell = '" & sqlText(CBArt.Text) &
-                "', anschluss = '" & sqlText(Trim(CBAnschluss.Text)) & "' where guid = '" & sqlText(aktGuid) & "'"
+            aktdb.db_schreib("update kommunikationsschema set bezeichnung = ?, modell = ?, anschluss = ? where guid = ?",
+                Trim(TBBezeichnung.Text), CBArt.Text, Trim(CBAnschluss.Text), aktGuid)
         End If
-        aktdb.db_oeffnen()
-        aktdb.db_schreib(sql)
         aktHistorie.Eintrag("Kommunikationsschema gespeichert: " & TBBezeichnung.Text)
         liesSchemata()
     End Sub
@@ -233,7 +230,7 @@ Public Class Form1
         End If
         If MsgBox(ueberSetz.GetString("wirklichLoeschen"), MsgBoxStyle.YesNo Or MsgBoxStyle.Question) <> MsgBoxResult.Yes Then Exit Sub
         aktdb.db_oeffnen()
-        aktdb.db_schreib("delete from kommunikationsschema where guid = '" & sqlText(aktGuid) & "'")
+        aktdb.db_schreib("delete from kommunikationsschema where guid = ?", aktGuid)
         aktHistorie.Eintrag("Kommunikationsschema gelöscht: " & TBBezeichnung.Text)
         neuesSchema()
         liesSchemata()
@@ -280,7 +277,7 @@ Public Class Form1
         laufend.Remove(guid)
         aktHistorie.Eintrag(ueberSetz.GetString("endeProzess") & " " & guid)
         liesSchemata()
-        aktdb.int_einlesen("select modell from kommunikationsschema where guid = '" & sqlText(guid) & "'", False)
+        aktdb.int_einlesen("select modell from kommunikationsschema where guid = ?", False, guid)
         If aktdb.Ergebnis.Tables(0).Rows.Count < 1 Then Exit Sub
         If Trim(aktdb.Ergebnis.Tables(0).Rows(0).Item(0)) <> ueberSetz.GetString("Modell3000GSM") Then Exit Sub
         austauschWert = ""
@@ -312,11 +309,6 @@ Public Class Form1
         Dim info As New InfoUeber
         info.ShowDialog()
     End Sub
-
-    ''' <summary>Hochkommas für SQL verdoppeln (wie Kommunikation)</summary>
-    Private Function sqlText(ByVal wert As String) As String
-        Return Replace(wert, "'", "''")
-    End Function
 
 #Region "Tastatur Steuerung"
     Private Sub eintragenHotKey()
