@@ -525,4 +525,21 @@ Public Class CommProgrammTests
                 End Sub),
             Schritt(Of ZENVATO.ObsaNor.GUI.Comm.Form1)(Sub(f) f.Close()))
     End Sub
+
+    <Fact>
+    Public Sub Zuordnung_legt_Fehler_fuer_SMA_Ereignis_und_Kontrollpunkt_an()
+        Dim db As DLL.DB.CDB = NeueCommUmgebung()
+        Stammdaten(db, "778877")
+        db.db_schreib("insert into sma (guid, name, vorname, angezeigtenummer, chipnummer, gueltigvon, gueltigbis) values ('s1', 'Muster', 'Max', '1', '0013000001', '2020-01-01 00:00', '2020-12-31 23:59')")
+        db.db_schreib("insert into kontrollpunkte (guid, bezeichnung, kundenzuordnung, chipnummer, angezeigtenummer, gueltigvon, gueltigbis) values ('kp2', 'Alt', 'k1', '0000C0FFEE', '2', '2020-01-01 00:00', '2020-12-31 23:59')")
+        ' abgelaufener SMA, bekannter Kontrollpunkt, unbekanntes Ereignis, abgelaufener Kontrollpunkt
+        File.WriteAllText(Wurzel & "regeln.800", "1A03010A1E00" & "010013000001" & "010000A1B2C3" & "010014000009" & "010000C0FFEE")
+        LesenUeberSchema(7, Wurzel & "regeln.800")
+        db.int_einlesen("select fehlerart from fehlerverwaltung order by fehlerart")
+        Dim codes As String() = db.Ergebnis.Tables(0).Rows.Cast(Of DataRow).Select(Function(r) CStr(r(0))).ToArray()
+        Assert.Equal({"11", "22", "31"}, codes)
+        Assert.Equal("3", Wert(db, "select count(*) from buchungenII"))
+        ' der bekannte Kontrollpunkt mit dem SMA davor; die Datei (Kollektor 778877) wird nachverbucht
+        Assert.Equal("kp1 s1 1", Wert(db, "select concat(kontrollpunkt, ' ', sma, ' ', verbuchkz) from buchungen"))
+    End Sub
 End Class
