@@ -97,42 +97,42 @@ Partial Class Form1
         '
         'TSBNeu
         '
-        Me.TSBNeu.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
+        Me.TSBNeu.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.ImageAndText
         Me.TSBNeu.Image = Global.ZENVATO.ObsaNor.GUI.Comm.My.Resources.Resources.File_New
         Me.TSBNeu.Name = "TSBNeu"
         resources.ApplyResources(Me.TSBNeu, "TSBNeu")
         '
         'TSBSpeichern
         '
-        Me.TSBSpeichern.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
+        Me.TSBSpeichern.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.ImageAndText
         Me.TSBSpeichern.Image = Global.ZENVATO.ObsaNor.GUI.Comm.My.Resources.Resources.File_Save
         Me.TSBSpeichern.Name = "TSBSpeichern"
         resources.ApplyResources(Me.TSBSpeichern, "TSBSpeichern")
         '
         'TSBLoeschen
         '
-        Me.TSBLoeschen.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
+        Me.TSBLoeschen.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.ImageAndText
         Me.TSBLoeschen.Image = Global.ZENVATO.ObsaNor.GUI.Comm.My.Resources.Resources.Edit_Delete
         Me.TSBLoeschen.Name = "TSBLoeschen"
         resources.ApplyResources(Me.TSBLoeschen, "TSBLoeschen")
         '
         'TSBAktualisieren
         '
-        Me.TSBAktualisieren.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
+        Me.TSBAktualisieren.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.ImageAndText
         Me.TSBAktualisieren.Image = Global.ZENVATO.ObsaNor.GUI.Comm.My.Resources.Resources.BrowserRefresh
         Me.TSBAktualisieren.Name = "TSBAktualisieren"
         resources.ApplyResources(Me.TSBAktualisieren, "TSBAktualisieren")
         '
         'TSBStarten
         '
-        Me.TSBStarten.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
+        Me.TSBStarten.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.ImageAndText
         Me.TSBStarten.Image = Global.ZENVATO.ObsaNor.GUI.Comm.My.Resources.Resources.verbindung
         Me.TSBStarten.Name = "TSBStarten"
         resources.ApplyResources(Me.TSBStarten, "TSBStarten")
         '
         'TSBTrennen
         '
-        Me.TSBTrennen.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
+        Me.TSBTrennen.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.ImageAndText
         Me.TSBTrennen.Image = Global.ZENVATO.ObsaNor.GUI.Comm.My.Resources.Resources.abbau
         Me.TSBTrennen.Name = "TSBTrennen"
         resources.ApplyResources(Me.TSBTrennen, "TSBTrennen")
@@ -140,7 +140,7 @@ Partial Class Form1
         'TSBUhr
         '
         Me.TSBUhr.CheckOnClick = True
-        Me.TSBUhr.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
+        Me.TSBUhr.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.ImageAndText
         Me.TSBUhr.Image = Global.ZENVATO.ObsaNor.GUI.Comm.My.Resources.Resources.Clock
         Me.TSBUhr.Name = "TSBUhr"
         resources.ApplyResources(Me.TSBUhr, "TSBUhr")
