@@ -481,24 +481,43 @@ Public Class CommProgrammTests
         Assert.Equal("0", Wert(db, "select count(*) from kommunikationsschema"))
     End Sub
 
-    <Fact>
-    Public Sub Serieller_Kollektor_liest_und_die_Uhr_wird_beim_Schliessen_gestellt()
-        Dim db As DLL.DB.CDB = NeueCommUmgebung()
-        Stammdaten(db, "K123")
+    ''' <summary>liest über ein Schema Modell 800 vom Kollektor-Stand-in an einer pty, der antwort sendet</summary>
+    Private Shared Sub SeriellUeberSchema(antwort As String)
         Dim ordner As String = Path.GetFullPath(Wurzel & "seriell")
         Directory.CreateDirectory(ordner)
-        File.WriteAllText(Path.Combine(ordner, "antwort.txt"), "K123;1A03010A1E00050000A1B2C3FF")
+        File.WriteAllText(Path.Combine(ordner, "antwort.txt"), antwort)
         Dim p As Process = Process.Start(New ProcessStartInfo("socat", "pty,raw,echo=0,link=" & ordner & "/tty ""EXEC:python3 " &
             Path.Combine(Stubs, "collector", "kollektor.py") & " " & ordner & "/antwort.txt " & ordner & "/uhr.txt""") With {.UseShellExecute = False})
         Try
             Assert.True(Warten(Function() File.Exists(ordner & "/tty"), 5))
             LesenUeberSchema(0, ordner & "/tty")
-            Assert.Equal("kp1", Wert(db, "select kontrollpunkt from buchungen"))
-            Assert.Equal("K123", Wert(db, "select erfassungsgeraet from buchungen"))
-            Assert.Matches("^\d{12}\n$", Inhalt(ordner & "/uhr.txt"))
         Finally
             If Not p.HasExited Then p.Kill()
         End Try
+    End Sub
+
+    <Fact>
+    Public Sub Serieller_Kollektor_liest_und_die_Uhr_wird_beim_Schliessen_gestellt()
+        Dim db As DLL.DB.CDB = NeueCommUmgebung()
+        Stammdaten(db, "K123")
+        SeriellUeberSchema("K123;1A03010A1E00050000A1B2C3FF")
+        Assert.Equal("kp1", Wert(db, "select kontrollpunkt from buchungen"))
+        Assert.Equal("K123", Wert(db, "select erfassungsgeraet from buchungen"))
+        Assert.Matches("^\d{12}\n$", Inhalt(Wurzel & "seriell/uhr.txt"))
+    End Sub
+
+    <Fact>
+    Public Sub Unbekannter_und_inaktiver_Kollektor_gehen_nach_buchungenII()
+        Dim db As DLL.DB.CDB = NeueCommUmgebung()
+        Stammdaten(db, "K123")
+        db.db_schreib("update erfassungsgeraete set aktiv = 0")
+        SeriellUeberSchema("K123;1A03010A1E00050000A1B2C3FF")
+        Assert.Equal("42", Wert(db, "select fehlerart from fehlerverwaltung"))
+        SeriellUeberSchema("K999;1A03010A1E00050000A1B2C3FF")
+        Assert.Equal("2", Wert(db, "select count(*) from fehlerverwaltung"))
+        Assert.Equal("1", Wert(db, "select count(*) from fehlerverwaltung where fehlerart = 41"))
+        Assert.Equal("0", Wert(db, "select count(*) from buchungen"))
+        Assert.Equal("2", Wert(db, "select count(*) from buchungenII"))
     End Sub
 
     <Fact>
