@@ -561,4 +561,22 @@ Public Class CommProgrammTests
         ' der bekannte Kontrollpunkt mit dem SMA davor; die Datei (Kollektor 778877) wird nachverbucht
         Assert.Equal("kp1 s1 1", Wert(db, "select concat(kontrollpunkt, ' ', sma, ' ', verbuchkz) from buchungen"))
     End Sub
+
+    <Fact>
+    Public Sub Route_wird_an_Start_und_Endchip_erkannt_und_geprueft()
+        Dim db As DLL.DB.CDB = NeueCommUmgebung()
+        Stammdaten(db, "K123")
+        db.db_schreib("insert into kontrollpunkte (guid, bezeichnung, kundenzuordnung, chipnummer, angezeigtenummer, gueltigvon, gueltigbis) values ('kp2', 'Halle', 'k1', '0000C0FFEE', '2', '2026-01-01 00:00', '2026-12-31 23:59')")
+        db.db_schreib("insert into kontrollpunkte (guid, bezeichnung, kundenzuordnung, chipnummer, angezeigtenummer, gueltigvon, gueltigbis) values ('kp3', 'Lager', 'k1', '0000BEEF00', '3', '2026-01-01 00:00', '2026-12-31 23:59')")
+        db.db_schreib("insert into routenkopf (guid, nummer, bezeichnung, startchip, endchip, reihenfolge, gueltigvon, gueltigbis) values ('R1', 1, 'Runde', 'kp1', 'kp2', 1, '2026-01-01 00:00', '2026-12-31 23:59')")
+        db.db_schreib("insert into routendetails (routenguid, guid, position, kontrollpunkt, anzahl, zeitfenster, zeitfenstervon, zeitfensterbis) values ('R1', 'd1', 1, 'kp1', 1, 0, 0, 0)")
+        db.db_schreib("insert into routendetails (routenguid, guid, position, kontrollpunkt, anzahl, zeitfenster, zeitfenstervon, zeitfensterbis) values ('R1', 'd2', 2, 'kp3', 1, 0, 0, 0)")
+        db.db_schreib("insert into routendetails (routenguid, guid, position, kontrollpunkt, anzahl, zeitfenster, zeitfenstervon, zeitfensterbis) values ('R1', 'd3', 3, 'kp2', 1, 0, 0, 0)")
+        ' Start kp1, Ende kp2: kp3 dazwischen fehlt (Reihenfolge 73; Anzahl 74, je Buchung der Route geprüft)
+        SeriellUeberSchema("K123;1A03010A1E00" & "010000A1B2C3" & "010000C0FFEE")
+        db.int_einlesen("select kontrollpunkt, route, routenbeginn from buchungen order by datumuhrzeit")
+        Assert.Equal({"kp1 R1 True", "kp2 R1 0"}, db.Ergebnis.Tables(0).Rows.Cast(Of DataRow).Select(Function(r) CStr(r(0)) & " " & CStr(r(1)) & " " & CStr(r(2))).ToArray())
+        db.int_einlesen("select fehlerart, routenzuordnung from fehlerverwaltung order by fehlerart")
+        Assert.Equal({"73 R1", "74 R1", "74 R1"}, db.Ergebnis.Tables(0).Rows.Cast(Of DataRow).Select(Function(r) CStr(r(0)) & " " & CStr(r(1))).ToArray())
+    End Sub
 End Class
