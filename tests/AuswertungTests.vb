@@ -80,7 +80,7 @@ Public Module AuswertungUmgebung
         For Each alt As String In Berichte()
             File.Delete(alt)
         Next
-        AuswertungUmgebung.Klick(formular, "PictureBox1")
+        Klick(formular, "PictureBox1")
         Return Berichte().Length
     End Function
 
@@ -104,15 +104,6 @@ Public Module AuswertungUmgebung
             Assert.Equal(1, db.betroffeneSaetze)
         Next
     End Sub
-
-    Public Sub Klick(formular As Form, name As String)
-        Dim ctl As Control = formular.Controls.Find(name, True)(0)
-        GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(ctl, {EventArgs.Empty})
-    End Sub
-
-    Public Function Feld(Of T As Control)(formular As Form, name As String) As T
-        Return CType(formular.Controls.Find(name, True)(0), T)
-    End Function
 
     ''' <summary>
     ''' nimmt die Beenden-Nachrichten aus der Warteschlange, die Application.Exit und ExitThread (Form1.ende_gelaende)
@@ -186,9 +177,9 @@ Public Class AuswertungStartTests
         Using d As New Dialoge()
             Modal(New anmeldung, Sub(f)
                                      For Each eingabe In {({"wache", "falsch"}), ({"niemand", "geheim"}), ({"admin", "falsch"}), ({"wache", "geheim"})}
-                                         AuswertungUmgebung.Feld(Of TextBox)(f, "TBAnmeldung").Text = eingabe(0)
-                                         AuswertungUmgebung.Feld(Of TextBox)(f, "TBPwd").Text = eingabe(1)
-                                         AuswertungUmgebung.Klick(f, "PictureBox1")
+                                         Feld(Of TextBox)(f, "TBAnmeldung").Text = eingabe(0)
+                                         Feld(Of TextBox)(f, "TBPwd").Text = eingabe(1)
+                                         Klick(f, "PictureBox1")
                                      Next
                                  End Sub)
             Assert.Equal({"Das Passwort ist falsch.", "Dieser Benutzer ist nicht bekannt.", "Das Passwort ist falsch."}, d.Texte.ToArray)
@@ -197,9 +188,9 @@ Public Class AuswertungStartTests
         Assert.Equal("wache", globalVerwaltung.aktUser.Anmeldung)
         globalVerwaltung.aktUser = New CBenutzer With {.DatenBank = db}
         Modal(New anmeldung, Sub(f)
-                                 AuswertungUmgebung.Feld(Of TextBox)(f, "TBAnmeldung").Text = "admin"
-                                 AuswertungUmgebung.Feld(Of TextBox)(f, "TBPwd").Text = "custom"
-                                 AuswertungUmgebung.Klick(f, "PictureBox1")
+                                 Feld(Of TextBox)(f, "TBAnmeldung").Text = "admin"
+                                 Feld(Of TextBox)(f, "TBPwd").Text = "custom"
+                                 Klick(f, "PictureBox1")
                              End Sub)
         Assert.Equal("admin", globalVerwaltung.aktUser.Anmeldung)
     End Sub

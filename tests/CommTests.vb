@@ -318,14 +318,6 @@ Public Module CommBedienung
         Return f.MainMenuStrip.Items.OfType(Of ToolStripMenuItem).SelectMany(Function(m) m.DropDownItems.OfType(Of ToolStripMenuItem)).Single(Function(m) m.Name = name)
     End Function
 
-    Public Sub Knopf(f As Form, name As String)
-        For Each leiste As ToolStrip In f.Controls.OfType(Of ToolStrip)()
-            If leiste.Items.ContainsKey(name) Then leiste.Items(name).PerformClick() : Exit Sub
-        Next
-        Dim c As Control = f.Controls.Find(name, True).Single()
-        GetType(Control).GetMethod("OnClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(c, {EventArgs.Empty})
-    End Sub
-
     ''' <summary>Kommandozeile des Comm-Programms (My.Application.CommandLineArgs) im Testprozess</summary>
     Public Sub Kommandozeile(ParamArray argumente As String())
         Dim projekt As Type = GetType(ZENVATO.ObsaNor.GUI.Comm.Form1).Assembly.GetType("ZENVATO.ObsaNor.GUI.Comm.My.MyProject")
@@ -359,10 +351,10 @@ Public Class CommProgrammTests
     End Function
 
     Private Shared Sub Eintragen(f As Form, bezeichnung As String, modell As Integer, anschluss As String)
-        AuswertungUmgebung.Feld(Of TextBox)(f, "TBBezeichnung").Text = bezeichnung
-        AuswertungUmgebung.Feld(Of ComboBox)(f, "CBArt").SelectedIndex = modell
-        AuswertungUmgebung.Feld(Of ComboBox)(f, "CBAnschluss").Text = anschluss
-        Knopf(f, "TSBSpeichern")
+        Feld(Of TextBox)(f, "TBBezeichnung").Text = bezeichnung
+        Feld(Of ComboBox)(f, "CBArt").SelectedIndex = modell
+        Feld(Of ComboBox)(f, "CBAnschluss").Text = anschluss
+        Klick(f, "TSBSpeichern")
     End Sub
 
     <Fact>
@@ -373,29 +365,29 @@ Public Class CommProgrammTests
         Using d As New Dialoge("OK", "OK", "OK", "No", "Yes")
             Bedienen(AddressOf Starten, Schritt(Of ZENVATO.ObsaNor.GUI.Comm.Form1)(
                 Sub(f)
-                    Assert.Equal(modelle, AuswertungUmgebung.Feld(Of ComboBox)(f, "CBArt").Items.Cast(Of String).ToArray())
+                    Assert.Equal(modelle, Feld(Of ComboBox)(f, "CBArt").Items.Cast(Of String).ToArray())
                     For i As Integer = 0 To 8
-                        Knopf(f, "TSBNeu")
+                        Klick(f, "TSBNeu")
                         Eintragen(f, "Schema " & i, i, "Anschluss " & i)
                     Next
                     Assert.Equal(9, Schemata(db).Length)
                     Assert.Equal("Schema 4|Modell 3000 GSM|Anschluss 4", Schemata(db)(4))
                     ' ändern: Zeile 2 der Liste
                     f.GetType.GetMethod("zeigeSchema").Invoke(f, {2})
-                    Assert.Equal("Schema 2", AuswertungUmgebung.Feld(Of TextBox)(f, "TBBezeichnung").Text)
+                    Assert.Equal("Schema 2", Feld(Of TextBox)(f, "TBBezeichnung").Text)
                     Eintragen(f, "Schema 2b", 7, "/daten/a.800")
                     Assert.Equal("Schema 2b|Datei|/daten/a.800", Schemata(db)(2))
                     ' Pflichtfelder
-                    Knopf(f, "TSBNeu")
+                    Klick(f, "TSBNeu")
                     Eintragen(f, "", 0, "COM1")
                     Eintragen(f, "X", -1, "COM1")
                     Eintragen(f, "X", 0, "")
                     Assert.Equal(9, Schemata(db).Length)
                     ' löschen: erst Nein, dann Ja
                     f.GetType.GetMethod("zeigeSchema").Invoke(f, {0})
-                    Knopf(f, "TSBLoeschen")
+                    Klick(f, "TSBLoeschen")
                     Assert.Equal(9, Schemata(db).Length)
-                    Knopf(f, "TSBLoeschen")
+                    Klick(f, "TSBLoeschen")
                     Assert.Equal(8, Schemata(db).Length)
                     Assert.DoesNotContain("Schema 0|Modell 800|Anschluss 0", Schemata(db))
                     f.Close()
@@ -415,15 +407,15 @@ Public Class CommProgrammTests
             Bedienen(AddressOf Starten,
                 Schritt(Of ZENVATO.ObsaNor.GUI.Comm.anmeldung)(
                     Sub(f)
-                        AuswertungUmgebung.Feld(Of TextBox)(f, "TBAnmeldung").Text = "meier"
-                        AuswertungUmgebung.Feld(Of TextBox)(f, "TBPwd").Text = "falsch"
-                        Knopf(f, "PictureBox1")
-                        AuswertungUmgebung.Feld(Of TextBox)(f, "TBAnmeldung").Text = "mueller"
-                        Knopf(f, "PictureBox1")
+                        Feld(Of TextBox)(f, "TBAnmeldung").Text = "meier"
+                        Feld(Of TextBox)(f, "TBPwd").Text = "falsch"
+                        Klick(f, "PictureBox1")
+                        Feld(Of TextBox)(f, "TBAnmeldung").Text = "mueller"
+                        Klick(f, "PictureBox1")
                         Assert.True(f.Visible)
-                        AuswertungUmgebung.Feld(Of TextBox)(f, "TBAnmeldung").Text = "meier"
-                        AuswertungUmgebung.Feld(Of TextBox)(f, "TBPwd").Text = "geheim"
-                        Knopf(f, "PictureBox1")
+                        Feld(Of TextBox)(f, "TBAnmeldung").Text = "meier"
+                        Feld(Of TextBox)(f, "TBPwd").Text = "geheim"
+                        Klick(f, "PictureBox1")
                     End Sub),
                 Schritt(Of ZENVATO.ObsaNor.GUI.Comm.Form1)(Sub(f) f.Close()))
             Assert.Equal({"Das Passwort ist falsch.", "Die Anmeldung ist unbekannt."}, d.Texte.ToArray())
@@ -448,7 +440,7 @@ Public Class CommProgrammTests
                 Sub(f)
                     Eintragen(f, "Lesen", modell, anschluss)
                     f.GetType.GetMethod("zeigeSchema").Invoke(f, {0})
-                    Knopf(f, "TSBStarten")
+                    Klick(f, "TSBStarten")
                     Assert.True(Warten(Function() Application.OpenForms.OfType(Of ZENVATO.ObsaNor.GUI.Comm.Kommunikation).Any()))
                     Assert.True(Warten(Function() Not Application.OpenForms.OfType(Of ZENVATO.ObsaNor.GUI.Comm.Kommunikation).Any(), 60))
                     f.Close()
@@ -532,14 +524,14 @@ Public Class CommProgrammTests
                 End Sub),
             Schritt(Of ZENVATO.ObsaNor.GUI.Comm.InfoUeber)(
                 Sub(f)
-                    Assert.Equal("2.1.6.6", AuswertungUmgebung.Feld(Of Label)(f, "LAVersion").Text)
-                    Knopf(f, "PictureBox2")
+                    Assert.Equal("2.1.6.6", Feld(Of Label)(f, "LAVersion").Text)
+                    Klick(f, "PictureBox2")
                 End Sub),
             Schritt(Of ZENVATO.ObsaNor.GUI.Comm.Form1)(
                 Sub(f) f.BeginInvoke(Sub() Menue(f, "MSEth3000").PerformClick())),
             Schritt(Of ZENVATO.ObsaNor.GUI.Comm.lokalKonfig6000)(
                 Sub(f)
-                    Assert.NotEqual("", AuswertungUmgebung.Feld(Of TextBox)(f, "TBIpServer").Text)
+                    Assert.NotEqual("", Feld(Of TextBox)(f, "TBIpServer").Text)
                     f.Close()
                 End Sub),
             Schritt(Of ZENVATO.ObsaNor.GUI.Comm.Form1)(Sub(f) f.Close()))

@@ -38,21 +38,11 @@ Friend Module VerwaltungHilfe
         Return f
     End Function
 
-    ''' <summary>ein Klick auf ein Bild, wie der Benutzer ihn macht</summary>
-    Public Sub Klick(c As Control)
-        GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {EventArgs.Empty})
-        Application.DoEvents()
-    End Sub
-
     Public Sub Doppelklick(dgv As DataGridView, zeile As Integer)
         dgv.CurrentCell = dgv.Rows(zeile).Cells(dgv.Columns.Cast(Of DataGridViewColumn).First(Function(s) s.Visible).Index)
         GetType(Control).GetMethod("OnDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(dgv, {EventArgs.Empty})
         Application.DoEvents()
     End Sub
-
-    Public Function Feld(f As Form, name As String) As Control
-        Return f.Controls.Find(name, True).First
-    End Function
 End Module
 
 <Collection("Datenwurzel")>
@@ -91,16 +81,16 @@ Public Class VerwaltungStartTests
         V.globalVerwaltung.aktUser = New CBenutzer With {.DatenBank = db}
         Dim f = Zeige(New V.anmeldung)
         Dim pruefen = Sub() f.GetType.GetMethod("pruefungAnmeldung", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, Nothing)
-        VerwaltungHilfe.Feld(f, "TBAnmeldung").Text = "admin"
-        VerwaltungHilfe.Feld(f, "TBPwd").Text = "falsch"
+        Feld(f, "TBAnmeldung").Text = "admin"
+        Feld(f, "TBPwd").Text = "falsch"
         Using d As New Dialoge("OK")
             pruefen()
-            VerwaltungHilfe.Feld(f, "TBAnmeldung").Text = "gast"
+            Feld(f, "TBAnmeldung").Text = "gast"
             pruefen()
             Assert.Equal({"FalschesPasswort", "FalscheAnmeldung"}.Select(Function(k) V.globalVerwaltung.ueberSetz.GetString(k)), d.Texte)
         End Using
-        VerwaltungHilfe.Feld(f, "TBAnmeldung").Text = "wache"
-        VerwaltungHilfe.Feld(f, "TBPwd").Text = "geheim"
+        Feld(f, "TBAnmeldung").Text = "wache"
+        Feld(f, "TBPwd").Text = "geheim"
         pruefen()
         Assert.True(V.globalVerwaltung.aktUser.Angemeldet)
         Assert.True(f.IsDisposed Or Not f.Visible)
@@ -113,18 +103,18 @@ Public Class VerwaltungKundenTests
     Public Sub Kunde_neu_speichern_aendern_loeschen()
         Dim db As CDB = Start()
         Dim f = Zeige(New V.VerwaltungKunden)
-        VerwaltungHilfe.Klick(VerwaltungHilfe.Feld(f, "PBNeu"))
-        VerwaltungHilfe.Feld(f, "TBKundenNummer").Text = "100"
-        VerwaltungHilfe.Feld(f, "TBBezeichnung").Text = "Museum"
-        VerwaltungHilfe.Feld(f, "TBOrt").Text = "Bonn"
-        VerwaltungHilfe.Klick(VerwaltungHilfe.Feld(f, "PBSpeichern"))
+        Klick(Feld(f, "PBNeu"))
+        Feld(f, "TBKundenNummer").Text = "100"
+        Feld(f, "TBBezeichnung").Text = "Museum"
+        Feld(f, "TBOrt").Text = "Bonn"
+        Klick(Feld(f, "PBSpeichern"))
         Assert.Equal("Bonn", Wert(db, "select ort from kunden where kundennummer = '100'"))
-        Dim dgv = CType(VerwaltungHilfe.Feld(f, "DGVKunden"), DataGridView)
+        Dim dgv = CType(Feld(f, "DGVKunden"), DataGridView)
         Assert.Equal(1, dgv.Rows.Cast(Of DataGridViewRow).Count(Function(z) Not z.IsNewRow))
         Doppelklick(dgv, 0)
-        Assert.Equal("Museum", VerwaltungHilfe.Feld(f, "TBBezeichnung").Text)
-        VerwaltungHilfe.Feld(f, "TBBezeichnung").Text = "Rathaus"
-        VerwaltungHilfe.Klick(VerwaltungHilfe.Feld(f, "PBSpeichern"))
+        Assert.Equal("Museum", Feld(f, "TBBezeichnung").Text)
+        Feld(f, "TBBezeichnung").Text = "Rathaus"
+        Klick(Feld(f, "PBSpeichern"))
         Assert.Equal("Rathaus", Wert(db, "select bezeichnung from kunden where kundennummer = '100'"))
         Dim kunde As String = Wert(db, "select guid from kunden")
         db.db_schreib("insert into kontrollpunkte (guid, bezeichnung, kundenzuordnung, chipnummer) values ('kp1', 'Tor', '" & kunde & "', 'C1')")
@@ -132,7 +122,7 @@ Public Class VerwaltungKundenTests
         db.db_schreib("insert into fehlerverwaltung (guid, datumuhrzeit, fehlerart, buchung) values ('f1', '2026-01-01 10:00', 31, 'b1')")
         Doppelklick(dgv, 0)
         Using d As New Dialoge("Yes")
-            VerwaltungHilfe.Klick(VerwaltungHilfe.Feld(f, "PBLoeschen"))
+            Klick(Feld(f, "PBLoeschen"))
         End Using
         For Each tabelle As String In {"kunden", "kontrollpunkte", "buchungen", "fehlerverwaltung"}
             Assert.Equal("0", Wert(db, "select count(*) from " & tabelle))
@@ -145,7 +135,7 @@ Public Class VerwaltungKundenTests
         Dim db As CDB = Start("1")
         db.db_schreib("insert into kunden (guid, kundennummer, bezeichnung) values ('k1', '1', 'A')")
         Dim f = Zeige(New V.VerwaltungKunden)
-        Assert.False(VerwaltungHilfe.Feld(f, "PBNeu").Visible)
+        Assert.False(Feld(f, "PBNeu").Visible)
         f.Close()
     End Sub
 End Class
@@ -163,18 +153,18 @@ Public Class VerwaltungErfassungsgeraetTests
         db.db_schreib("insert into fehlerverwaltung (guid, datumuhrzeit, fehlerart, buchungII) values ('f1', '2026-01-01 10:00', 41, 'b1')")
         db.db_schreib("insert into fehlerverwaltung (guid, datumuhrzeit, fehlerart, buchungII) values ('f2', '2026-01-01 10:00', 32, 'b9')")
         Dim f = Zeige(New V.VerwaltungErfassungsgeraet)
-        VerwaltungHilfe.Klick(VerwaltungHilfe.Feld(f, "PBNeu"))
-        VerwaltungHilfe.Feld(f, "TBSeriennummer").Text = "4711"
-        VerwaltungHilfe.Feld(f, "CBModell").Text = V.globalVerwaltung.ueberSetz.GetString("ESModell3000")
+        Klick(Feld(f, "PBNeu"))
+        Feld(f, "TBSeriennummer").Text = "4711"
+        Feld(f, "CBModell").Text = V.globalVerwaltung.ueberSetz.GetString("ESModell3000")
         Using d As New Dialoge("1", "OK")
-            CType(VerwaltungHilfe.Feld(f, "CBXaktiviert"), CheckBox).Checked = True
+            CType(Feld(f, "CBXaktiviert"), CheckBox).Checked = True
             Assert.Equal(V.globalVerwaltung.ueberSetz.GetString("PinFalsch"), d.Texte.Last)
         End Using
-        Assert.False(CType(VerwaltungHilfe.Feld(f, "CBXaktiviert"), CheckBox).Checked)
+        Assert.False(CType(Feld(f, "CBXaktiviert"), CheckBox).Checked)
         Using d As New Dialoge(V.globalVerwaltung.berechnePin("4711"))
-            CType(VerwaltungHilfe.Feld(f, "CBXaktiviert"), CheckBox).Checked = True
+            CType(Feld(f, "CBXaktiviert"), CheckBox).Checked = True
         End Using
-        VerwaltungHilfe.Klick(VerwaltungHilfe.Feld(f, "PBSpeichern"))
+        Klick(Feld(f, "PBSpeichern"))
         Assert.Equal("1", Wert(db, "select aktiv from erfassungsgeraete where seriennummer = '4711'"))
         Assert.Equal("4", Wert(db, "select modell from erfassungsgeraete where seriennummer = '4711'"))
         Assert.Equal("C1", Wert(db, "select kontrollpunkt from buchungen where guid = 'b1'"))
@@ -191,7 +181,7 @@ Public Class VerwaltungErfassungsgeraetTests
         Dim db As CDB = Start("1")
         db.db_schreib("insert into erfassungsgeraete values ('1', 1, 4)")
         Dim f = Zeige(New V.VerwaltungErfassungsgeraet)
-        Assert.False(VerwaltungHilfe.Feld(f, "PBNeu").Visible)
+        Assert.False(Feld(f, "PBNeu").Visible)
         f.Close()
     End Sub
 End Class
@@ -236,17 +226,17 @@ Public Class VerwaltungFehlerTests
     Public Sub Liste_nach_Zeitraum_und_Art()
         Dim db As CDB = Start()
         Dim f = Fehlerliste(db)
-        Dim dgv = CType(VerwaltungHilfe.Feld(f, "DGVFehler"), DataGridView)
+        Dim dgv = CType(Feld(f, "DGVFehler"), DataGridView)
         Dim zeilen = Function() dgv.Rows.Cast(Of DataGridViewRow).Where(Function(z) Not z.IsNewRow).Select(Function(z) CStr(z.Cells(0).Value)).ToArray
         Assert.Equal({"f2", "f1"}, zeilen())
         Assert.EndsWith("(73)", CStr(dgv.Rows(0).Cells(2).Value))
-        Dim art = CType(VerwaltungHilfe.Feld(f, "CBArt"), ComboBox)
+        Dim art = CType(Feld(f, "CBArt"), ComboBox)
         art.Text = art.Items.Cast(Of String).First(Function(t) t.EndsWith("(31)"))
-        VerwaltungHilfe.Klick(VerwaltungHilfe.Feld(f, "PBSpeichern"))
+        Klick(Feld(f, "PBSpeichern"))
         Assert.Equal({"f1"}, zeilen())
-        CType(VerwaltungHilfe.Feld(f, "DTPvon"), DateTimePicker).Value = Now.AddDays(-40)
+        CType(Feld(f, "DTPvon"), DateTimePicker).Value = Now.AddDays(-40)
         art.Text = ""
-        VerwaltungHilfe.Klick(VerwaltungHilfe.Feld(f, "PBSpeichern"))
+        Klick(Feld(f, "PBSpeichern"))
         Assert.Equal(3, zeilen().Length)
         f.Close()
     End Sub
@@ -256,17 +246,17 @@ Public Class VerwaltungFehlerTests
     Public Sub Routenfehler_oeffnet_die_Route()
         Dim db As CDB = Start()
         Dim f = Fehlerliste(db)
-        Dim dgv = CType(VerwaltungHilfe.Feld(f, "DGVFehler"), DataGridView)
+        Dim dgv = CType(Feld(f, "DGVFehler"), DataGridView)
         Dim nummer As String = ""
-        Using s As New Schliesser(Of V.VerwaltungRouten)(Sub(r) nummer = VerwaltungHilfe.Feld(r, "TBNummer").Text)
+        Using s As New Schliesser(Of V.VerwaltungRouten)(Sub(r) nummer = Feld(r, "TBNummer").Text)
             dgv.CurrentCell = dgv.Rows(0).Cells(1)
-            VerwaltungHilfe.Klick(VerwaltungHilfe.Feld(f, "PBRouten"))
+            Klick(Feld(f, "PBRouten"))
             Assert.NotNull(s.Gesehen)
         End Using
         Assert.Equal("7", nummer)
         Using d As New Dialoge("OK")
             dgv.CurrentCell = dgv.Rows(1).Cells(1)
-            VerwaltungHilfe.Klick(VerwaltungHilfe.Feld(f, "PBRouten"))
+            Klick(Feld(f, "PBRouten"))
             Assert.Equal({V.globalVerwaltung.ueberSetz.GetString("keineFehlerRoute")}, d.Texte)
         End Using
         f.Close()
@@ -290,40 +280,40 @@ Public Class VerwaltungRoutenTests
         db.db_schreib("insert into kontrollpunkte values ('kp2', 'Keller', '', 'C2', '2', '2020-01-01', '2050-01-01')")
         db.db_schreib("insert into kontrollpunkte values ('kp3', 'Dach', '', 'C3', '3', '2020-01-01', '2050-01-01')")
         Dim f = Zeige(New V.VerwaltungRouten)
-        VerwaltungHilfe.Klick(VerwaltungHilfe.Feld(f, "PBNeu"))
-        VerwaltungHilfe.Feld(f, "TBNummer").Text = "7"
-        VerwaltungHilfe.Feld(f, "TBBezeichnung").Text = "Nachtrunde"
-        VerwaltungHilfe.Feld(f, "CBStartChip").Text = "(1) Tor"
-        VerwaltungHilfe.Klick(VerwaltungHilfe.Feld(f, "PBSpeichern"))
+        Klick(Feld(f, "PBNeu"))
+        Feld(f, "TBNummer").Text = "7"
+        Feld(f, "TBBezeichnung").Text = "Nachtrunde"
+        Feld(f, "CBStartChip").Text = "(1) Tor"
+        Klick(Feld(f, "PBSpeichern"))
         Assert.Equal("kp1", Wert(db, "select startchip from routenkopf where nummer = 7"))
         Dim route As String = Wert(db, "select guid from routenkopf")
-        Dim dgvRoute = CType(VerwaltungHilfe.Feld(f, "DGVRoute"), DataGridView)
+        Dim dgvRoute = CType(Feld(f, "DGVRoute"), DataGridView)
         Doppelklick(dgvRoute, 0)
         Using s As New Schliesser(Of V.VerwaltungRoutenDetails)(
             Sub(r)
-                Dim dgv = CType(VerwaltungHilfe.Feld(r, "DGVDetails"), DataGridView)
-                Dim kp = CType(VerwaltungHilfe.Feld(r, "CBKontrollPunkt"), ComboBox)
+                Dim dgv = CType(Feld(r, "DGVDetails"), DataGridView)
+                Dim kp = CType(Feld(r, "CBKontrollPunkt"), ComboBox)
                 For Each i As Integer In {0, 1, 2}
-                    VerwaltungHilfe.Klick(VerwaltungHilfe.Feld(r, "PBNeu"))
+                    Klick(Feld(r, "PBNeu"))
                     kp.SelectedIndex = i
-                    VerwaltungHilfe.Klick(VerwaltungHilfe.Feld(r, "PBSpeichern"))
+                    Klick(Feld(r, "PBSpeichern"))
                 Next
                 Assert.Equal({"Tor", "Keller", "Dach"}, Zeilen(dgv).Select(Function(z) CStr(z.Cells(3).Value)))
                 dgv.CurrentCell = dgv.Rows(2).Cells(1)
-                VerwaltungHilfe.Klick(VerwaltungHilfe.Feld(r, "PBRauf"))
+                Klick(Feld(r, "PBRauf"))
                 Assert.Equal({"Tor", "Dach", "Keller"}, Zeilen(dgv).Select(Function(z) CStr(z.Cells(3).Value)))
                 Doppelklick(dgv, 1)
-                VerwaltungHilfe.Feld(r, "TBAnzahl").Text = "2"
-                CType(VerwaltungHilfe.Feld(r, "CBXZeitfenster"), CheckBox).Checked = True
-                CType(VerwaltungHilfe.Feld(r, "DTPZeitVon"), DateTimePicker).Value = Now.Date.AddHours(22)
-                CType(VerwaltungHilfe.Feld(r, "DTPZeitBis"), DateTimePicker).Value = Now.Date.AddHours(23).AddMinutes(30)
-                VerwaltungHilfe.Klick(VerwaltungHilfe.Feld(r, "PBSpeichern"))
+                Feld(r, "TBAnzahl").Text = "2"
+                CType(Feld(r, "CBXZeitfenster"), CheckBox).Checked = True
+                CType(Feld(r, "DTPZeitVon"), DateTimePicker).Value = Now.Date.AddHours(22)
+                CType(Feld(r, "DTPZeitBis"), DateTimePicker).Value = Now.Date.AddHours(23).AddMinutes(30)
+                Klick(Feld(r, "PBSpeichern"))
                 Doppelklick(dgv, 0)
                 Using d As New Dialoge("Yes")
-                    VerwaltungHilfe.Klick(VerwaltungHilfe.Feld(r, "PBLoeschen"))
+                    Klick(Feld(r, "PBLoeschen"))
                 End Using
             End Sub)
-            VerwaltungHilfe.Klick(VerwaltungHilfe.Feld(f, "PBRoutenDetails"))
+            Klick(Feld(f, "PBRoutenDetails"))
             Assert.NotNull(s.Gesehen)
         End Using
         Assert.Equal("Dach 1 2 True 1320 1410|Keller 2 1 False 0 0", String.Join("|", From z In Zeilen2(db, route) Select z))
@@ -332,21 +322,21 @@ Public Class VerwaltungRoutenTests
         Using b As New Bitmap(2, 2) : b.Save(bild, Imaging.ImageFormat.Png) : End Using
         Using s As New Schliesser(Of V.VerwaltungRoutenAnweisung)(
             Sub(a)
-                VerwaltungHilfe.Feld(a, "TBLage").Text = "hinter dem Lager"
-                VerwaltungHilfe.Feld(a, "TBAnweisung").Text = "Tür prüfen"
+                Feld(a, "TBLage").Text = "hinter dem Lager"
+                Feld(a, "TBAnweisung").Text = "Tür prüfen"
                 Using w As New Dateiwahl(bild.Replace("/", "\"))
-                    CType(VerwaltungHilfe.Feld(a, "Button1"), Button).PerformClick()
+                    CType(Feld(a, "Button1"), Button).PerformClick()
                 End Using
-                VerwaltungHilfe.Klick(VerwaltungHilfe.Feld(a, "PBSpeichern"))
+                Klick(Feld(a, "PBSpeichern"))
             End Sub)
-            VerwaltungHilfe.Klick(VerwaltungHilfe.Feld(f, "PBAnweisung"))
+            Klick(Feld(f, "PBAnweisung"))
             Assert.NotNull(s.Gesehen)
         End Using
         Assert.Equal("hinter dem Lager|Tür prüfen|wache.png", Wert(db, "select concat(lagebeschreibung, '|', anweisung, '|', bild) from routenanweisung, routendetails where routendetails.guid = routenanweisung.position and routendetails.position = 1"))
         Assert.True(File.Exists(Wurzel & "Pic/wache.png"))
         Assert.Equal("2", Wert(db, "select count(*) from routenanweisung"))
         Using d As New Dialoge("Yes")
-            VerwaltungHilfe.Klick(VerwaltungHilfe.Feld(f, "PBLoeschen"))
+            Klick(Feld(f, "PBLoeschen"))
         End Using
         Assert.Equal("0", Wert(db, "select count(*) from routenkopf"))
         Assert.Equal("0", Wert(db, "select count(*) from routendetails"))
@@ -408,16 +398,16 @@ Public Class VerwaltungStammdatenTests
         db.db_schreib("insert into buchungenII (guid, datumuhrzeit, erfassungsgeraet, kontrollpunkt, sma, ereignis) values ('b1', ?, '4711', 'C9', '', '')", tag)
         db.db_schreib("insert into fehlerverwaltung values ('f1', ?, 32, 'unbekannt', '', 'b1', '')", tag)
         Dim f = Zeige(New V.VerwaltungFehler)
-        CType(VerwaltungHilfe.Feld(f, "DGVFehler"), DataGridView).CurrentCell = CType(VerwaltungHilfe.Feld(f, "DGVFehler"), DataGridView).Rows(0).Cells(1)
+        CType(Feld(f, "DGVFehler"), DataGridView).CurrentCell = CType(Feld(f, "DGVFehler"), DataGridView).Rows(0).Cells(1)
         Dim chip As String = ""
         Using s As New Schliesser(Of V.VerwaltungKontrollPunkte)(
             Sub(k)
-                chip = VerwaltungHilfe.Feld(k, "TBChipNummer").Text
-                VerwaltungHilfe.Feld(k, "TBBezeichnung").Text = "Hintertür"
-                CType(VerwaltungHilfe.Feld(k, "CBKunde"), ComboBox).SelectedIndex = 0
-                VerwaltungHilfe.Klick(VerwaltungHilfe.Feld(k, "PBSpeichern"))
+                chip = Feld(k, "TBChipNummer").Text
+                Feld(k, "TBBezeichnung").Text = "Hintertür"
+                CType(Feld(k, "CBKunde"), ComboBox).SelectedIndex = 0
+                Klick(Feld(k, "PBSpeichern"))
             End Sub)
-            VerwaltungHilfe.Klick(VerwaltungHilfe.Feld(f, "PBKontrollPunkte"))
+            Klick(Feld(f, "PBKontrollPunkte"))
             Assert.NotNull(s.Gesehen)
         End Using
         Assert.Equal("C9", chip)
@@ -434,24 +424,24 @@ Public Class VerwaltungStammdatenTests
         Dim db As CDB = Start()
         Dim f = Zeige(New V.VerwaltungSMA)
         For Each n As String In {"Meier", "Schulz"}
-            VerwaltungHilfe.Klick(VerwaltungHilfe.Feld(f, "PBNeu"))
-            VerwaltungHilfe.Feld(f, "TBName").Text = n
-            VerwaltungHilfe.Feld(f, "TBChipNummer").Text = "S-" & n
-            VerwaltungHilfe.Klick(VerwaltungHilfe.Feld(f, "PBSpeichern"))
+            Klick(Feld(f, "PBNeu"))
+            Feld(f, "TBName").Text = n
+            Feld(f, "TBChipNummer").Text = "S-" & n
+            Klick(Feld(f, "PBSpeichern"))
         Next
-        Dim dgv = CType(VerwaltungHilfe.Feld(f, "DGVSMA"), DataGridView)
+        Dim dgv = CType(Feld(f, "DGVSMA"), DataGridView)
         Assert.Equal(2, Zeilen(dgv).Length)
         Doppelklick(dgv, Array.FindIndex(Zeilen(dgv), Function(z) CStr(z.Cells(1).Value) = "Meier"))
-        VerwaltungHilfe.Feld(f, "TBVorname").Text = "Eva"
-        VerwaltungHilfe.Feld(f, "TBChipNummer").Text = "S-Schulz"
-        VerwaltungHilfe.Klick(VerwaltungHilfe.Feld(f, "PBSpeichern"))
-        Assert.Equal(V.globalVerwaltung.ueberSetz.GetString("FehlerChip"), CType(f.GetType.GetField("_EP1", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f), ErrorProvider).GetError(VerwaltungHilfe.Feld(f, "TBChipNummer")))
-        VerwaltungHilfe.Feld(f, "TBChipNummer").Text = "S-Meier"
-        VerwaltungHilfe.Klick(VerwaltungHilfe.Feld(f, "PBSpeichern"))
+        Feld(f, "TBVorname").Text = "Eva"
+        Feld(f, "TBChipNummer").Text = "S-Schulz"
+        Klick(Feld(f, "PBSpeichern"))
+        Assert.Equal(V.globalVerwaltung.ueberSetz.GetString("FehlerChip"), CType(f.GetType.GetField("_EP1", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f), ErrorProvider).GetError(Feld(f, "TBChipNummer")))
+        Feld(f, "TBChipNummer").Text = "S-Meier"
+        Klick(Feld(f, "PBSpeichern"))
         Assert.Equal("Eva", Wert(db, "select vorname from sma where name = 'Meier'"))
         Doppelklick(dgv, Array.FindIndex(Zeilen(dgv), Function(z) CStr(z.Cells(1).Value) = "Schulz"))
         Using d As New Dialoge("Yes")
-            VerwaltungHilfe.Klick(VerwaltungHilfe.Feld(f, "PBLoeschen"))
+            Klick(Feld(f, "PBLoeschen"))
         End Using
         Assert.Equal("Meier", Wert(db, "select group_concat(name) from sma"))
         f.Close()
@@ -465,15 +455,15 @@ Public Class VerwaltungStammdatenTests
         db.db_schreib("insert into buchungenII (guid, datumuhrzeit, erfassungsgeraet, kontrollpunkt, sma, ereignis) values ('b1', ?, '4711', '', '', 'E5')", Now.AddDays(-1))
         db.db_schreib("insert into fehlerverwaltung values ('f1', ?, 21, 'abgelaufen', '', 'b1', '')", Now.AddDays(-1))
         Dim f = Zeige(New V.VerwaltungFehler)
-        CType(VerwaltungHilfe.Feld(f, "DGVFehler"), DataGridView).CurrentCell = CType(VerwaltungHilfe.Feld(f, "DGVFehler"), DataGridView).Rows(0).Cells(1)
+        CType(Feld(f, "DGVFehler"), DataGridView).CurrentCell = CType(Feld(f, "DGVFehler"), DataGridView).Rows(0).Cells(1)
         Using d As New Dialoge("OK")
             Using s As New Schliesser(Of V.VerwaltungEreignisse)(
                 Sub(e)
-                    Assert.Equal("Brand", VerwaltungHilfe.Feld(e, "TBBezeichnung").Text)
-                    CType(VerwaltungHilfe.Feld(e, "DTPbis"), DateTimePicker).Value = New Date(2030, 1, 1)
-                    VerwaltungHilfe.Klick(VerwaltungHilfe.Feld(e, "PBSpeichern"))
+                    Assert.Equal("Brand", Feld(e, "TBBezeichnung").Text)
+                    CType(Feld(e, "DTPbis"), DateTimePicker).Value = New Date(2030, 1, 1)
+                    Klick(Feld(e, "PBSpeichern"))
                 End Sub)
-                VerwaltungHilfe.Klick(VerwaltungHilfe.Feld(f, "PBEreignisse"))
+                Klick(Feld(f, "PBEreignisse"))
                 Assert.NotNull(s.Gesehen)
             End Using
             Assert.Contains(V.globalVerwaltung.ueberSetz.GetString("abgelaufenesEreignis"), d.Texte)
@@ -490,16 +480,16 @@ Public Class VerwaltungStammdatenTests
         db.db_schreib("insert into buchungenII (guid, datumuhrzeit, erfassungsgeraet, kontrollpunkt, sma, ereignis, bemerkung) values ('b1', ?, '4711', 'C9', '', '', '')", Now.AddDays(-1))
         db.db_schreib("insert into fehlerverwaltung values ('f1', ?, 33, 'Chip', '', 'b1', '')", Now.AddDays(-1))
         Dim f = Zeige(New V.VerwaltungFehler)
-        CType(VerwaltungHilfe.Feld(f, "DGVFehler"), DataGridView).CurrentCell = CType(VerwaltungHilfe.Feld(f, "DGVFehler"), DataGridView).Rows(0).Cells(1)
+        CType(Feld(f, "DGVFehler"), DataGridView).CurrentCell = CType(Feld(f, "DGVFehler"), DataGridView).Rows(0).Cells(1)
         Using s As New Schliesser(Of V.VerwaltungBuchung)(
             Sub(b)
-                Assert.Equal("C9", VerwaltungHilfe.Feld(b, "TBKontrollPunkt").Text)
-                Assert.Equal(V.globalVerwaltung.ueberSetz.GetString("Buchungstabelle2"), VerwaltungHilfe.Feld(b, "TBTabelle").Text)
-                VerwaltungHilfe.Feld(b, "TBKontrollPunkt").Text = "C1"
-                VerwaltungHilfe.Feld(b, "TBBemerkung").Text = "geprüft"
-                VerwaltungHilfe.Klick(VerwaltungHilfe.Feld(b, "PBSpeichern"))
+                Assert.Equal("C9", Feld(b, "TBKontrollPunkt").Text)
+                Assert.Equal(V.globalVerwaltung.ueberSetz.GetString("Buchungstabelle2"), Feld(b, "TBTabelle").Text)
+                Feld(b, "TBKontrollPunkt").Text = "C1"
+                Feld(b, "TBBemerkung").Text = "geprüft"
+                Klick(Feld(b, "PBSpeichern"))
             End Sub)
-            VerwaltungHilfe.Klick(VerwaltungHilfe.Feld(f, "PBBuchungen"))
+            Klick(Feld(f, "PBBuchungen"))
             Assert.NotNull(s.Gesehen)
         End Using
         Assert.Equal("C1 geprüft", Wert(db, "select concat(kontrollpunkt, ' ', bemerkung) from buchungenII"))
@@ -514,32 +504,32 @@ Public Class VerwaltungStammdatenTests
         Dim f = Zeige(New V.AuswahlFTS)
         Using s As New Schliesser(Of V.VerwaltungFTS)(
             Sub(k)
-                VerwaltungHilfe.Klick(VerwaltungHilfe.Feld(k, "PBNeu"))
-                VerwaltungHilfe.Feld(k, "TBNummer").Text = "1"
-                VerwaltungHilfe.Feld(k, "TBBezeichnung").Text = "Bayern"
-                VerwaltungHilfe.Feld(k, "TBJahr").Text = "20x6"
-                VerwaltungHilfe.Klick(VerwaltungHilfe.Feld(k, "PBSpeichern"))
-                VerwaltungHilfe.Feld(k, "TBJahr").Text = "2026"
+                Klick(Feld(k, "PBNeu"))
+                Feld(k, "TBNummer").Text = "1"
+                Feld(k, "TBBezeichnung").Text = "Bayern"
+                Feld(k, "TBJahr").Text = "20x6"
+                Klick(Feld(k, "PBSpeichern"))
+                Feld(k, "TBJahr").Text = "2026"
                 Using d As New Dialoge("OK", "Yes")
-                    VerwaltungHilfe.Klick(VerwaltungHilfe.Feld(k, "PBSpeichern"))
+                    Klick(Feld(k, "PBSpeichern"))
                     For Each t As Date In {New Date(2026, 1, 6), New Date(2026, 12, 25), New Date(2026, 8, 15)}
-                        CType(VerwaltungHilfe.Feld(k, "DTPTag"), DateTimePicker).Value = t
-                        CType(VerwaltungHilfe.Feld(k, "CBKlasse"), ComboBox).SelectedIndex = If(t.Month = 12, 2, 0)
-                        VerwaltungHilfe.Klick(VerwaltungHilfe.Feld(k, "PBTage"))
+                        CType(Feld(k, "DTPTag"), DateTimePicker).Value = t
+                        CType(Feld(k, "CBKlasse"), ComboBox).SelectedIndex = If(t.Month = 12, 2, 0)
+                        Klick(Feld(k, "PBTage"))
                     Next
-                    Doppelklick(CType(VerwaltungHilfe.Feld(k, "DGVTage"), DataGridView), 1)
+                    Doppelklick(CType(Feld(k, "DGVTage"), DataGridView), 1)
                     Assert.Equal({"ftsGespeichert", "automatischLoeschen"}.Select(Function(x) V.globalVerwaltung.ueberSetz.GetString(x)), d.Texte)
                 End Using
             End Sub)
-            VerwaltungHilfe.Klick(VerwaltungHilfe.Feld(f, "PictureBox3"))
+            Klick(Feld(f, "PictureBox3"))
             Assert.NotNull(s.Gesehen)
         End Using
         Assert.Equal("1 Bayern 2026", Wert(db, "select concat(nummer, ' ', bezeichnung, ' ', jahr) from fts"))
         Assert.Equal("6.1.1,25.12.3", Wert(db, "select group_concat(concat(tag, '.', monat, '.', ftklasse) order by monat) from ftsdetails"))
-        Dim dgv = CType(VerwaltungHilfe.Feld(f, "DGVFTS"), DataGridView)
+        Dim dgv = CType(Feld(f, "DGVFTS"), DataGridView)
         Assert.Equal("Bayern", CStr(Zeilen(dgv)(0).Cells(2).Value))
         Doppelklick(dgv, 0)
-        VerwaltungHilfe.Klick(VerwaltungHilfe.Feld(f, "PictureBox2"))
+        Klick(Feld(f, "PictureBox2"))
         Assert.Equal("(1) Bayern", V.globalFeiertagKalender.gewKalenderLesbar)
         Assert.Equal(Wert(db, "select guid from fts"), V.globalFeiertagKalender.gewGuidKalender)
     End Sub
@@ -559,9 +549,9 @@ Public Class VerwaltungStammdatenTests
         V.globalVerwaltung.aktFehlerEreignis = ""
         V.globalVerwaltung.aktFehlerKontrollPunkt = ""
         Dim f = Zeige(New V.FehlerUeberarbeiten)
-        Assert.Equal(2, Zeilen(CType(VerwaltungHilfe.Feld(f, "DGVFehler"), DataGridView)).Length)
+        Assert.Equal(2, Zeilen(CType(Feld(f, "DGVFehler"), DataGridView)).Length)
         Using d As New Dialoge("OK")
-            VerwaltungHilfe.Klick(VerwaltungHilfe.Feld(f, "PBAktion"))
+            Klick(Feld(f, "PBAktion"))
         End Using
         Assert.Equal("b1", Wert(db, "select group_concat(guid) from buchungen"))
         Assert.Equal("b2", Wert(db, "select group_concat(guid) from buchungenII"))
