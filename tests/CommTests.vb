@@ -289,7 +289,10 @@ Public Module CommBedienung
                 End Try
             End Sub
         uhr.Start()
-        start()
+        Try
+            start()
+        Catch ex As ObjectDisposedException When fehler IsNot Nothing
+        End Try
         uhr.Dispose()
         If fehler IsNot Nothing Then Throw New Exception(fehler.ToString, fehler)
         Assert.Equal(schritte.Length, nummer)
@@ -309,6 +312,10 @@ Public Module CommBedienung
             Thread.Sleep(20)
         Loop
         Return bedingung()
+    End Function
+
+    Public Function Menue(f As Form, name As String) As ToolStripMenuItem
+        Return f.MainMenuStrip.Items.OfType(Of ToolStripMenuItem).SelectMany(Function(m) m.DropDownItems.OfType(Of ToolStripMenuItem)).Single(Function(m) m.Name = name)
     End Function
 
     ''' <summary>Kommandozeile des Comm-Programms (My.Application.CommandLineArgs) im Testprozess</summary>
@@ -466,23 +473,102 @@ Public Class CommProgrammTests
         Assert.Equal("0", Wert(db, "select count(*) from kommunikationsschema"))
     End Sub
 
-    <Fact>
-    Public Sub Serieller_Kollektor_liest_und_die_Uhr_wird_beim_Schliessen_gestellt()
-        Dim db As DLL.DB.CDB = NeueCommUmgebung()
-        Stammdaten(db, "K123")
+    ''' <summary>liest über ein Schema Modell 800 vom Kollektor-Stand-in an einer pty, der antwort sendet</summary>
+    Private Shared Sub SeriellUeberSchema(antwort As String)
         Dim ordner As String = Path.GetFullPath(Wurzel & "seriell")
         Directory.CreateDirectory(ordner)
-        File.WriteAllText(Path.Combine(ordner, "antwort.txt"), "K123;1A03010A1E00050000A1B2C3FF")
+        File.WriteAllText(Path.Combine(ordner, "antwort.txt"), antwort)
         Dim p As Process = Process.Start(New ProcessStartInfo("socat", "pty,raw,echo=0,link=" & ordner & "/tty ""EXEC:python3 " &
             Path.Combine(Stubs, "collector", "kollektor.py") & " " & ordner & "/antwort.txt " & ordner & "/uhr.txt""") With {.UseShellExecute = False})
         Try
             Assert.True(Warten(Function() File.Exists(ordner & "/tty"), 5))
             LesenUeberSchema(0, ordner & "/tty")
-            Assert.Equal("kp1", Wert(db, "select kontrollpunkt from buchungen"))
-            Assert.Equal("K123", Wert(db, "select erfassungsgeraet from buchungen"))
-            Assert.Matches("^\d{12}\n$", Inhalt(ordner & "/uhr.txt"))
         Finally
             If Not p.HasExited Then p.Kill()
         End Try
+    End Sub
+
+    <Fact>
+    Public Sub Serieller_Kollektor_liest_und_die_Uhr_wird_beim_Schliessen_gestellt()
+        Dim db As DLL.DB.CDB = NeueCommUmgebung()
+        Stammdaten(db, "K123")
+        SeriellUeberSchema("K123;1A03010A1E00050000A1B2C3FF")
+        Assert.Equal("kp1", Wert(db, "select kontrollpunkt from buchungen"))
+        Assert.Equal("K123", Wert(db, "select erfassungsgeraet from buchungen"))
+        Assert.Matches("^\d{12}\n$", Inhalt(Wurzel & "seriell/uhr.txt"))
+    End Sub
+
+    <Fact>
+    Public Sub Unbekannter_und_inaktiver_Kollektor_gehen_nach_buchungenII()
+        Dim db As DLL.DB.CDB = NeueCommUmgebung()
+        Stammdaten(db, "K123")
+        db.db_schreib("update erfassungsgeraete set aktiv = 0")
+        SeriellUeberSchema("K123;1A03010A1E00050000A1B2C3FF")
+        Assert.Equal("42", Wert(db, "select fehlerart from fehlerverwaltung"))
+        SeriellUeberSchema("K999;1A03010A1E00050000A1B2C3FF")
+        Assert.Equal("2", Wert(db, "select count(*) from fehlerverwaltung"))
+        Assert.Equal("1", Wert(db, "select count(*) from fehlerverwaltung where fehlerart = 41"))
+        Assert.Equal("0", Wert(db, "select count(*) from buchungen"))
+        Assert.Equal("2", Wert(db, "select count(*) from buchungenII"))
+    End Sub
+
+    <Fact>
+    Public Sub Info_und_Ethernet_Station_oeffnen_aus_dem_Menue()
+        NeueCommUmgebung()
+        Kommandozeile("meier")
+        Bedienen(AddressOf Starten,
+            Schritt(Of ZENVATO.ObsaNor.GUI.Comm.Form1)(
+                Sub(f)
+                    Assert.Equal("Ethernet-Station 3000+ einrichten", Menue(f, "MSEth3000").Text)
+                    f.BeginInvoke(Sub() Menue(f, "MSInfo").PerformClick())
+                End Sub),
+            Schritt(Of ZENVATO.ObsaNor.GUI.Comm.InfoUeber)(
+                Sub(f)
+                    Assert.Equal("2.1.6.6", Feld(Of Label)(f, "LAVersion").Text)
+                    Klick(f, "PictureBox2")
+                End Sub),
+            Schritt(Of ZENVATO.ObsaNor.GUI.Comm.Form1)(
+                Sub(f) f.BeginInvoke(Sub() Menue(f, "MSEth3000").PerformClick())),
+            Schritt(Of ZENVATO.ObsaNor.GUI.Comm.lokalKonfig6000)(
+                Sub(f)
+                    Assert.NotEqual("", Feld(Of TextBox)(f, "TBIpServer").Text)
+                    f.Close()
+                End Sub),
+            Schritt(Of ZENVATO.ObsaNor.GUI.Comm.Form1)(Sub(f) f.Close()))
+    End Sub
+
+    <Fact>
+    Public Sub Zuordnung_legt_Fehler_fuer_SMA_Ereignis_und_Kontrollpunkt_an()
+        Dim db As DLL.DB.CDB = NeueCommUmgebung()
+        Stammdaten(db, "778877")
+        db.db_schreib("insert into sma (guid, name, vorname, angezeigtenummer, chipnummer, gueltigvon, gueltigbis) values ('s1', 'Muster', 'Max', '1', '0013000001', '2020-01-01 00:00', '2020-12-31 23:59')")
+        db.db_schreib("insert into kontrollpunkte (guid, bezeichnung, kundenzuordnung, chipnummer, angezeigtenummer, gueltigvon, gueltigbis) values ('kp2', 'Alt', 'k1', '0000C0FFEE', '2', '2020-01-01 00:00', '2020-12-31 23:59')")
+        ' abgelaufener SMA, bekannter Kontrollpunkt, unbekanntes Ereignis, abgelaufener Kontrollpunkt
+        File.WriteAllText(Wurzel & "regeln.800", "1A03010A1E00" & "010013000001" & "010000A1B2C3" & "010014000009" & "010000C0FFEE")
+        LesenUeberSchema(7, Wurzel & "regeln.800")
+        db.int_einlesen("select fehlerart from fehlerverwaltung order by fehlerart")
+        Dim codes As String() = db.Ergebnis.Tables(0).Rows.Cast(Of DataRow).Select(Function(r) CStr(r(0))).ToArray()
+        Assert.Equal({"11", "22", "31"}, codes)
+        Assert.Equal("3", Wert(db, "select count(*) from buchungenII"))
+        ' der bekannte Kontrollpunkt mit dem SMA davor; die Datei (Kollektor 778877) wird nachverbucht
+        Assert.Equal("kp1 s1 1", Wert(db, "select concat(kontrollpunkt, ' ', sma, ' ', verbuchkz) from buchungen"))
+    End Sub
+
+    <Fact>
+    Public Sub Route_wird_an_Start_und_Endchip_erkannt_und_geprueft()
+        Dim db As DLL.DB.CDB = NeueCommUmgebung()
+        Stammdaten(db, "K123")
+        db.db_schreib("insert into kontrollpunkte (guid, bezeichnung, kundenzuordnung, chipnummer, angezeigtenummer, gueltigvon, gueltigbis) values ('kp2', 'Halle', 'k1', '0000C0FFEE', '2', '2026-01-01 00:00', '2026-12-31 23:59')")
+        db.db_schreib("insert into kontrollpunkte (guid, bezeichnung, kundenzuordnung, chipnummer, angezeigtenummer, gueltigvon, gueltigbis) values ('kp3', 'Lager', 'k1', '0000BEEF00', '3', '2026-01-01 00:00', '2026-12-31 23:59')")
+        db.db_schreib("insert into routenkopf (guid, nummer, bezeichnung, startchip, endchip, reihenfolge, gueltigvon, gueltigbis) values ('R1', 1, 'Runde', 'kp1', 'kp2', 1, '2026-01-01 00:00', '2026-12-31 23:59')")
+        db.db_schreib("insert into routendetails (routenguid, guid, position, kontrollpunkt, anzahl, zeitfenster, zeitfenstervon, zeitfensterbis) values ('R1', 'd1', 1, 'kp1', 1, 0, 0, 0)")
+        db.db_schreib("insert into routendetails (routenguid, guid, position, kontrollpunkt, anzahl, zeitfenster, zeitfenstervon, zeitfensterbis) values ('R1', 'd2', 2, 'kp3', 1, 0, 0, 0)")
+        db.db_schreib("insert into routendetails (routenguid, guid, position, kontrollpunkt, anzahl, zeitfenster, zeitfenstervon, zeitfensterbis) values ('R1', 'd3', 3, 'kp2', 1, 0, 0, 0)")
+        ' Start kp1, Ende kp2: kp3 dazwischen fehlt (Reihenfolge 73; Anzahl 74, je Buchung der Route geprüft)
+        SeriellUeberSchema("K123;1A03010A1E00" & "010000A1B2C3" & "010000C0FFEE")
+        db.int_einlesen("select kontrollpunkt, route, routenbeginn from buchungen order by datumuhrzeit")
+        Assert.Equal({"kp1 R1 True", "kp2 R1 0"}, db.Ergebnis.Tables(0).Rows.Cast(Of DataRow).Select(Function(r) CStr(r(0)) & " " & CStr(r(1)) & " " & CStr(r(2))).ToArray())
+        db.int_einlesen("select fehlerart, routenzuordnung from fehlerverwaltung order by fehlerart")
+        Assert.Equal({"73 R1", "74 R1", "74 R1"}, db.Ergebnis.Tables(0).Rows.Cast(Of DataRow).Select(Function(r) CStr(r(0)) & " " & CStr(r(1))).ToArray())
     End Sub
 End Class
