@@ -686,6 +686,7 @@ Public Class VerwaltungDatenTests
         Dim db As CDB = Start()
         db.db_schreib("insert into kunden (guid, kundennummer, bezeichnung) values ('k1', '1', 'Museum')")
         db.db_schreib("insert into benutzerverwaltung values ('u1', 'wache', 'x')")
+        db.db_schreib("insert into routenkopf (guid, nummer, bezeichnung, reihenfolge, gueltigvon) values ('r1', 7, 'Runde', 1, '2026-03-01 10:30')")
         File.WriteAllText(Wurzel & "DATA/ZENVATO.ObsaNor.BEL.XML", "<x/>")
         Dim alt As String = Environment.CurrentDirectory
         Environment.CurrentDirectory = Ausgabe
@@ -708,6 +709,7 @@ Public Class VerwaltungDatenTests
         Next
         db.db_schreib("delete from kunden")
         db.db_schreib("delete from benutzerverwaltung")
+        db.db_schreib("delete from routenkopf")
         File.Delete(Wurzel & "DATA/ZENVATO.ObsaNor.BEL.XML")
         Dim r = Zeige(New V.VerwaltungRestore)
         Feld(r, "TBSicherungsPfad").Text = ordner & "/"
@@ -727,6 +729,7 @@ Public Class VerwaltungDatenTests
         End Using
         Assert.Equal("Museum", Wert(db, "select bezeichnung from kunden"))
         Assert.Equal("wache", Wert(db, "select anmeldung from benutzerverwaltung"))
+        Assert.Equal("7|1|2026-03-01 10:30|NULL", Wert(db, "select concat(nummer, '|', reihenfolge = 1, '|', date_format(gueltigvon, '%Y-%m-%d %H:%i'), '|', coalesce(gueltigbis, 'NULL')) from routenkopf"))
         Assert.True(File.Exists(Wurzel & "DATA/ZENVATO.ObsaNor.BEL.XML"))
     End Sub
 End Class

@@ -296,16 +296,51 @@ Module ganz_global
         Mid$(sqlBef1, Len(sqlBef1), 1) = ")"
         sqlBef1 = sqlBef1 & " values ("
 
+        ' Was der Server als Text nicht nimmt: " " (NULL beim Sichern), Datumsangaben in der Kultur des
+        ' Sicherns und True/False einer bit-Spalte
+        Dim spaltenArt(dsDaten.Tables(0).Columns.Count - 1) As Integer
+        For j = 0 To dsDaten.Tables(0).Columns.Count - 1
+            spaltenArt(j) = artDerSpalte(dsDaten.Tables(0), j)
+        Next
+
         For i As Integer = 0 To dsDaten.Tables(0).Rows.Count - 1
             aktFeld = ""
             ReDim Preserve sqlBefehle(i)
             For j = 0 To dsDaten.Tables(0).Columns.Count - 1
-                aktFeld = aktFeld & "'" & Replace(dsDaten.Tables(0).Rows(i).Item(j).ToString(), "'", "''") & "',"
+                Dim wert As String = dsDaten.Tables(0).Rows(i).Item(j).ToString()
+                If wert = " " Then
+                    aktFeld = aktFeld & "NULL,"
+                ElseIf spaltenArt(j) = 1 Then
+                    aktFeld = aktFeld & "'" & Format(CDate(wert), "yyyy-MM-dd'T'HH:mm:ss") & "',"
+                ElseIf spaltenArt(j) = 2 Then
+                    aktFeld = aktFeld & IIf(wert = "True", "1", "0") & ","
+                Else
+                    aktFeld = aktFeld & "'" & Replace(wert, "'", "''") & "',"
+                End If
             Next
             Mid$(aktFeld, Len(aktFeld), 1) = ")"
             sqlBefehle(i) = sqlBef1 & aktFeld
         Next
 
     End Sub
+
+    ''' <summary>1, wenn jeder Wert der Spalte ein Datum ist; 2, wenn jeder True oder False ist; sonst 0</summary>
+    Private Function artDerSpalte(ByVal tabelle As DataTable, ByVal j As Integer) As Integer
+        Dim art As Integer = -1
+        For Each zeile As DataRow In tabelle.Rows
+            Dim wert As String = Trim(zeile.Item(j).ToString())
+            If wert <> "" Then
+                Dim diese As Integer = 0
+                If wert = "True" Or wert = "False" Then
+                    diese = 2
+                ElseIf IsDate(wert) And Not IsNumeric(wert) Then
+                    diese = 1
+                End If
+                If art <> -1 And art <> diese Then Return 0
+                art = diese
+            End If
+        Next
+        Return Math.Max(art, 0)
+    End Function
 
 End Module
