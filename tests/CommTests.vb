@@ -564,11 +564,11 @@ Public Class CommProgrammTests
         db.db_schreib("insert into routendetails (routenguid, guid, position, kontrollpunkt, anzahl, zeitfenster, zeitfenstervon, zeitfensterbis) values ('R1', 'd1', 1, 'kp1', 1, 0, 0, 0)")
         db.db_schreib("insert into routendetails (routenguid, guid, position, kontrollpunkt, anzahl, zeitfenster, zeitfenstervon, zeitfensterbis) values ('R1', 'd2', 2, 'kp3', 1, 0, 0, 0)")
         db.db_schreib("insert into routendetails (routenguid, guid, position, kontrollpunkt, anzahl, zeitfenster, zeitfenstervon, zeitfensterbis) values ('R1', 'd3', 3, 'kp2', 1, 0, 0, 0)")
-        ' Start kp1, Ende kp2: kp3 dazwischen fehlt (Reihenfolge 73; Anzahl 74, je Buchung der Route geprüft)
+        ' Start kp1, Ende kp2: kp3 dazwischen fehlt (Reihenfolge 73; Anzahl 74, je Buchung der Route geprüft; Fehlmenge 76)
         SeriellUeberSchema("K123;1A03010A1E00" & "010000A1B2C3" & "010000C0FFEE")
         db.int_einlesen("select kontrollpunkt, route, routenbeginn from buchungen order by datumuhrzeit")
         Assert.Equal({"kp1 R1 True", "kp2 R1 0"}, db.Ergebnis.Tables(0).Rows.Cast(Of DataRow).Select(Function(r) CStr(r(0)) & " " & CStr(r(1)) & " " & CStr(r(2))).ToArray())
         db.int_einlesen("select fehlerart, routenzuordnung from fehlerverwaltung order by fehlerart")
-        Assert.Equal({"73 R1", "74 R1", "74 R1"}, db.Ergebnis.Tables(0).Rows.Cast(Of DataRow).Select(Function(r) CStr(r(0)) & " " & CStr(r(1))).ToArray())
+        Assert.Equal({"73 R1", "74 R1", "74 R1", "76 R1"}, db.Ergebnis.Tables(0).Rows.Cast(Of DataRow).Select(Function(r) CStr(r(0)) & " " & CStr(r(1))).ToArray())
     End Sub
 End Class

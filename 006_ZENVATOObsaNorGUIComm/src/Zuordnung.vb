@@ -1815,10 +1815,9 @@ Module Zuordnung
 
 
                 sql = "insert into fehlerverwaltung (guid, datumuhrzeit, fehlerart, fehlerbeschreibung, buchung, buchungII, routenzuordnung) values ('"
-                sql += Guid.NewGuid().ToString() + "','"
-                ' The time goes in as quoted text from the string column, not through
-                ' machSQLDatum.
-                sql += sqlText(dsDaten.Tables(0).Rows(anfang).Item(1)) + "',76,'"
+                sql += Guid.NewGuid().ToString() + "',"
+                ' The time goes in through machSQLDatum, as for the other fault rows.
+                sql += machSQLDatum(dsDaten.Tables(0).Rows(anfang).Item(1), aktdb.Art) + ",76,'"
                 If f <> 0 Then
                     sql += "Der Kontrollpunkt " + sqlText(merker) + " wurde nur " + f.ToString() + "mal und damit " + merker2.ToString() + "mal zuwenig gebucht','"
                 Else
