@@ -318,32 +318,12 @@ Public Class AuswertungListenTests
         db.db_schreib("insert into benutzerverwaltung values ('u1', 'wache', 'E8636EA013E682FAF61F56CE1CB1AB5C')")
         db.db_schreib("insert into benutzerrechte values ('u1', '" & KommModul & "', 1, 0, 0, 0, 0)")
         Hinter_der_Lizenz(db, New CBenutzer With {.Anmeldung = "wache"})
-        ' Stellvertreter der drei Programme im Programmordner: sie schreiben ihre Argumente auf
-        Dim ordner As String = Path.Combine(Path.GetTempPath(), "obsanor-programme")
-        Directory.CreateDirectory(ordner)
-        For Each programm As String In {"Comm", "Verwaltung", "Customizing"}
-            Dim datei As String = Path.Combine(ordner, "ZENVATO.ObsaNor.GUI." & programm & ".exe")
-            File.WriteAllText(datei, "#!/bin/sh" & vbLf & "echo ""[$*]"" > """ & datei & ".args""" & vbLf)
-            File.Delete(datei & ".args")
-            Process.Start("chmod", "+x """ & datei & """").WaitForExit()
-        Next
-        Dim vorher As String = Environment.CurrentDirectory
-        Environment.CurrentDirectory = ordner
-        Try
-            Call New Form1().KommunikationToolStripMenuItem.PerformClick()
-            Call New Form1().AuswertungenToolStripMenuItem.PerformClick()
-            Call New Form1().CustomizingToolStripMenuItem.PerformClick()
-        Finally
-            Environment.CurrentDirectory = vorher
-        End Try
-        For Each erwartet In {({"Comm", "[wache]"}), ({"Verwaltung", "[wache]"}), ({"Customizing", "[]"})}
-            Dim args As String = Path.Combine(ordner, "ZENVATO.ObsaNor.GUI." & erwartet(0) & ".exe.args")
-            For i As Integer = 1 To 50
-                If File.Exists(args) AndAlso File.ReadAllText(args) <> "" Then Exit For
-                Threading.Thread.Sleep(100)
-            Next
-            Assert.Equal(erwartet(1), File.ReadAllText(args).Trim)
-        Next
+        Assert.Equal({"Comm: wache", "Customizing:", "Verwaltung: wache"}, Aufrufe(
+            Sub()
+                Call New Form1().KommunikationToolStripMenuItem.PerformClick()
+                Call New Form1().AuswertungenToolStripMenuItem.PerformClick()
+                Call New Form1().CustomizingToolStripMenuItem.PerformClick()
+            End Sub, 3, "Comm", "Verwaltung", "Customizing"))
     End Sub
 
     <Fact>

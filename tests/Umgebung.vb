@@ -102,4 +102,35 @@ Public Module Umgebung
         GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(c, {EventArgs.Empty})
         Application.DoEvents()
     End Sub
+
+    ''' <summary>
+    ''' legt Stellvertreter der genannten Programme (ZENVATO.ObsaNor.GUI.&lt;Name&gt;.exe) in einem
+    ''' eigenen Ordner an, der während aktion der aktuelle ist; sie schreiben "&lt;Name&gt;: &lt;Argumente&gt;"
+    ''' auf. Gibt die Aufrufe sortiert zurück, sobald es anzahl sind (höchstens 5 s)
+    ''' </summary>
+    Public Function Aufrufe(aktion As Action, anzahl As Integer, ParamArray programme() As String) As String()
+        Dim ordner As String = Path.Combine(Path.GetTempPath(), "obsanor-programme")
+        If Directory.Exists(ordner) Then Directory.Delete(ordner, True)
+        Directory.CreateDirectory(ordner)
+        Dim liste As String = Path.Combine(ordner, "aufrufe.txt")
+        For Each programm As String In programme
+            Dim datei As String = Path.Combine(ordner, "ZENVATO.ObsaNor.GUI." & programm & ".exe")
+            File.WriteAllText(datei, "#!/bin/sh" & vbLf & "echo """ & programm & ": $*"" >> """ & liste & """" & vbLf)
+            Process.Start("chmod", "+x """ & datei & """").WaitForExit()
+        Next
+        Dim vorher As String = Environment.CurrentDirectory
+        Environment.CurrentDirectory = ordner
+        Try
+            aktion()
+        Finally
+            Environment.CurrentDirectory = vorher
+        End Try
+        Dim zeilen As String() = {}
+        For i As Integer = 1 To 50
+            If File.Exists(liste) Then zeilen = File.ReadAllLines(liste)
+            If zeilen.Length >= anzahl Then Exit For
+            Threading.Thread.Sleep(100)
+        Next
+        Return zeilen.Select(Function(z) Trim(z)).OrderBy(Function(z) z).ToArray
+    End Function
 End Module

@@ -733,3 +733,23 @@ Public Class VerwaltungDatenTests
         Assert.True(File.Exists(Wurzel & "DATA/ZENVATO.ObsaNor.BEL.XML"))
     End Sub
 End Class
+
+<Collection("Datenwurzel")>
+Public Class VerwaltungDruckTests
+    ''' <summary>
+    ''' Drucken in Kunden, Fehlern und Routen startet die Auswertung aus dem Programmordner mit
+    ''' "&lt;Benutzer&gt; ~ &lt;Liste&gt;" (hier ein Stellvertreter, der seine Argumente aufschreibt).
+    ''' </summary>
+    <Fact>
+    Public Sub Drucken_startet_die_Auswertung_mit_Benutzer_und_Liste()
+        Start()
+        V.globalVerwaltung.aktUser.Anmeldung = "wache"
+        Assert.Equal({"Auswertung: wache ~ FehlerListe", "Auswertung: wache ~ KundenListe", "Auswertung: wache ~ RoutenListe"}, Aufrufe(
+            Sub()
+                For Each f As Form In {Zeige(New V.VerwaltungKunden), Zeige(New V.VerwaltungFehler), Zeige(New V.VerwaltungRouten)}
+                    Klick(Feld(f, "PBDrucken"))
+                    f.Close()
+                Next
+            End Sub, 3, "Auswertung"))
+    End Sub
+End Class
