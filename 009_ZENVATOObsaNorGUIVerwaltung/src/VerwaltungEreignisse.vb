@@ -158,7 +158,7 @@ Public Class VerwaltungEreignisse
     End Sub
 
     ''' <summary>
-    ''' Spalten wie in der Tabelle: guid, bezeichnung, kundenzuordnung, chipnummer, angezeigtenummer, gueltigvon, gueltigbis.
+    ''' Spalten wie in der Tabelle: guid, bezeichnung, angezeigtenr, chipnummer, gueltigvon, gueltigbis.
     ''' </summary>
     Private Sub zumEditieren()
         If DGVEreignisse.CurrentRow Is Nothing Then Exit Sub

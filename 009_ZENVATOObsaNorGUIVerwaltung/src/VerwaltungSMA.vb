@@ -154,7 +154,7 @@ Public Class VerwaltungSMA
     End Sub
 
     ''' <summary>
-    ''' Spalten wie in der Tabelle: guid, bezeichnung, kundenzuordnung, chipnummer, angezeigtenummer, gueltigvon, gueltigbis.
+    ''' Spalten wie in der Tabelle: guid, name, vorname, angezeigtenummer, chipnummer, gueltigvon, gueltigbis.
     ''' </summary>
     Private Sub zumEditieren()
         If DGVSMA.CurrentRow Is Nothing Then Exit Sub
