@@ -284,6 +284,37 @@ Module ganz_global
 
     End Function
 
+    ''' <summary>
+    ''' Übernimmt Kunde und Level der Lizenzdatei (Liz.XML); Level 1 und 2 setzen die Grenzen fest.
+    ''' </summary>
+    Public Sub lizenzUebernehmen(ByVal lizenz As DataSet)
+        lizGuid = CStr(lizenz.Tables("Kunde").Rows(0)(0))
+        lizFirma1 = CStr(lizenz.Tables("Kunde").Rows(0)(1))
+        lizFirma2 = CStr(lizenz.Tables("Kunde").Rows(0)(2))
+        lizStrasse = CStr(lizenz.Tables("Kunde").Rows(0)(4))
+        lizPLZ = CStr(lizenz.Tables("Kunde").Rows(0)(5))
+        lizOrt = CStr(lizenz.Tables("Kunde").Rows(0)(6))
+        lizEmail = CStr(lizenz.Tables("Kunde").Rows(0)(9))
+        lizLizenz = CStr(lizenz.Tables("Level").Rows(0)(0))
+        lizLevel = CStr(lizenz.Tables("Level").Rows(0)(1))
+        lizKunde = CStr(lizenz.Tables("Level").Rows(0)(3))
+        lizKontrollPunkte = CStr(lizenz.Tables("Level").Rows(0)(4))
+        lizEreignisse = CStr(lizenz.Tables("Level").Rows(0)(5))
+        lizCollector = CStr(lizenz.Tables("Level").Rows(0)(6))
+        Select Case Trim(lizLevel)
+            Case "Level 1"
+                lizKontrollPunkte = "250"
+                lizKunde = "99999"
+                lizEreignisse = "99999"
+                lizCollector = "99999"
+            Case "Level 2"
+                lizKontrollPunkte = "99999"
+                lizKunde = "99999"
+                lizEreignisse = "99999"
+                lizCollector = "99999"
+        End Select
+    End Sub
+
     Public Sub machSQLBefehl(ByRef sqlBefehle() As String, ByVal dsDaten As DataSet, ByVal tabellenname As String)
 
         Dim sqlBef1 As String = "insert into " & tabellenname & " ("

@@ -187,31 +187,7 @@ Public Class Form1
             ende_gelaende()
             Exit Sub
         End Try
-        lizGuid = CStr(aktXMLDatei.Ergebnis.Tables("Kunde").Rows(0)(0))
-        lizFirma1 = CStr(aktXMLDatei.Ergebnis.Tables("Kunde").Rows(0)(1))
-        lizFirma2 = CStr(aktXMLDatei.Ergebnis.Tables("Kunde").Rows(0)(2))
-        lizStrasse = CStr(aktXMLDatei.Ergebnis.Tables("Kunde").Rows(0)(4))
-        lizPLZ = CStr(aktXMLDatei.Ergebnis.Tables("Kunde").Rows(0)(5))
-        lizOrt = CStr(aktXMLDatei.Ergebnis.Tables("Kunde").Rows(0)(6))
-        lizEmail = CStr(aktXMLDatei.Ergebnis.Tables("Kunde").Rows(0)(9))
-        lizLizenz = CStr(aktXMLDatei.Ergebnis.Tables("Level").Rows(0)(0))
-        lizLevel = CStr(aktXMLDatei.Ergebnis.Tables("Level").Rows(0)(1))
-        lizKunde = CStr(aktXMLDatei.Ergebnis.Tables("Level").Rows(0)(3))
-        lizKontrollPunkte = CStr(aktXMLDatei.Ergebnis.Tables("Level").Rows(0)(4))
-        lizEreignisse = CStr(aktXMLDatei.Ergebnis.Tables("Level").Rows(0)(5))
-        lizCollector = CStr(aktXMLDatei.Ergebnis.Tables("Level").Rows(0)(6))
-        Select Case Trim(lizLevel)
-            Case "Level 1"
-                lizKontrollPunkte = "250"
-                lizKunde = "99999"
-                lizEreignisse = "99999"
-                lizCollector = "99999"
-            Case "Level 2"
-                lizKontrollPunkte = "99999"
-                lizKunde = "99999"
-                lizEreignisse = "99999"
-                lizCollector = "99999"
-        End Select
+        lizenzUebernehmen(aktXMLDatei.Ergebnis)
 
         If versionUpdate <> "" Then
             test = versionUpdate
