@@ -9,7 +9,9 @@ export MONO_IOMAP=all DISPLAY="${DISPLAY:-:99}"
 export LD_PRELOAD="$PWD/bin/libobsanorpty.so"
 runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe)
 rm -f bin/testergebnis.xml
-(cd bin && mono "$runner" ZENVATO.ObsaNor.Tests.dll -noshadow -noappdomain -parallel none -xml testergebnis.xml)
+# Mono's file dialog remembers earlier file names (~/.mono/mwf_config) and then completes what a test types
+rm -f ~/.mono/mwf_config
+(cd bin && timeout 1800 mono "$runner" ZENVATO.ObsaNor.Tests.dll -noshadow -noappdomain -parallel none -xml testergebnis.xml)
 # The verdict is the runner's result file: Mono's finalizers may still throw while the runner
 # process shuts down after the last test (a disposed dialog's layout), which changes its exit code.
 python3 - <<'PY'
