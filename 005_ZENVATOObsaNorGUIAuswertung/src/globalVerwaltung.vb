@@ -96,4 +96,13 @@ Module globalVerwaltung
         Modell3000GSM
         DatenImport
     End Enum
+
+    ''' <summary>
+    ''' Datum der zurückgehaltenen Buchung, damit die neue Zuordnung den Eintrag als gültig findet.
+    ''' </summary>
+    Public Function fehlerDatum() As Date
+        aktdb.int_einlesen("select datumuhrzeit from buchungenII where guid = ?", False, aktFehlerBuchungII)
+        If aktdb.Ergebnis.Tables(0).Rows.Count > 0 Then Return CDate(aktdb.Ergebnis.Tables(0).Rows(0)(0)).Date
+        Return Now.Date
+    End Function
 End Module

@@ -52,15 +52,6 @@ Public Class VerwaltungSMA
         End If
     End Sub
 
-    ''' <summary>
-    ''' Datum der zurückgehaltenen Buchung, damit die neue Zuordnung den Eintrag als gültig findet.
-    ''' </summary>
-    Private Function fehlerDatum() As Date
-        aktdb.int_einlesen("select datumuhrzeit from buchungenII where guid = ?", False, aktFehlerBuchungII)
-        If aktdb.Ergebnis.Tables(0).Rows.Count > 0 Then Return CDate(aktdb.Ergebnis.Tables(0).Rows(0)(0)).Date
-        Return Now.Date
-    End Function
-
     Private Sub einlesenAnzeigen()
         aktdb.db_oeffnen()
         aktdb.int_einlesen("select * from sma order by angezeigtenummer", False)
