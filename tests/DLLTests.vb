@@ -26,6 +26,21 @@ Public Class DatenbankTests
         Assert.Contains("Duplicate", db.Meldung)
     End Sub
 
+    <Theory>
+    <InlineData(1)>
+    <InlineData(2)>
+    Public Sub SQLServer_und_Oracle_nehmen_Werte_fuer_die_Platzhalter(art As Integer)
+        NeueWurzel()
+        NeueMySQLDatenbank()
+        ' beide Klassen öffnen eine einfache ODBC-Verbindung: hier die der MariaDB
+        Dim db As New CDB(MySQLVerbindung(), art)
+        db.db_oeffnen()
+        db.db_schreib("insert into kunden (guid, bezeichnung) values (?, ?)", "k1", "O'Neill")
+        Assert.Equal(1, db.betroffeneSaetze)
+        db.int_einlesen("select bezeichnung from kunden where guid = ?", False, "k1")
+        Assert.Equal("O'Neill", db.Ergebnis.Tables(0).Rows(0).Item(0))
+    End Sub
+
     <Fact>
     Public Sub XMLDatei_legt_beim_ersten_Oeffnen_an()
         NeueWurzel()

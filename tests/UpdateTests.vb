@@ -20,6 +20,7 @@ Public Class UpdateTests
         Dim db As CDB = NeueMySQLDatenbank()
         db.db_schreib("update einstellungen set version = '2.1.6.5'")
         db.db_schreib("insert into erfassungsgeraete values ('4711', 1, 3)")
+        db.db_schreib("insert into erfassungsgeraete values ('4712', null, null)")
         Einstellungen("MySQL", MySQLVerbindung())
         File.WriteAllLines(Wurzel & "DATA/ZENVATO.ObsaNor.Update.TXT", {
             "-2.1.6.4", "#sqlinsert into kunden (guid) values ('zu alt')",
@@ -34,7 +35,8 @@ Public Class UpdateTests
         Assert.Equal("2.1.6.6", Wert(db, "select version from einstellungen"))
         Assert.Equal("neu", Wert(db, "select guid from kunden"))
         Assert.Equal("1", Wert(db, "select count(*) from kunden"))
-        Assert.Equal("4711", Wert(db, "select seriennummer from erfassungsgeraete"))
+        Assert.Equal("4711", Wert(db, "select seriennummer from erfassungsgeraete where aktiv = 1 and modell = 3"))
+        Assert.Equal("4712", Wert(db, "select seriennummer from erfassungsgeraete where aktiv is null and modell is null"))
         Assert.Contains("Update-Test", File.ReadAllText(Directory.GetFiles(Wurzel & "HIST", "histZENVATO.ObsaNor.GUI.Update_*")(0)))
         For i As Integer = 1 To 50
             If File.Exists(Wurzel & "os.txt") Then Exit For

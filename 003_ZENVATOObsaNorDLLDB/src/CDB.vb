@@ -107,7 +107,7 @@ Public Class CDB
     End Sub
 
     ''' <summary>
-    ''' Mit werte: die Platzhalter ? in sql_befehl werden als Parameter übergeben (MySQL, Datei-Datenbank).
+    ''' Mit werte: die Platzhalter ? in sql_befehl werden als Parameter übergeben (ODBC, alle Datenbankarten).
     ''' </summary>
     Public Sub db_schreib(ByVal sql_befehl As String, ByVal ParamArray werte() As Object)
         If werte.Length = 0 Then

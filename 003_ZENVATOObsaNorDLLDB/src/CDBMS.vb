@@ -258,6 +258,14 @@ Public Class CDBMS
     ''' Every value is read as a trimmed string into a table named "daten". With ohne_struktur
     ''' True, rows are appended to the existing Tables(0), whose columns must match this query.
     ''' </summary>
+    ' Werte für die Platzhalter ? der nächsten Abfrage
+    Private _werte() As Object = {}
+
+    Public Sub int_einlesen(ByVal sql_befehl As String, ByVal ohne_struktur As Boolean, ByVal ParamArray werte() As Object)
+        _werte = werte
+        int_einlesen(sql_befehl, ohne_struktur)
+    End Sub
+
     Public Sub int_einlesen(ByVal sql_befehl As String, Optional ByVal ohne_struktur As Boolean = False)
         _meldung = ""
 
@@ -289,6 +297,8 @@ Public Class CDBMS
         odbc_connection.Close()
         odbc_connection.Open()
         odbc_command.CommandText = sql_befehl
+        For Each wert As Object In _werte : odbc_command.Parameters.AddWithValue("?", wert) : Next
+        _werte = {}
         ' The reader from an earlier call is closed before a new one is opened.
         If Not bereich Is Nothing Then
             bereich.Close()
@@ -383,7 +393,7 @@ Public Class CDBMS
     ''' This uses its own local connection and leaves the shared fields alone. Meldung is set
     ''' only on failure and never cleared here, so callers clear it.
     ''' </summary>
-    Public Sub db_schreib(ByVal sql_befehl As String)
+    Public Sub db_schreib(ByVal sql_befehl As String, ByVal ParamArray werte() As Object)
         Dim betroffeneSaetze As Integer
         Dim alt_Command As OdbcCommand = Nothing
         Dim alt_Connection As OdbcConnection = Nothing
@@ -403,6 +413,7 @@ Public Class CDBMS
         alt_Connection.Close()
         alt_Connection.Open()
         alt_Command.CommandText = sql_befehl
+        For Each wert As Object In werte : alt_Command.Parameters.AddWithValue("?", wert) : Next
 
         Try
             betroffeneSaetze = alt_Command.ExecuteNonQuery()

@@ -216,6 +216,14 @@ Public Class CDBOracle
     End Sub
 
 
+    ' Werte für die Platzhalter ? der nächsten Abfrage
+    Private _werte() As Object = {}
+
+    Public Sub int_einlesen(ByVal sql_befehl As String, ByVal ohne_struktur As Boolean, ByVal ParamArray werte() As Object)
+        _werte = werte
+        int_einlesen(sql_befehl, ohne_struktur)
+    End Sub
+
     Public Sub int_einlesen(ByVal sql_befehl As String, Optional ByVal ohne_struktur As Boolean = False)
         Dim strukturVorhanden As Boolean
         Dim i_sp As Integer
@@ -253,6 +261,8 @@ Public Class CDBOracle
 
         ' sql-satz eintragen
         odbc_command.CommandText = sql_befehl
+        For Each wert As Object In _werte : odbc_command.Parameters.AddWithValue("?", wert) : Next
+        _werte = {}
 
         If bereich IsNot Nothing Then
             ' The reader from the previous call is closed before being replaced.
@@ -355,7 +365,7 @@ Public Class CDBOracle
     ''' <summary>
     ''' schreibt einen sql-Befehl - endet der Befehl auf der Serverseite
     ''' </summary>
-    Public Sub db_schreib(ByVal sql_befehl As String)
+    Public Sub db_schreib(ByVal sql_befehl As String, ByVal ParamArray werte() As Object)
         ' A separate local connection leaves the class fields unchanged.
         Dim _dbconnect2 As OdbcConnection = Nothing
         Dim _dbcommand2 As OdbcCommand = Nothing
@@ -385,6 +395,7 @@ Public Class CDBOracle
 
         ' sql-satz eintragen
         _dbcommand2.CommandText = sql_befehl
+        For Each wert As Object In werte : _dbcommand2.Parameters.AddWithValue("?", wert) : Next
 
         Try
             ' Errors here are caught; check betroffeneSaetze and Meldung afterwards.

@@ -168,8 +168,9 @@ Public Class Form1
                         For zae3 As Integer = 0 To aktDataSet.Tables(0).Rows.Count - 1
                             anweisung = "insert into erfassungsgeraete (seriennummer, aktiv, modell) values ('"
                             anweisung = anweisung & Replace(aktDataSet.Tables(0).Rows(zae3).Item(0).ToString, "'", "''") & "',"
-                            anweisung = anweisung & aktDataSet.Tables(0).Rows(zae3).Item(1) & ","
-                            anweisung = anweisung & aktDataSet.Tables(0).Rows(zae3).Item(2) & ")"
+                            ' ein Bit als 1 oder 0, ein fehlender Wert (" ") als NULL: so nehmen es MySQL und SQL Server
+                            anweisung = anweisung & If(Trim(aktDataSet.Tables(0).Rows(zae3).Item(1)) = "", "NULL", If(CBool(aktDataSet.Tables(0).Rows(zae3).Item(1)), "1", "0")) & ","
+                            anweisung = anweisung & If(Trim(aktDataSet.Tables(0).Rows(zae3).Item(2)) = "", "NULL", aktDataSet.Tables(0).Rows(zae3).Item(2)) & ")"
                             aktdb.db_schreib(anweisung)
                         Next
                     End If
