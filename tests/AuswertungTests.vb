@@ -150,6 +150,18 @@ Public Class AuswertungStartTests
     End Sub
 
     <Fact>
+    Public Sub Start_bei_alter_Datenbankversion_startet_das_Update_und_endet()
+        NeueWurzel()
+        NeueMySQLDatenbank().db_schreib("update einstellungen set version = '2.1.6.5'")
+        Einstellungen("MySQL", MySQLVerbindung())
+        Using d As New Dialoge()
+            Assert.Equal({"Update:"}, Aufrufe(Sub() Call New Form1().Show(), 1, "Update"))
+            Assert.Empty(d.Texte)
+        End Using
+        Beendet()
+    End Sub
+
+    <Fact>
     Public Sub Start_ohne_Kommunikationsmodul_sperrt_Kommunikation()
         NeueWurzel()
         NeueMySQLDatenbank()
@@ -480,45 +492,39 @@ Public Class AuswertungBerichteTests
     ''' <summary>
     ''' Plan: an jedem Tag (und an Feiertagen) Tor und Halle je einmal, Tagesbeginn 06:00. Die Buchung am
     ''' Tor von heute 00:01 gehört zum Kontrolltag gestern; die Halle fehlt. Datumstexte liest der Vergleich
-    ''' in der Kultur de-DE (wie die automatische Auswertung).
+    ''' in der Kultur de-DE, in der der Testlauf läuft (tests/run.sh).
     ''' </summary>
     <Fact>
     Public Sub SollIst_vergleicht_den_Plan_mit_den_Buchungen()
         Dim db As CDB = Vorbereiten()
-        Dim kultur = Threading.Thread.CurrentThread.CurrentCulture
-        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
-        Try
-            db.db_schreib("insert into kunden (guid, kundennummer, bezeichnung) values ('k2', '200', 'Ohne Plan')")
-            db.db_schreib("insert into fts values ('ft1', 1, 'Feiertage', " & Today.Year & ")")
-            db.db_schreib("insert into ftsdetails values ('ft1', " & Today.AddDays(-1).Day & ", " & Today.AddDays(-1).Month & ", 1)")
-            db.db_schreib("insert into sollkontrolle values ('sk1', '1', 'Nacht', 'k1', 'ft1', '2000-01-01 06:00', 0, 'p1', 'p1', 'p1', 'p1', 'p1', 'p1', 'p1', 'p2', 'p2', 'p2')")
-            For Each plan As String In {"p1", "p2"}
-                db.db_schreib("insert into sollkontrolledetails values ('" & plan & "', 'x1', 'kp1', 1, '2000-01-01 00:00', '2000-01-01 00:00')")
-                db.db_schreib("insert into sollkontrolledetails values ('" & plan & "', 'x2', 'kp2', 1, '2000-01-01 00:00', '2000-01-01 00:00')")
-            Next
-            Dim vergleich As New ZENVATO.ObsaNor.DLL.All.CSollIst(db)
-            Assert.True(vergleich.auswerten("sk1", "k1", Today.AddDays(-1), Today.AddDays(-1)))
-            Assert.Equal("(1) Nacht", vergleich.kontrollname)
-            Assert.Equal({"2", "1", "1", "0", "1", "0"}, vergleich.ds.Tables(0).Rows(0).ItemArray.Cast(Of String).ToArray)
-            Assert.EndsWith(" !", vergleich.dsErgebnis.Tables(0).Rows(0)(0))
-            Assert.Equal("(2) Halle", vergleich.dsErgebnis.Tables(0).Rows(0)(2))
-            Assert.Equal("1 F", vergleich.dsErgebnis.Tables(0).Rows(0)(5))
-            Using d As New Dialoge()
-                Dim start As New Form1
-                start.SollIstAuswertungToolStripMenuItem.Visible = True
-                Assert.True(Geoeffnet(Of SollIstAuswertung)(Sub() start.SollIstAuswertungToolStripMenuItem.PerformClick(),
-                    Sub(f)
-                        f.CBKunde.SelectedIndex = 0
-                        Assert.Equal({"(1) Nacht"}, f.CBSchema.Items.Cast(Of String).ToArray)
-                        Assert.Equal(1, Drucken(f))
-                        f.CBKunde.SelectedIndex = 1
-                        Assert.Equal(0, Drucken(f))
-                    End Sub))
-                Assert.Equal(1, KeineDaten(d))
-            End Using
-        Finally
-            Threading.Thread.CurrentThread.CurrentCulture = kultur
-        End Try
+        db.db_schreib("insert into kunden (guid, kundennummer, bezeichnung) values ('k2', '200', 'Ohne Plan')")
+        db.db_schreib("insert into fts values ('ft1', 1, 'Feiertage', " & Today.Year & ")")
+        db.db_schreib("insert into ftsdetails values ('ft1', " & Today.AddDays(-1).Day & ", " & Today.AddDays(-1).Month & ", 1)")
+        db.db_schreib("insert into sollkontrolle values ('sk1', '1', 'Nacht', 'k1', 'ft1', '2000-01-01 06:00', 0, 'p1', 'p1', 'p1', 'p1', 'p1', 'p1', 'p1', 'p2', 'p2', 'p2')")
+        For Each plan As String In {"p1", "p2"}
+            db.db_schreib("insert into sollkontrolledetails values ('" & plan & "', 'x1', 'kp1', 1, '2000-01-01 00:00', '2000-01-01 00:00')")
+            db.db_schreib("insert into sollkontrolledetails values ('" & plan & "', 'x2', 'kp2', 1, '2000-01-01 00:00', '2000-01-01 00:00')")
+        Next
+        Dim vergleich As New ZENVATO.ObsaNor.DLL.All.CSollIst(db)
+        Assert.True(vergleich.auswerten("sk1", "k1", Today.AddDays(-1), Today.AddDays(-1)))
+        Assert.Equal("(1) Nacht", vergleich.kontrollname)
+        Assert.Equal({"2", "1", "1", "0", "1", "0"}, vergleich.ds.Tables(0).Rows(0).ItemArray.Cast(Of String).ToArray)
+        Assert.EndsWith(" !", vergleich.dsErgebnis.Tables(0).Rows(0)(0))
+        Assert.Equal("(2) Halle", vergleich.dsErgebnis.Tables(0).Rows(0)(2))
+        Assert.Equal("1 F", vergleich.dsErgebnis.Tables(0).Rows(0)(5))
+        Using d As New Dialoge()
+            Dim start As New Form1
+            start.SollIstAuswertungToolStripMenuItem.Visible = True
+            Assert.True(Geoeffnet(Of SollIstAuswertung)(Sub() start.SollIstAuswertungToolStripMenuItem.PerformClick(),
+                Sub(f)
+                    f.CBKunde.SelectedIndex = 0
+                    Assert.Equal({"(1) Nacht"}, f.CBSchema.Items.Cast(Of String).ToArray)
+                    Assert.Equal(1, Drucken(f))
+                    f.CBKunde.SelectedIndex = 1
+                    Assert.Equal(0, Drucken(f))
+                End Sub))
+            Assert.Equal(1, KeineDaten(d))
+        End Using
     End Sub
 
     <Fact>

@@ -1,5 +1,4 @@
 Imports System.Configuration
-Imports System.Globalization
 Imports System.Reflection
 Imports System.IO
 Imports System.Net.Sockets
@@ -16,7 +15,6 @@ Public Module CommUmgebung
 
     ''' <summary>öffnet den Kollektor n an schnittstelle und wartet, bis er nicht mehr 0 meldet</summary>
     Public Function Auslesen(n As Integer, schnittstelle As String, Optional danach As Action = Nothing) As CBTUComm
-        Thread.CurrentThread.CurrentCulture = New CultureInfo("de-DE")
         Dim comm As New CBTUComm(n)
         comm.boolMonitoring = True
         comm.Schnittstelle = schnittstelle
@@ -432,22 +430,15 @@ Public Class CommProgrammTests
     ''' <summary>legt ein Schema an, startet es und wartet, bis sein Fenster Kommunikation zu ist</summary>
     Private Shared Sub LesenUeberSchema(modell As Integer, anschluss As String)
         Kommandozeile("meier")
-        Dim alt As CultureInfo = CultureInfo.DefaultThreadCurrentCulture
-        ' die Zuordnung läuft in BackgroundWorkern: das Betriebssystem des Rechners ist deutsch
-        CultureInfo.DefaultThreadCurrentCulture = New CultureInfo("de-DE")
-        Try
-            Bedienen(AddressOf Starten, Schritt(Of ZENVATO.ObsaNor.GUI.Comm.Form1)(
-                Sub(f)
-                    Eintragen(f, "Lesen", modell, anschluss)
-                    f.GetType.GetMethod("zeigeSchema").Invoke(f, {0})
-                    Klick(f, "TSBStarten")
-                    Assert.True(Warten(Function() Application.OpenForms.OfType(Of ZENVATO.ObsaNor.GUI.Comm.Kommunikation).Any()))
-                    Assert.True(Warten(Function() Not Application.OpenForms.OfType(Of ZENVATO.ObsaNor.GUI.Comm.Kommunikation).Any(), 60))
-                    f.Close()
-                End Sub))
-        Finally
-            CultureInfo.DefaultThreadCurrentCulture = alt
-        End Try
+        Bedienen(AddressOf Starten, Schritt(Of ZENVATO.ObsaNor.GUI.Comm.Form1)(
+            Sub(f)
+                Eintragen(f, "Lesen", modell, anschluss)
+                f.GetType.GetMethod("zeigeSchema").Invoke(f, {0})
+                Klick(f, "TSBStarten")
+                Assert.True(Warten(Function() Application.OpenForms.OfType(Of ZENVATO.ObsaNor.GUI.Comm.Kommunikation).Any()))
+                Assert.True(Warten(Function() Not Application.OpenForms.OfType(Of ZENVATO.ObsaNor.GUI.Comm.Kommunikation).Any(), 60))
+                f.Close()
+            End Sub))
     End Sub
 
     Private Shared Sub Stammdaten(db As DLL.DB.CDB, kollektor As String)

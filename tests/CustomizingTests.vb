@@ -1,4 +1,3 @@
-Imports System.Globalization
 Imports System.IO
 Imports System.Reflection
 Imports Xunit
@@ -211,7 +210,6 @@ Public Class CustomizingTests
         Dim db As CDB = NeueMySQLDatenbank()
         Einstellungen("MySQL", MySQLVerbindung())
         BelSetzen("Passwort", "Ja")
-        Threading.Thread.CurrentThread.CurrentCulture = New CultureInfo("de-DE")
         Dim f As Form = Zeigen(New CustomizingBenutzerverwaltung)
         Assert.True(CType(Teil(f, "RBEin"), RadioButton).Checked)
         CType(Teil(f, "RBAus"), RadioButton).Checked = True
@@ -311,7 +309,6 @@ Public Class CustomizingTests
     Public Sub Modulverwaltung_ohne_Lizenz_gibt_nichts_frei()
         NeueWurzel()
         Einstellungen("", "")
-        Threading.Thread.CurrentThread.CurrentCulture = New CultureInfo("de-DE")
         Using d As New Dialoge("OK")
             Dim f As Form = Zeigen(New CustomizingModulverwaltung)
             Assert.Equal(texte.GetString("LizenzFehlt"), d.Texte.Single.Split({vbLf, vbCr}, StringSplitOptions.None)(0))

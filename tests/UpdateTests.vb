@@ -46,6 +46,15 @@ Public Class UpdateTests
     End Sub
 
     <Fact>
+    Public Sub Nach_der_Installation_oeffnet_ein_Programm_die_Datei_Datenbank()
+        Directory.Delete(Wurzel, True)
+        Process.Start("bash", Path.Combine(Ausgabe, "..", "scripts", "install-data.sh")).WaitForExit()
+        Einstellungen("XMLDatei", "")
+        Assert.Empty(starteUpdate().Texte)
+        Assert.True(File.Exists(Wurzel & "DBXML/obsanor.db"))
+    End Sub
+
+    <Fact>
     Public Sub Abgelehntes_Update_und_aktuelle_Version_aendern_nichts()
         NeueWurzel()
         Dim db As CDB = NeueMySQLDatenbank()

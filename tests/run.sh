@@ -5,6 +5,9 @@ set -uo pipefail
 cd "$(dirname "$0")/.."
 bash scripts/build.sh || exit 1
 export MONO_IOMAP=all DISPLAY="${DISPLAY:-:99}"
+# the suite's culture, de-DE (Mono maps LANG; LC_ALL would take precedence)
+unset LC_ALL
+export LANG=de_DE.UTF-8
 # Mono opens the serial collectors' pty stand-ins only with this shim (stubs/collector/ptyshim.c)
 export LD_PRELOAD="$PWD/bin/libobsanorpty.so"
 runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe)

@@ -97,7 +97,7 @@ Public Class Form1
         ' Datenbank-Änderung
         If versionAusDB(aktdb) <> "2.1.6.6" Then
             Try
-                Process.Start("ZENVATO.ObsaNor.GUI.Update.exe", aktUser.Anmeldung)
+                Process.Start("ZENVATO.ObsaNor.GUI.Update.exe", "")
                 ende_gelaende()
                 Exit Sub
             Catch exc As Exception
