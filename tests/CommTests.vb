@@ -430,15 +430,23 @@ Public Class CommProgrammTests
     ''' <summary>legt ein Schema an, startet es und wartet, bis sein Fenster Kommunikation zu ist</summary>
     Private Shared Sub LesenUeberSchema(modell As Integer, anschluss As String)
         Kommandozeile("meier")
-        Bedienen(AddressOf Starten, Schritt(Of ZENVATO.ObsaNor.GUI.Comm.Form1)(
-            Sub(f)
-                Eintragen(f, "Lesen", modell, anschluss)
-                f.GetType.GetMethod("zeigeSchema").Invoke(f, {0})
-                Klick(f, "TSBStarten")
-                Assert.True(Warten(Function() Application.OpenForms.OfType(Of ZENVATO.ObsaNor.GUI.Comm.Kommunikation).Any()))
-                Assert.True(Warten(Function() Not Application.OpenForms.OfType(Of ZENVATO.ObsaNor.GUI.Comm.Kommunikation).Any(), 60))
-                f.Close()
-            End Sub))
+        Using d As New Dialoge()
+            Bedienen(AddressOf Starten, Schritt(Of ZENVATO.ObsaNor.GUI.Comm.Form1)(
+                Sub(f)
+                    Eintragen(f, "Lesen", modell, anschluss)
+                    f.GetType.GetMethod("zeigeSchema").Invoke(f, {0})
+                    ' Form1 ist modal (vorSchaltUni) und aktiv, wie nach einem Klick des Benutzers (ohne Fenstermanager: X-Fokus)
+                    Process.Start("xdotool", "windowfocus " & f.Handle.ToInt64).WaitForExit()
+                    Assert.True(Warten(Function() Form.ActiveForm Is f AndAlso f.Modal, 5))
+                    Klick(f, "TSBStarten")
+                    Assert.True(Warten(Function() Application.OpenForms.OfType(Of ZENVATO.ObsaNor.GUI.Comm.Kommunikation).Any()))
+                    Assert.True(Warten(Function() Not Application.OpenForms.OfType(Of ZENVATO.ObsaNor.GUI.Comm.Kommunikation).Any(), 60))
+                    ' beendetKommunikation hat die Liste neu gelesen: das Schema ist erledigt
+                    Assert.Equal(0, Feld(Of DataGridView)(f, "DGVSchemata").Rows.Count)
+                    Menue(f, "MSBeenden").PerformClick()
+                End Sub))
+            Assert.Empty(d.Texte)
+        End Using
     End Sub
 
     Private Shared Sub Stammdaten(db As DLL.DB.CDB, kollektor As String)

@@ -312,6 +312,19 @@ Public Class Kommunikation
     End Sub
 
     ''' <summary>
+    ''' Schließt das Fenster. Mono übergeht Close(), solange ein anderes Fenster modal und aktiv ist
+    ''' (Form1, von vorSchaltUni mit ShowDialog gezeigt): dann schließt es hier mit denselben Ereignissen.
+    ''' </summary>
+    Public Shadows Sub Close()
+        If ActiveForm Is Nothing OrElse ActiveForm Is Me OrElse Not ActiveForm.Modal Then MyBase.Close() : Exit Sub
+        Dim schliessen As New FormClosingEventArgs(CloseReason.UserClosing, False)
+        OnFormClosing(schliessen)
+        If schliessen.Cancel Then Exit Sub
+        OnFormClosed(New FormClosedEventArgs(CloseReason.UserClosing))
+        Dispose()
+    End Sub
+
+    ''' <summary>
     ''' Ende die Gelaende
     ''' </summary>
     ''' <remarks></remarks>
