@@ -111,6 +111,7 @@ Public Class VerwaltungStartTests
         V.globalVerwaltung.aktUser = New CBenutzer With {.DatenBank = db}
         Dim f = Zeige(New V.anmeldung)
         Dim pruefen = Sub() f.GetType.GetMethod("pruefungAnmeldung", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, Nothing)
+        Assert.Equal("*"c, CType(Feld(f, "TBPwd"), TextBox).PasswordChar)
         Feld(f, "TBAnmeldung").Text = "admin"
         Feld(f, "TBPwd").Text = "falsch"
         Using d As New Dialoge("OK")
@@ -357,6 +358,7 @@ Public Class VerwaltungRoutenTests
         Using b As New Bitmap(2, 2) : b.Save(bild, Imaging.ImageFormat.Png) : End Using
         Using s As New Schliesser(Of V.VerwaltungRoutenAnweisung)(
             Sub(a)
+                Erreichbar(a)
                 Feld(a, "TBLage").Text = "hinter dem Lager"
                 Feld(a, "TBAnweisung").Text = "Tür prüfen"
                 Using w As New Dateiwahl(bild)
@@ -376,6 +378,16 @@ Public Class VerwaltungRoutenTests
         Assert.Equal("0", Wert(db, "select count(*) from routenkopf"))
         Assert.Equal("0", Wert(db, "select count(*) from routendetails"))
         f.Close()
+    End Sub
+
+    ''' <summary>jedes sichtbare Steuerelement liegt ganz in seinem Container und überdeckt kein anderes</summary>
+    Private Shared Sub Erreichbar(container As Control)
+        Dim sichtbar = container.Controls.Cast(Of Control).Where(Function(c) c.Visible).ToArray
+        For Each c As Control In sichtbar
+            Assert.True(container.ClientRectangle.Contains(c.Bounds), c.Name & " außerhalb")
+            Assert.False(sichtbar.Any(Function(d) d IsNot c AndAlso d.Bounds.IntersectsWith(c.Bounds)), c.Name & " überdeckt")
+            If TypeOf c Is GroupBox Then Erreichbar(c)
+        Next
     End Sub
 
     Private Shared Function Zeilen2(db As CDB, route As String) As IEnumerable(Of String)
@@ -619,6 +631,19 @@ Public Class VerwaltungDatenTests
         f.Close()
     End Sub
 
+    ''' <summary>Die Datumsfelder (Format Custom) zeigen ihren Wert, mit dem Format aus den Ressourcen.</summary>
+    <Fact>
+    Public Sub Datumsfelder_zeigen_ihren_Wert()
+        Start()
+        For Each f As Form In {New V.VerwaltungFehler, New V.VerwaltungExport, New V.csvExport, New V.VerwaltungRouten, New V.VerwaltungManuelleSondereintragung}
+            Zeige(f)
+            For Each d In {"DTPvon", "DTPbis", "DTPmanSonder"}.SelectMany(Function(n) f.Controls.Find(n, True)).Cast(Of DateTimePicker)
+                Assert.StartsWith(d.Value.ToString("dd.MM.yyyy"), d.Text)
+            Next
+            f.Close()
+        Next
+    End Sub
+
     ''' <summary>Export nach einem Schema aus dem Customizing: Buchungen im Zeitraum und Kontrollpunkte (Kunde lesbar).</summary>
     <Fact>
     Public Sub Export_nach_Schema()
@@ -687,6 +712,7 @@ Public Class VerwaltungDatenTests
         db.db_schreib("insert into kunden (guid, kundennummer, bezeichnung) values ('k1', '1', 'Museum')")
         db.db_schreib("insert into benutzerverwaltung values ('u1', 'wache', 'x')")
         db.db_schreib("insert into routenkopf (guid, nummer, bezeichnung, reihenfolge, gueltigvon) values ('r1', 7, 'Runde', 1, '2026-03-01 10:30')")
+        db.db_schreib("insert into kontrollpunkte values ('kp1', 'Tor', 'k1', 'C1', '1', '2020-01-01', '2050-01-01')")
         File.WriteAllText(Wurzel & "DATA/ZENVATO.ObsaNor.BEL.XML", "<x/>")
         Dim alt As String = Environment.CurrentDirectory
         Environment.CurrentDirectory = Ausgabe
@@ -710,6 +736,7 @@ Public Class VerwaltungDatenTests
         db.db_schreib("delete from kunden")
         db.db_schreib("delete from benutzerverwaltung")
         db.db_schreib("delete from routenkopf")
+        db.db_schreib("delete from kontrollpunkte")
         File.Delete(Wurzel & "DATA/ZENVATO.ObsaNor.BEL.XML")
         Dim r = Zeige(New V.VerwaltungRestore)
         Feld(r, "TBSicherungsPfad").Text = ordner & "/"
@@ -730,6 +757,7 @@ Public Class VerwaltungDatenTests
         Assert.Equal("Museum", Wert(db, "select bezeichnung from kunden"))
         Assert.Equal("wache", Wert(db, "select anmeldung from benutzerverwaltung"))
         Assert.Equal("7|1|2026-03-01 10:30|NULL", Wert(db, "select concat(nummer, '|', reihenfolge = 1, '|', date_format(gueltigvon, '%Y-%m-%d %H:%i'), '|', coalesce(gueltigbis, 'NULL')) from routenkopf"))
+        Assert.Equal("2020-01-01|2050-01-01", Wert(db, "select concat(date(gueltigvon), '|', date(gueltigbis)) from kontrollpunkte"))
         Assert.True(File.Exists(Wurzel & "DATA/ZENVATO.ObsaNor.BEL.XML"))
     End Sub
 End Class

@@ -364,7 +364,8 @@ Module ganz_global
                 Dim diese As Integer = 0
                 If wert = "True" Or wert = "False" Then
                     diese = 2
-                ElseIf IsDate(wert) And Not IsNumeric(wert) Then
+                ElseIf IsDate(wert) And Not Double.TryParse(wert, Globalization.NumberStyles.Float, Globalization.CultureInfo.InvariantCulture, Nothing) Then
+                    ' keine Zahl, unabhängig von der Kultur: IsNumeric nähme in de-DE auch 01.01.2020 (Punkt als Tausendertrenner)
                     diese = 1
                 End If
                 If art <> -1 And art <> diese Then Return 0
