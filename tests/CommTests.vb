@@ -491,10 +491,13 @@ Public Class CommProgrammTests
     Public Sub Serieller_Kollektor_liest_und_die_Uhr_wird_beim_Schliessen_gestellt()
         Dim db As DLL.DB.CDB = NeueCommUmgebung()
         Stammdaten(db, "K123")
-        SeriellUeberSchema("K123;1A03010A1E00050000A1B2C3FF")
+        db.db_schreib("insert into routenkopf (guid, nummer, bezeichnung, startchip, endchip, reihenfolge, gueltigvon, gueltigbis) values ('R9', 9, 'Andere', 'kpX', 'kpY', 1, '2026-01-01 00:00', '2026-12-31 23:59')")
+        SeriellUeberSchema("K123;1A03010A1E00050000A1B2C3050000A1B2C3FF")
         Assert.Equal("kp1", Wert(db, "select kontrollpunkt from buchungen"))
         Assert.Equal("K123", Wert(db, "select erfassungsgeraet from buchungen"))
         Assert.Matches("^\d{12}\n$", Inhalt(Wurzel & "seriell/uhr.txt"))
+        ' die Buchungen gehören zu keiner Route: keine Anzahl zu prüfen (kein Fehler 74)
+        Assert.Equal("0", Wert(db, "select count(*) from fehlerverwaltung"))
     End Sub
 
     <Fact>

@@ -1431,8 +1431,7 @@ Module Zuordnung
                 End If
             End If
             ' Runs for every row, so a checkpoint seen several times in a segment is checked once
-            ' per sighting. With anzStart -1, Rows(-1) throws, and the Catch takes the route of
-            ' the current row.
+            ' per sighting. Rows before the first segment have no count to check (pruefAnzahl 0).
             If Not (pruefAnzahl(dsDaten, anzStart, anzEnde, dsDaten.Tables(0).Rows(xnr).Item(3)) = 0) Then
 
                 Try
@@ -1667,9 +1666,9 @@ Module Zuordnung
         Dim sollAnzahl As Integer
         Dim sql As String
 
-        ' No segment yet gives -1, which the caller reports.
+        ' No segment yet: a booking outside any route has no count to check.
         If anfang < 0 Then
-            Return -1
+            Return 0
         End If
 
         sollAnzahl = 0
