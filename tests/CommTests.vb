@@ -93,7 +93,8 @@ Public Class DateiImportTests
         Dim erste As CBTUComm = Auslesen(7, Wurzel & "auslesung.800")
         Assert.True(erste.orgBuchungenSchreiben())
         Dim org As String = Directory.GetFiles(Wurzel & "DATA/ORG", "*.org").Single()
-        Dim wieder As CBTUComm = Auslesen(7, org & ".wcf")
+        ' das Original, wie der Dateidialog (Form1, Suchen) es gibt
+        Dim wieder As CBTUComm = Auslesen(7, org)
         Assert.Equal(commZustand.kaputt, CType(wieder.Zustand, commZustand))
         Assert.Equal("778877", wieder.Ergebnis.Tables("Kollektor").Rows(0).Item(0))
         Assert.Equal(Buchungen(erste), Buchungen(wieder))

@@ -134,6 +134,8 @@ Public Class CDaImp
                 Exit For
             End If
         Next
+        ' Ein gespeichertes Original, wie der Dateidialog es gibt (<Zeit>.org), wird gelesen wie <Zeit>.org.wcf
+        If ipt = "org" Then ipt = "wcf" : pfad = _schnittstelle
 
         Select Case ipt
             Case "wcf"
