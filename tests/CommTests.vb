@@ -296,9 +296,10 @@ Public Module CommBedienung
         Assert.Equal(schritte.Length, nummer)
     End Sub
 
+    ''' <summary>nach einem Fehler: ein modales Fenster endet über DialogResult (Mono verlässt die Schleife eines entsorgten nie)</summary>
     Private Sub AllesSchliessen()
         For Each f As Form In Application.OpenForms.Cast(Of Form).Reverse.ToArray()
-            f.Dispose()
+            If f.Modal Then f.DialogResult = DialogResult.Cancel Else f.Dispose()
         Next
     End Sub
 
@@ -504,28 +505,58 @@ Public Class CommProgrammTests
     End Sub
 
     <Fact>
-    Public Sub Info_und_Ethernet_Station_oeffnen_aus_dem_Menue()
+    Public Sub Info_und_Ethernet_Station_einrichten_aus_dem_Menue()
         NeueCommUmgebung()
         Kommandozeile("meier")
-        Bedienen(AddressOf Starten,
-            Schritt(Of ZENVATO.ObsaNor.GUI.Comm.Form1)(
-                Sub(f)
-                    Assert.Equal("Ethernet-Station 3000+ einrichten", Menue(f, "MSEth3000").Text)
-                    f.BeginInvoke(Sub() Menue(f, "MSInfo").PerformClick())
-                End Sub),
-            Schritt(Of ZENVATO.ObsaNor.GUI.Comm.InfoUeber)(
-                Sub(f)
-                    Assert.Equal("2.1.6.6", Feld(Of Label)(f, "LAVersion").Text)
-                    Klick(f, "PictureBox2")
-                End Sub),
-            Schritt(Of ZENVATO.ObsaNor.GUI.Comm.Form1)(
-                Sub(f) f.BeginInvoke(Sub() Menue(f, "MSEth3000").PerformClick())),
-            Schritt(Of ZENVATO.ObsaNor.GUI.Comm.lokalKonfig6000)(
-                Sub(f)
-                    Assert.NotEqual("", Feld(Of TextBox)(f, "TBIpServer").Text)
-                    f.Close()
-                End Sub),
-            Schritt(Of ZENVATO.ObsaNor.GUI.Comm.Form1)(Sub(f) f.Close()))
+        ' die Station an einer pty; sie schreibt jeden empfangenen Rahmen (hex) nach rahmen.txt
+        Dim ordner As String = Path.GetFullPath(Wurzel & "station")
+        Directory.CreateDirectory(ordner)
+        Dim p As Process = Process.Start(New ProcessStartInfo("socat", "pty,raw,echo=0,link=" & ordner & "/tty ""EXEC:python3 " &
+            Path.Combine(Stubs, "station", "station.py") & " " & ordner & "/rahmen.txt""") With {.UseShellExecute = False})
+        Dim d As New Dialoge("OK", "OK")
+        Try
+            Assert.True(Warten(Function() File.Exists(ordner & "/tty"), 5))
+            Bedienen(AddressOf Starten,
+                Schritt(Of ZENVATO.ObsaNor.GUI.Comm.Form1)(
+                    Sub(f)
+                        Assert.Equal("Ethernet-Station 3000+ einrichten", Menue(f, "MSEth3000").Text)
+                        f.BeginInvoke(Sub() Menue(f, "MSInfo").PerformClick())
+                    End Sub),
+                Schritt(Of ZENVATO.ObsaNor.GUI.Comm.InfoUeber)(
+                    Sub(f)
+                        Assert.Equal("2.1.6.6", Feld(Of Label)(f, "LAVersion").Text)
+                        Klick(f, "PictureBox2")
+                    End Sub),
+                Schritt(Of ZENVATO.ObsaNor.GUI.Comm.Form1)(
+                    Sub(f) f.BeginInvoke(Sub() Menue(f, "MSEth3000").PerformClick())),
+                Schritt(Of ZENVATO.ObsaNor.GUI.Comm.lokalKonfig6000)(
+                    Sub(f)
+                        Assert.NotEqual("", Feld(Of TextBox)(f, "TBIpServer").Text)
+                        Feld(Of TextBox)(f, "TBIp6000").Text = "192.0.2.50"
+                        Feld(Of TextBox)(f, "TBNm6000").Text = "255.255.255.0"
+                        Feld(Of TextBox)(f, "TBGw6000").Text = "192.0.2.1"
+                        Feld(Of TextBox)(f, "TBIpServer").Text = "192.0.2.10"
+                        Feld(Of TextBox)(f, "TBPort").Text = "8080"
+                        Feld(Of ComboBox)(f, "CBAnschluss").Text = ordner & "/keinPort"
+                        Klick(f, "PictureBox1")
+                        Feld(Of ComboBox)(f, "CBAnschluss").Text = ordner & "/tty"
+                        Klick(f, "PictureBox1")
+                        Assert.Equal(2, d.Texte.Count)
+                        Assert.StartsWith("Die Schnittstelle kann nicht geöffnet werden." & vbCrLf, d.Texte(0))
+                        Assert.Equal("Die Station ist eingerichtet.", d.Texte(1))
+                    End Sub),
+                Schritt(Of ZENVATO.ObsaNor.GUI.Comm.Form1)(Sub(f) f.Close()))
+        Finally
+            d.Dispose()
+            If Not p.HasExited Then p.Kill()
+        End Try
+        ' je 24 Bytes: 04, Befehl, Daten, XOR der Bytes 0-22. Test, IP-Modus, IP, Netzmaske, Gateway,
+        ' Test, Server-IP, Port, Silenz (Port); Adressen als Länge und Text "192 0 2 50"
+        Assert.Equal({"041000000000000000000000000000000000000000000014", "045700000000000000000000000000000000000000000053",
+                      "04530a313932203020322035300000000000000000000040", "04540d32353520323535203235352030000000000000007f",
+                      "045509313932203020322031000000000000000000000071", "041000000000000000000000000000000000000000000014",
+                      "04510a313932203020322031300000000000000000000046", "04521f9000000000000000000000000000000000000000d9",
+                      "04561f9000000000000000000000000000000000000000dd"}, File.ReadAllLines(ordner & "/rahmen.txt"))
     End Sub
 
     <Fact>

@@ -119,6 +119,8 @@ Public Class lokalKonfig6000
         wartezaehler = 0
         While (Len(anzeigeErgebnis) < laenge)
             System.Threading.Thread.Sleep(750)
+            ' Mono löst DataReceived nie aus: abholen, was BytesToRead hält
+            If myComPort.BytesToRead > 0 Then myComPort_DataReceived(myComPort, Nothing)
             wartezaehler = wartezaehler + 750
             If wartezaehler > 3000 Then
                 Return False
@@ -204,9 +206,16 @@ Public Class lokalKonfig6000
             .DataBits = 8
             .StopBits = StopBits.One
             .Parity = Parity.None
-            .ReceivedBytesThreshold = 1
+            ' Mono: ReceivedBytesThreshold wirft NotImplementedException (1 ist ohnehin die Vorgabe)
         End With
-        Me.myComPort.Open()
+        ' Mono schließt bei dieser Ausnahme alle Fenster (Windows zeigt ihre Meldung): selbst melden
+        Try
+            Me.myComPort.Open()
+        Catch ex As Exception
+            MsgBox(globalComm.ueberSetz.GetString("nixCOM") + vbNewLine + ex.Message, vbCritical)
+            Me.ToolStripStatusLabel1.Text = ""
+            Exit Sub
+        End Try
 
 
         ' Station testen
