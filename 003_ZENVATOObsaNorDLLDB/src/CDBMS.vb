@@ -254,10 +254,6 @@ Public Class CDBMS
     Public Sub db_einSatz(ByVal sqlbefehl As String)
     End Sub
 
-    ''' <summary>
-    ''' Every value is read as a trimmed string into a table named "daten". With ohne_struktur
-    ''' True, rows are appended to the existing Tables(0), whose columns must match this query.
-    ''' </summary>
     ' Werte für die Platzhalter ? der nächsten Abfrage
     Private _werte() As Object = {}
 
@@ -266,6 +262,10 @@ Public Class CDBMS
         int_einlesen(sql_befehl, ohne_struktur)
     End Sub
 
+    ''' <summary>
+    ''' Every value is read as a trimmed string into a table named "daten". With ohne_struktur
+    ''' True, rows are appended to the existing Tables(0), whose columns must match this query.
+    ''' </summary>
     Public Sub int_einlesen(ByVal sql_befehl As String, Optional ByVal ohne_struktur As Boolean = False)
         _meldung = ""
 
