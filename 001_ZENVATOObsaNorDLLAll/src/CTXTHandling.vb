@@ -109,9 +109,12 @@ Public Class CTXTHandling
     Public Sub schreiben()
         Try
             FileOpen(1, _sPfad & _dateiname, OpenMode.Append, OpenAccess.ReadWrite)
-            ' Print adds no line break, so text from repeated calls runs together in the file.
-            Print(1, _ergebnis)
-            FileClose(1)
+            Try
+                ' Print adds no line break, so text from repeated calls runs together in the file.
+                Print(1, _ergebnis)
+            Finally
+                FileClose(1)
+            End Try
             datei_verschluesseln(_sPfad & _dateiname)
         Catch ex As Exception
             aktHistorie.Eintrag("Fehler beim Schreiben der TextDatei : " & _sPfad & _dateiname & vbNewLine & ex.Message)
