@@ -115,6 +115,12 @@ Public Class CXMLHandling
             _dsErgebnis.ReadXml(_sPfad & _dateiname)
             datei_verschluesseln(_sPfad & _dateiname)
         Catch ex As Exception
+            If File.Exists(_sPfad & _dateiname) Then
+                Try
+                    datei_verschluesseln(_sPfad & _dateiname)
+                Catch
+                End Try
+            End If
             ' The empty structure is built only in memory. Nothing reaches the disk until
             ' schreiben is called.
             If anlegen = True Then
@@ -156,17 +162,16 @@ Public Class CXMLHandling
     ''' </summary>
     Public Sub schreiben()
         Try
-            ' Deletes the previous .wcf copy before writing. The error is ignored so that the
-            ' first save, when no copy exists yet, still goes on.
-            Kill(_sPfad & _dateiname & ".wcf")
-        Catch ex As Exception
-
-        End Try
-
-        Try
             ' WriteSchema stores column types and unique settings in the file, so the next ReadXml
             ' rebuilds the same constraints.
             _dsErgebnis.WriteXml(_sPfad & _dateiname, XmlWriteMode.WriteSchema)
+            Try
+                ' Deletes the previous .wcf copy once the new file is written. The error is
+                ' ignored so that the first save, when no copy exists yet, still goes on.
+                Kill(_sPfad & _dateiname & ".wcf")
+            Catch ex As Exception
+
+            End Try
             datei_verschluesseln(_sPfad & _dateiname)
         Catch ex As Exception
             ' Write and encryption errors are only logged; the caller is not told that saving
