@@ -41,7 +41,7 @@ Module BlueCardDatum
             monatint = 1
         End If
 
-        Return tagint.ToString & "." & monatint.ToString & "." & jahrint.ToString & " " & stundenint.ToString & ":" & minutenint.ToString & ":" & sekundenint.ToString
+        Return New Date(jahrint, monatint, tagint, stundenint, minutenint, sekundenint)
 
     End Function
     Public Function machHexBitWert(ByVal eingabe As String) As String
