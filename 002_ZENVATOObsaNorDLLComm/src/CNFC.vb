@@ -132,6 +132,7 @@ Public Class CNFC
         Dim tmpserviceBookingsByCustomerDateFromDateTo As New ZENVATO.ObsaNor.BTUnfcServiceSoapClient
 
         Dim tmpserviceFiles As New ZENVATO.ObsaNor.BTUnfcServiceSoapClient
+        Try
 
         Dim tmpDate1 As String = ""
         Dim tmpDate2 As String = ""
@@ -235,7 +236,21 @@ Public Class CNFC
         ' 99 marks a filled result set; 88 marks an empty fetch.
         _zustand = 99
         Return True
+        Finally
+            schliessenDienst(tmpService)
+            schliessenDienst(tmpserviceUnread)
+            schliessenDienst(tmpserviceBookingsByCustomerDateFromDateTo)
+            schliessenDienst(tmpserviceFiles)
+        End Try
     End Function
+
+    Private Sub schliessenDienst(dienst As ZENVATO.ObsaNor.BTUnfcServiceSoapClient)
+        Try
+            dienst.Close()
+        Catch ex As Exception
+            dienst.Abort()
+        End Try
+    End Sub
 
     Public Function lesen() As Boolean Implements Schnittstellen.ICommZENVATO.lesen
         Return True
@@ -251,7 +266,7 @@ Public Class CNFC
         Dim strImage As New MemoryStream
         Dim strString As String
         Dim storeImage As Byte()
-        Dim convImage As Image
+        Dim convImage As Image = Nothing
 
         ' Base64 contains no spaces, so spaces are read back as '+' before decoding.
         strString = inhalt.Replace(" ", "+")
@@ -285,6 +300,11 @@ Public Class CNFC
 
         Catch ex As Exception
             Return ""
+        Finally
+            If convImage IsNot Nothing Then
+                convImage.Dispose()
+            End If
+            strImage.Dispose()
         End Try
 
     End Function
