@@ -115,7 +115,7 @@ Module ganz_global
         Try
             cipherBuffer = System.IO.File.ReadAllBytes(encryptedName)
         Catch ex As Exception
-            Exit Sub
+            Throw
         End Try
 
         '------- und wieder lesbar machen
@@ -134,7 +134,7 @@ Module ganz_global
             csdecrypt.Close()
 
         Catch Ex As Exception
-            Exit Sub
+            Throw
         End Try
 
         If System.IO.File.Exists(dateiname) Then
@@ -233,7 +233,7 @@ Module ganz_global
             If Mid(eingabe, i, 1) = k_start Then
                 k_start_pos = i + 1
             End If
-            If Mid(eingabe, i, 1) = k_ende Then
+            If Mid(eingabe, i, 1) = k_ende AndAlso k_start_pos > 0 Then
                 inhalt = Mid(eingabe, k_start_pos, i - k_start_pos)
                 Exit For
             End If
