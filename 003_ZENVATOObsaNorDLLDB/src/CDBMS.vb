@@ -89,12 +89,14 @@ Public Class CDBMS
 
         _meldung = ""
 
+        Dim vertraut As Boolean = InStr(_connectionString, "Trusted_Connection=True;") <> 0
+
         ' This connects to master because the new database does not exist yet. The field is
         ' overwritten, so later calls on this object use this connection string too.
         _connectionString = "Driver={SQL Server};Server=" + server
         _connectionString = _connectionString + ";Database=master"
 
-        If InStr(_connectionString, "Trusted_Connection=True;") = 0 Then
+        If Not vertraut Then
             If user = "Master" And passwort = "<MASTER_PASSWORD>" Then
                 _connectionString = _connectionString + ";UID=sa"
                 _connectionString = _connectionString + ";PWD=<SA_PASSWORD>"
@@ -140,7 +142,7 @@ Public Class CDBMS
             Exit Sub
         End Try
 
-        If InStr(_connectionString, "Trusted_Connection=True;") <> 0 Then
+        If vertraut Then
             odbc_connection.Close()
 
             _connectionString = "Driver={SQL Server};Server=" + server
@@ -281,6 +283,9 @@ Public Class CDBMS
 
 
         Try
+            If Not odbc_connection Is Nothing Then
+                odbc_connection.Close()
+            End If
             odbc_connection = New Odbc.OdbcConnection()
 
             odbc_connection.ConnectionString = _connectionString
@@ -290,8 +295,9 @@ Public Class CDBMS
 
             odbc_connection.Open()
         Catch ex As Exception
-            ' A failed open returns with Meldung empty. Unless ohne_struktur is set, Ergebnis
+            ' A failed open returns with Meldung set. Unless ohne_struktur is set, Ergebnis
             ' is then a DataSet with no tables.
+            _meldung = ex.Message
             Exit Sub
         End Try
         odbc_connection.Close()
@@ -308,6 +314,7 @@ Public Class CDBMS
             bereich = odbc_command.ExecuteReader()
         Catch ex As Exception
             _meldung = ex.Message
+            odbc_connection.Close()
             Exit Sub
         End Try
 
@@ -445,6 +452,10 @@ Public Class CDBMS
         ds = New DataSet
 
         int_einlesen(sql)
+
+        If _dsErgebnis.Tables.Count = 0 Then
+            Exit Sub
+        End If
 
         ds = _dsErgebnis.Copy
 
