@@ -242,6 +242,8 @@ Public Class CDBMySQL
             strukturVorhanden = True
         End If
 
+        If odbc_connection IsNot Nothing Then odbc_connection.Close()
+
         Try
             ' die Verbindung aufbauen
             odbc_connection = New OdbcConnection()
@@ -261,6 +263,7 @@ Public Class CDBMySQL
 
         End Try
 
+        Try
         odbc_connection.Close()
         odbc_connection.Open()
 
@@ -361,7 +364,9 @@ Public Class CDBMySQL
 
         End If
 
-        odbc_connection.Close()
+        Finally
+            odbc_connection.Close()
+        End Try
 
         ' Cleared so the next call builds a fresh connection. A later db_schliessen then has
         ' nothing to close.
