@@ -251,7 +251,8 @@ Public Class CDBOracle
 
         Catch error_db As Exception
 
-            ' Returns without setting Meldung; Ergebnis is empty if it was just replaced.
+            ' Returns with Meldung set; Ergebnis is empty if it was just replaced.
+            _meldung = error_db.Message
             Exit Sub
 
         End Try
@@ -269,6 +270,7 @@ Public Class CDBOracle
             bereich.Close()
         End If
 
+        Try
         bereich = odbc_command.ExecuteReader()
 
         ' Without rows, only the columns are built so the caller can still store new rows.
@@ -353,7 +355,12 @@ Public Class CDBOracle
 
         End If
 
-        odbc_connection.Close()
+        Finally
+            If bereich IsNot Nothing Then
+                bereich.Close()
+            End If
+            odbc_connection.Close()
+        End Try
 
         ' Reset so each call opens its own connection; db_schliessen afterwards finds none to
         ' close.
