@@ -138,10 +138,14 @@ Public Class CLsHotKey
             mHotKeyList.Add(FormID, New HotKeyObject(KeyCode, Modifiers, HotKeyID))
 
             ' The hotkey is bound to the owner form's window handle.
-            RegisterHotKey(mForm.Handle, _
+            If RegisterHotKey(mForm.Handle, _
                            FormID, _
                            mHotKeyList(FormID).Modifier, _
-                           mHotKeyList(FormID).HotKey)
+                           mHotKeyList(FormID).HotKey) = 0 Then
+                mHotKeyList.Remove(FormID)
+                mHotKeyIDList.Remove(HotKeyID)
+                GlobalDeleteAtom(FormID)
+            End If
         Catch ex As Exception
 
         End Try
