@@ -34,6 +34,7 @@ Partial Public Class CPDFDruck
         Dim i As Integer
         Dim s_Aktuell As Integer
         Dim spaltenPosIst As Integer
+        Dim kontrollPunktEnde As Integer
 
         ' Must run first, because _gesamt, ueberSetz, the fonts and _stift are used right after
         ' it.
@@ -300,6 +301,8 @@ Partial Public Class CPDFDruck
                 _yPos = _yPos + 10
             Next i
 
+            kontrollPunktEnde = _yPos
+
             ' Back to the row top so the collector and the measuring point start on the
             ' checkpoint's first line.
             _yPos = spaltenPosIst
@@ -324,11 +327,17 @@ Partial Public Class CPDFDruck
             textUmbruch(TextLines, TextAnzahl, 100, _font_klein)
 
             ' _yPos is not reset after this loop, so the SMA and event line starts below the last
-            ' measuring point line.
+            ' measuring point line or the last checkpoint line, whichever is lower.
             For i = 0 To TextAnzahl - 1
                 _schreibbereich.DrawString(TextLines(i), _font_klein, XBrushes.Black, _xPos, _yPos)
                 _yPos = _yPos + 10
             Next i
+
+            If _yPos < kontrollPunktEnde Then
+                _yPos = kontrollPunktEnde
+            End If
+
+            anzahlSMA = 1
 
             ' Prüfen auf Verbindungs-Ereignise
             If (showEreignis Or showSMA) And (Not Trim(dsDaten.Tables(0).Rows(s_Aktuell).Item(4)) = "" Or Not Trim(dsDaten.Tables(0).Rows(s_Aktuell).Item(5)) = "") Then
@@ -544,7 +553,7 @@ Partial Public Class CPDFDruck
                         _schreibbereich.DrawString(ueberSetz.GetString("Ereignis"), _font_gross, XBrushes.Black, _xPos, _yPos)
                     End If
 
-                    _xPos = 240
+                    _xPos = 50
                     _yPos = _yPos + 20
 
                     spaltenPosIst = _yPos
