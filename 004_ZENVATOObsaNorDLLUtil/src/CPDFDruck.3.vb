@@ -166,6 +166,7 @@ Partial Public Class CPDFDruck
                 _schreibbereich.DrawString(textZeilen(zaehler), _font_klein, XBrushes.Black, _xPos, _yPos)
                 _yPos = _yPos + 10
             Next
+            Dim fehlerEndeY As Integer = _yPos
             _xPos = 375
             _yPos = zeileStartX
             ReDim textZeilen(0)
@@ -176,9 +177,9 @@ Partial Public Class CPDFDruck
                 _schreibbereich.DrawString(textZeilen(zaehler), _font_klein, XBrushes.Black, _xPos, _yPos)
                 _yPos = _yPos + 10
             Next
-            ' Adds a 10-point gap after the line advance of the second column, before the next
+            ' Adds a 10-point gap after the lower of the two columns, before the next
             ' entry.
-            _yPos = _yPos + 10
+            _yPos = Math.Max(_yPos, fehlerEndeY) + 10
 
         Next
         ' Runs once after all rows, including when the table is empty.
@@ -287,7 +288,7 @@ Partial Public Class CPDFDruck
                 ' Within a name, a page break happens at 810 rather than 800, so a row started
                 ' just above 800 may still print a line. The remaining name lines continue on the
                 ' new page.
-                If _yPos >= 810 Then
+                If _yPos >= 810 AndAlso zaehler < gesamtZeilen - 1 Then
                     seitenZaehler = seitenZaehler + 1
                     ' After a break mid-name, chipNrPos and zeileStartY restart on the new page.
                     ' Chip number and validity are then drawn there, level with the continued
