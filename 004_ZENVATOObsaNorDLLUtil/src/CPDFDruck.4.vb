@@ -198,7 +198,7 @@ Partial Public Class CPDFDruck
                 End If
             Next
             ' Firma (Freie CS)
-            _yPos = yAlt
+            If kurz Then _yPos = _yPos - 10 Else _yPos = yAlt
             ReDim sZeile(0)
             ' The short form skips the whole address and contact block.
             If Not kurz Then
@@ -660,6 +660,7 @@ Partial Public Class CPDFDruck
                             End If
                         Next
                         ' Verfahren
+                        Dim yEnde As Integer = _yPos - 10
                         _yPos = yAlt
                         _xPos = 265
                         ' The procedure text is not wrapped; the date range starts 100 units to
@@ -672,6 +673,7 @@ Partial Public Class CPDFDruck
                         If Trim(dsKontrollDaten.Tables(0).Rows(iB).Item(5)) <> "" And Trim(dsKontrollDaten.Tables(0).Rows(iB).Item(6)) <> "" Then
                             _schreibbereich.DrawString(Format(CDate(dsKontrollDaten.Tables(0).Rows(iB).Item(5)), ueberSetz.GetString("DatumsFormatLang")) & " - " & Format(CDate(dsKontrollDaten.Tables(0).Rows(iB).Item(6)), ueberSetz.GetString("DatumsFormatLang")), _font_klein, XBrushes.Black, _xPos, _yPos)
                         End If
+                        _yPos = yEnde
                     End If
                 Next
             End If
