@@ -123,9 +123,13 @@ Partial Public Class CPDFDruck
                                        _font_klein, PdfSharp.Drawing.XBrushes.Black, _xPos, _yPos)
 
             _xPos = 110
-            ' The route's first line is remembered so the validity period can be drawn level with
-            ' the number after the wrapped description has moved _yPos down.
+            ' The route's first line is remembered so the validity period is drawn level with
+            ' the number before the wrapped description moves _yPos down.
             headLinePos = _yPos
+            _xPos = 360
+            _schreibbereich.DrawString((dsDaten.Tables(0).Rows(i)(6) + " - " + dsDaten.Tables(0).Rows(i)(7)), _font_klein,
+                                       PdfSharp.Drawing.XBrushes.Black, _xPos, headLinePos)
+            _xPos = 110
             ' headline is not resized here. The loop below draws only umbruch entries, so lines
             ' left over from a longer earlier text are not printed.
             headline(0) = dsDaten.Tables(0).Rows(i)(2)
@@ -184,14 +188,7 @@ Partial Public Class CPDFDruck
                     _yPos = _yPos + 20
                 End If
             Next
-            ' Returning to the first line discards the vertical advance made by the description.
-            ' The next line is placed 10 below the route's first line.
-            _yPos = headLinePos
-            _xPos = 360
-            _schreibbereich.DrawString((dsDaten.Tables(0).Rows(i)(6) + " - " + dsDaten.Tables(0).Rows(i)(7)), _font_klein,
-                                       PdfSharp.Drawing.XBrushes.Black, _xPos, _yPos)
-
-            _yPos = _yPos + 10
+            ' The next line is placed below the last line of the description.
             ' A break here puts the route's second line at the top of a new page, away from its
             ' number row.
             If _yPos >= 800 Then
@@ -327,8 +324,8 @@ Partial Public Class CPDFDruck
                         headline(0) = dsDetails.Tables(0).Rows(j)(3)
                         Me.textUmbruch(headline, umbruch, 200, _font_klein)
                         ' Wrapped position text is drawn at offsets of z * 10 without moving
-                        ' _yPos. Three lines land at y, y + 10 and y + 20, while only 10 is added
-                        ' afterwards.
+                        ' _yPos. Three lines land at y, y + 10 and y + 20, and 10 per line is
+                        ' added afterwards.
                         For z = 0 To headline.GetLength(0) - 1
                             _schreibbereich.DrawString(headline(z), _font_klein, PdfSharp.Drawing.XBrushes.Black, _xPos,
                                                        _yPos + z * 10)
@@ -344,7 +341,7 @@ Partial Public Class CPDFDruck
                             _schreibbereich.DrawString((dsDetails.Tables(0).Rows(j)(6) + " - " + dsDetails.Tables(0).Rows(j)(7)), _font_klein,
                                                        PdfSharp.Drawing.XBrushes.Black, _xPos, _yPos)
                         End If
-                        _yPos = _yPos + 10
+                        _yPos = _yPos + headline.GetLength(0) * 10
                     End If
                 Next
             End If
