@@ -221,7 +221,7 @@ Partial Public Class CPDFDruck
        ' framed by "--". Otherwise a 20-unit gap separates it from the last entry.
        If (_yPos + (textstatistik.GetLength(0)) * 10) >= 800 Then
          seitennummer = seitennummer + 1
-         Call kopfRoutenAuswertung(dsDaten.Tables(0).Rows(zeile).Item(6), _
+         Call kopfRoutenAuswertung(dsDaten.Tables(0).Rows(zeile - 1).Item(6), _
                                    wasSelektiert, _
                                    vonSelektion, bisSelektion, _
                                    vonDatum, bisDatum, _
@@ -231,7 +231,7 @@ Partial Public Class CPDFDruck
          _xPos = 30
          ' After this page break the route name is repeated, so the statistics do not appear
          ' without their route.
-         _schreibbereich.DrawString("-- " + dsDaten.Tables(0).Rows(zeile).Item(6) + " --", _font_normal, XBrushes.Black, _xPos, _yPos)
+         _schreibbereich.DrawString("-- " + dsDaten.Tables(0).Rows(zeile - 1).Item(6) + " --", _font_normal, XBrushes.Black, _xPos, _yPos)
          _yPos += 15
 
        Else
