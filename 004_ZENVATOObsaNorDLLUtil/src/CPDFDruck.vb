@@ -112,9 +112,9 @@ Partial Public Class CPDFDruck
 
         _benutzer = benutzer
 
-        ' The name carries the time only to the second, so two objects created within the same
-        ' second get the same file name.
-        _dateiname = "t_" & Format(Now, "yyyyMMddHHmmss") & ".pdf"
+        ' The name carries the time to the second plus a unique suffix, so each object gets its
+        ' own file name.
+        _dateiname = "t_" & Format(Now, "yyyyMMddHHmmss") & "_" & Guid.NewGuid().ToString("N") & ".pdf"
         _datei = wohin & _dateiname
         _pfad = wohin
         ueberSetz = New System.Resources.ResourceManager("ZENVATO.ObsaNor.DLL.Util.ZENVATO.ObsaNor.DLL.Util", GetType(DLL.Util.CPDFDruck).Assembly)
@@ -144,7 +144,7 @@ Partial Public Class CPDFDruck
 
         _benutzer = benutzer
 
-        _dateiname = "t_" & Format(Now, "yyyyMMddHHmmss") & ".pdf"
+        _dateiname = "t_" & Format(Now, "yyyyMMddHHmmss") & "_" & Guid.NewGuid().ToString("N") & ".pdf"
 
         _datei = wohin & _dateiname
         _pfad = wohin
@@ -178,9 +178,9 @@ Partial Public Class CPDFDruck
         ' any drawing.
         initialisierung()
 
-        ' Relative path, resolved against the current working directory; the image must be found
+        ' Path resolved against the application's startup folder; the image must be found
         ' there or loading fails.
-        Dim logo As XImage = XImage.FromFile("zenvato2.jpg")
+        Dim logo As XImage = XImage.FromFile(System.IO.Path.Combine(Application.StartupPath, "zenvato2.jpg"))
 
         Dim breite As Integer
 
