@@ -15,6 +15,8 @@ Public Class CResizer
     Private _faktorHoehe As Double
     Private _minimaleBreite As Integer
     Private _minimaleHoehe As Integer
+    ' Unrounded Top, Left, Width, Height and font size per control
+    Private _exakteWerte As New Dictionary(Of Control, Double())
 
 #Region "Initialisierung"
     ''' <summary>
@@ -109,6 +111,11 @@ Public Class CResizer
         ' Iteration über alle Elemente einer Objektsammlung
         '----------------------------------------------------------
         For Each obj As Control In eingabe
+            Dim werte As Double() = Nothing
+            If Not _exakteWerte.TryGetValue(obj, werte) Then
+                werte = New Double() {obj.Top, obj.Left, obj.Width, obj.Height, obj.Font.SizeInPoints}
+                _exakteWerte(obj) = werte
+            End If
 
             '
             ' Position und Größe der Objekte anpassen.
@@ -118,28 +125,32 @@ Public Class CResizer
                 ' Each property has its own Try, so a control that rejects one of them still gets
                 ' the others. Failures are ignored.
                 With obj
-                    .Top = CInt(Math.Round(CDbl(.Top) * _faktorHoehe))
+                    werte(0) = exakterWert(werte(0), .Top) * _faktorHoehe
+                    .Top = CInt(Math.Round(werte(0)))
                 End With
             Catch ex As Exception
             End Try
 
             Try
                 With obj
-                    .Left = CInt(Math.Round(.Left * _faktorBreite))
+                    werte(1) = exakterWert(werte(1), .Left) * _faktorBreite
+                    .Left = CInt(Math.Round(werte(1)))
                 End With
             Catch ex As Exception
             End Try
 
             Try
                 With obj
-                    .Width = CInt(Math.Round(.Width * _faktorBreite))
+                    werte(2) = exakterWert(werte(2), .Width) * _faktorBreite
+                    .Width = CInt(Math.Round(werte(2)))
                 End With
             Catch ex As Exception
             End Try
 
             Try
                 With obj
-                    .Height = CInt(Math.Round(.Height * _faktorHoehe))
+                    werte(3) = exakterWert(werte(3), .Height) * _faktorHoehe
+                    .Height = CInt(Math.Round(werte(3)))
                 End With
             Catch ex As Exception
             End Try
@@ -158,8 +169,8 @@ Public Class CResizer
 
                     ' The font follows the mean of both factors. Example: with 1.25 and 1.0, a
                     ' 10-point font becomes 11.25, which runde_schrift turns into 11.
-                    akt_font_size = CSng(obj.Font.SizeInPoints * ((_faktorBreite + _faktorHoehe) / 2))
-                    akt_font_size = runde_schrift(akt_font_size)
+                    werte(4) *= (_faktorBreite + _faktorHoehe) / 2
+                    akt_font_size = runde_schrift(CSng(werte(4)))
                     ' This constructor keeps only family and size, so bold, italic and similar
                     ' styles are dropped.
                     obj.Font = New Font(obj.Font.FontFamily.Name, akt_font_size)
@@ -184,6 +195,12 @@ Public Class CResizer
         Next
 
     End Sub
+
+    Private Function exakterWert(ByVal gespeichert As Double, ByVal aktuell As Integer) As Double
+        ' The stored value applies while the control still shows its rounded form.
+        If CInt(Math.Round(gespeichert)) = aktuell Then Return gespeichert
+        Return aktuell
+    End Function
 
     Private Function runde_schrift(ByVal eingabe As Single) As Single
         Dim akt_schrift As Int32
