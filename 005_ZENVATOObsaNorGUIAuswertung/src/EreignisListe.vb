@@ -105,13 +105,13 @@ Public Class EreignisListe
                 Dim vonWert As String = CBVon.Text.Replace("'", "''")
                 Dim bisWert As String = CBBis.Text.Replace("'", "''")
                 If RBBezeichnung.Checked Then
-                    strSQL = strSQL & " where bezeichnung >= '" & vonWert & "' and bezeichnung <= '" & bisWert & "'"
+                    strSQL = strSQL & " where bezeichnung >= '" & vonWert & "'" & If(Trim(bisWert) <> "", " and bezeichnung <= '" & bisWert & "'", "")
                     BezBez = RBBezeichnung.Text
                 ElseIf RBChip.Checked Then
-                    strSQL = strSQL & " where chipnummer >= '" & vonWert & "' and chipnummer <= '" & bisWert & "'"
+                    strSQL = strSQL & " where chipnummer >= '" & vonWert & "'" & If(Trim(bisWert) <> "", " and chipnummer <= '" & bisWert & "'", "")
                     BezBez = RBChip.Text
                 ElseIf RBNummer.Checked Then
-                    strSQL = strSQL & " where angezeigtenr >= '" & vonWert & "' and angezeigtenr <= '" & bisWert & "'"
+                    strSQL = strSQL & " where angezeigtenr >= '" & vonWert & "'" & If(Trim(bisWert) <> "", " and angezeigtenr <= '" & bisWert & "'", "")
                     BezBez = RBNummer.Text
                 End If
             End If
