@@ -481,7 +481,8 @@ Public Class Form1
                 Me.Close()
             End If
         Catch ex As Exception
-
+            aktHistorie.Eintrag("ZENVATO.ObsaNor.GUI.Comm konnte nicht gestartet werden !")
+            MessageBox.Show(ex.Message)
         End Try
     End Sub
     Private Sub AuswertungenToolStripMenuItem_Click(sender As Object, e As System.EventArgs) Handles AuswertungenToolStripMenuItem.Click
@@ -495,7 +496,8 @@ Public Class Form1
                 Me.Close()
             End If
         Catch ex As Exception
-
+            aktHistorie.Eintrag("ZENVATO.ObsaNor.GUI.Verwaltung konnte nicht gestartet werden !")
+            MessageBox.Show(ex.Message)
         End Try
     End Sub
     Private Sub CustomizingToolStripMenuItem_Click(sender As Object, e As System.EventArgs) Handles CustomizingToolStripMenuItem.Click
@@ -505,6 +507,8 @@ Public Class Form1
                 Me.Close()
             End If
         Catch ex As Exception
+            aktHistorie.Eintrag("ZENVATO.ObsaNor.GUI.Customizing konnte nicht gestartet werden !")
+            MessageBox.Show(ex.Message)
         End Try
     End Sub
     Private Sub InfoÜberToolStripMenuItem_Click(sender As Object, e As System.EventArgs) Handles InfoÜberToolStripMenuItem.Click
