@@ -85,12 +85,16 @@ Public Class RoutenListe
             If RBBezeichnung.Checked = True Then
                 ' Doubling the quotes keeps names that contain an apostrophe inside the string
                 ' literal.
-                SQLtext = SQLtext & " where bezeichnung >= '" & Replace(Me.CBVon.Text, "'", "''") & "' and bezeichnung <= '" & Replace(Me.CBBis.Text, "'", "''") & "'"
+                SQLtext = SQLtext & " where 1 = 1"
+                If Trim(Me.CBVon.Text) <> "" Then SQLtext = SQLtext & " and bezeichnung >= '" & Replace(Me.CBVon.Text, "'", "''") & "'"
+                If Trim(Me.CBBis.Text) <> "" Then SQLtext = SQLtext & " and bezeichnung <= '" & Replace(Me.CBBis.Text, "'", "''") & "'"
                 Enthaelt = RBBezeichnung.Text
             ElseIf RBNummer.Checked = True Then
                 ' Val turns empty or non-numeric text into 0. The invariant culture keeps the
                 ' decimal point as "." in the SQL, whatever the UI culture is.
-                SQLtext = SQLtext & " where nummer >=  " & Val(Me.CBVon.Text).ToString(System.Globalization.CultureInfo.InvariantCulture) & "  and nummer <=  " & Val(Me.CBBis.Text).ToString(System.Globalization.CultureInfo.InvariantCulture)
+                SQLtext = SQLtext & " where 1 = 1"
+                If Trim(Me.CBVon.Text) <> "" Then SQLtext = SQLtext & " and nummer >=  " & Val(Me.CBVon.Text).ToString(System.Globalization.CultureInfo.InvariantCulture)
+                If Trim(Me.CBBis.Text) <> "" Then SQLtext = SQLtext & " and nummer <=  " & Val(Me.CBBis.Text).ToString(System.Globalization.CultureInfo.InvariantCulture)
                 Enthaelt = RBNummer.Text
             End If
         End If
