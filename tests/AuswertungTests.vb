@@ -261,6 +261,9 @@ Public Class AuswertungListenTests
                     f.CBVon.Text = "A,A"
                     f.CBBis.Text = "B,B"
                     Assert.Equal(0, Drucken(f))
+                    ' nur "von": nach oben offen
+                    f.CBBis.Text = ""
+                    Assert.Equal(1, Drucken(f))
                 End Sub))
             Assert.True(Geoeffnet(Of EreignisListe)(Sub() start.EreignisseToolStripMenuItem.PerformClick(),
                 Sub(f)

@@ -85,6 +85,7 @@ Public Class SMAListe
             wherebenutzt = True
             If RBName.Checked Then 'Name eingrenzen.
                 iNamePruef = Len(CBVon.Text)
+                ChipText = CBVon.Text
                 For iCounter = 1 To iNamePruef
                     If Mid(CBVon.Text, iCounter, 1) = "," Then
                         ChipText = Mid(CBVon.Text, 1, iCounter - 1)
@@ -92,27 +93,30 @@ Public Class SMAListe
                     End If
                 Next iCounter
                 ' The name lists hold entries as "name,vorname", so only the part before the first
-                ' comma is used as the bound. Text without a comma leaves ChipText unchanged.
-                sql = sql + " where name >= '" + Replace(ChipText, "'", "''")
+                ' comma is used as the bound. Text without a comma is used whole.
+                sql = sql + " where name >= '" + Replace(ChipText, "'", "''") + "'"
 
                 iNummerPruef = Len(CBBis.Text)
+                ChipText = CBBis.Text
                 For iCounter = 1 To iNummerPruef
                     If Mid(CBBis.Text, iCounter, 1) = "," Then
                         ChipText = Mid(CBBis.Text, 1, iCounter - 1)
                         Exit For
                     End If
                 Next iCounter
-                sql = sql + "' and name <= '" + Replace(ChipText, "'", "''") + "'"
+                If Trim(CBBis.Text) <> "" Then sql = sql + " and name <= '" + Replace(ChipText, "'", "''") + "'"
                 ' From here on, ChipText carries the caption of the chosen criterion, which the
                 ' report prints. It no longer holds a name.
                 ChipText = RBName.Text
             Else
                 If RBChip.Checked Then 'Chip
-                    sql = sql + " where chipnummer >= '" + Replace(CBVon.Text, "'", "''") + "' and chipnummer <= '" + Replace(CBBis.Text, "'", "''") + "'"
+                    sql = sql + " where chipnummer >= '" + Replace(CBVon.Text, "'", "''") + "'"
+                    If Trim(CBBis.Text) <> "" Then sql = sql + " and chipnummer <= '" + Replace(CBBis.Text, "'", "''") + "'"
                     ChipText = RBChip.Text
                 Else
                     If RBNummer.Checked Then 'Nummer
-                        sql = sql + " where angezeigtenummer >= '" + Replace(CBVon.Text, "'", "''") + "' and angezeigtenummer <= '" + Replace(CBBis.Text, "'", "''") + "'"
+                        sql = sql + " where angezeigtenummer >= '" + Replace(CBVon.Text, "'", "''") + "'"
+                        If Trim(CBBis.Text) <> "" Then sql = sql + " and angezeigtenummer <= '" + Replace(CBBis.Text, "'", "''") + "'"
                         ChipText = RBNummer.Text
                     End If
                 End If
