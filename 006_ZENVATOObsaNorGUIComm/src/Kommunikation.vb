@@ -456,8 +456,8 @@ Public Class Kommunikation
                     aktdb.db_schreib(sql)
                     sql = "delete from kommunikationsschema " & _
                         " where guid = '" & sqlText(eigeneGuid) & "'"
-                    aktdb.db_oeffnen()
                     aktdb.db_schreib(sql)
+                    aktdb.db_schliessen()
                 Else
                     Dim sql As String = "update kommunikationsschema set beendetAm = " & machSQLDatum(Now, aktdb.Art) & _
                         " where guid = '" & sqlText(eigeneGuid) & "'"
@@ -561,7 +561,11 @@ Public Class Kommunikation
     ''' <param name="e"></param>
     ''' <remarks></remarks>
     Private Sub BW1_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bw1.RunWorkerCompleted, bw2.RunWorkerCompleted, bw3.RunWorkerCompleted, bw4.RunWorkerCompleted, bw5.RunWorkerCompleted, bw6.RunWorkerCompleted, bw7.RunWorkerCompleted, bw8.RunWorkerCompleted, bw9.RunWorkerCompleted
-        aktHistorie.Eintrag("Zurodnung beendet")
+        If e.Error Is Nothing Then
+            aktHistorie.Eintrag("Zurodnung beendet")
+        Else
+            aktHistorie.Eintrag("Zurodnung mit Fehler beendet: " & e.Error.Message)
+        End If
         ' This handler runs once per finished worker; it frees that worker's slot. Only the
         ' handler that sees all nine slots empty goes on to reset the state.
         If sender Is bw1 Then bw1 = Nothing
