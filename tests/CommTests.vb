@@ -586,6 +586,13 @@ Public Class CommProgrammTests
         Assert.Equal("3", Wert(db, "select count(*) from buchungenII"))
         ' der bekannte Kontrollpunkt mit dem SMA davor; die Datei (Kollektor 778877) wird nachverbucht
         Assert.Equal("kp1 s1 1", Wert(db, "select concat(kontrollpunkt, ' ', sma, ' ', verbuchkz) from buchungen"))
+        ' zwei SMA mit der angezeigten Nummer 2: der neue Chip geht an den freien, gültigen zweiten
+        db.db_schreib("insert into sma (guid, name, vorname, angezeigtenummer, chipnummer, gueltigvon, gueltigbis) values ('s2a', 'Alt', 'A', '2', 'X', '2020-01-01 00:00', '2020-12-31 23:59')")
+        db.db_schreib("insert into sma (guid, name, vorname, angezeigtenummer, chipnummer, gueltigvon, gueltigbis) values ('s2b', 'Neu', 'N', '2', '', '2026-01-01 00:00', '2026-12-31 23:59')")
+        File.WriteAllText(Wurzel & "frei.800", "1A03010A1E00" & "010013020001" & "010000A1B2C3")
+        LesenUeberSchema(7, Wurzel & "frei.800")
+        Assert.Equal("11 22 31", Wert(db, "select group_concat(fehlerart order by fehlerart separator ' ') from fehlerverwaltung"))
+        Assert.Equal("s2b", Wert(db, "select group_concat(distinct sma) from buchungen where sma like 's2%'"))
     End Sub
 
     <Fact>

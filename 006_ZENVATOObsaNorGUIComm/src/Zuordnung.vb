@@ -71,7 +71,7 @@ Module Zuordnung
                 datum = dsDaten.Tables("Daten").Rows(i).Item(0)
             Catch ex As Exception
                 'keine Daten, weiter
-                i += 1
+                GoTo 1004
             End Try
 
             fehler = 0
@@ -858,8 +858,8 @@ Module Zuordnung
                     If aktdb.Ergebnis.Tables(0).Rows(i).Item(3) = "" Then
                         'gefunden einfach weg
 
-                        If CDate(aktdb.Ergebnis.Tables(0).Rows(0).Item(1)) <= datum And CDate(aktdb.Ergebnis.Tables(0).Rows(0).Item(2)) >= datum Then
-                            sma = aktdb.Ergebnis.Tables(0).Rows(0).Item(0)
+                        If CDate(aktdb.Ergebnis.Tables(0).Rows(i).Item(1)) <= datum And CDate(aktdb.Ergebnis.Tables(0).Rows(i).Item(2)) >= datum Then
+                            sma = aktdb.Ergebnis.Tables(0).Rows(i).Item(0)
                             ' updaten der anzeigenr
                             sql = "update sma set chipnummer = '" + sqlText(chipNummer) + "' where angezeigtenummer = '" + anzeige + "'"
                             aktdb.db_schreib(sql)
@@ -867,7 +867,7 @@ Module Zuordnung
                             fehler = 0
                             smaTest = 1
                         Else
-                            sma = aktdb.Ergebnis.Tables(0).Rows(0).Item(0)
+                            sma = aktdb.Ergebnis.Tables(0).Rows(i).Item(0)
                             ' updaten der anzeigenr
                             sql = "update sma set chipnummer = '" + sqlText(chipNummer) + "' where angezeigtenummer = '" + anzeige + "'"
                             aktdb.db_schreib(sql)
@@ -1007,15 +1007,15 @@ Module Zuordnung
                     If aktdb.Ergebnis.Tables(0).Rows(i).Item(3) = "" Then
                         'gefunden einfach weg
 
-                        If CDate(aktdb.Ergebnis.Tables(0).Rows(0).Item(1)) <= datum And CDate(aktdb.Ergebnis.Tables(0).Rows(0).Item(2)) >= datum Then
-                            ereignis = aktdb.Ergebnis.Tables(0).Rows(0).Item(0)
+                        If CDate(aktdb.Ergebnis.Tables(0).Rows(i).Item(1)) <= datum And CDate(aktdb.Ergebnis.Tables(0).Rows(i).Item(2)) >= datum Then
+                            ereignis = aktdb.Ergebnis.Tables(0).Rows(i).Item(0)
                             ' updaten der anzeigenr
                             sql = "update ereignisse set chipnummer = '" + sqlText(chipNummer) + "' where angezeigtenr = '" + anzeige + "'"
                             aktdb.db_schreib(sql)
                             fehler = 0
                             ereignisTest = 1
                         Else
-                            ereignis = aktdb.Ergebnis.Tables(0).Rows(0).Item(0)
+                            ereignis = aktdb.Ergebnis.Tables(0).Rows(i).Item(0)
                             ' updaten der anzeigenr
                             sql = "update ereignisse set chipnummer = '" + sqlText(chipNummer) + "' where angezeigtenr = '" + anzeige + "'"
                             aktdb.db_schreib(sql)
@@ -1143,15 +1143,15 @@ Module Zuordnung
                 For i = 0 To aktdb.Ergebnis.Tables(0).Rows.Count - 1
                     If aktdb.Ergebnis.Tables(0).Rows(i).Item(3) = "" Then
 
-                        If CDate(aktdb.Ergebnis.Tables(0).Rows(0).Item(1)) <= datum And CDate(aktdb.Ergebnis.Tables(0).Rows(0).Item(2)) >= datum Then
-                            kontrollPunkt = aktdb.Ergebnis.Tables(0).Rows(0).Item(0)
+                        If CDate(aktdb.Ergebnis.Tables(0).Rows(i).Item(1)) <= datum And CDate(aktdb.Ergebnis.Tables(0).Rows(i).Item(2)) >= datum Then
+                            kontrollPunkt = aktdb.Ergebnis.Tables(0).Rows(i).Item(0)
                             ' updaten der anzeigenr
                             sql = "update kontrollpunkte set chipnummer = '" + sqlText(chipNummer) + "' where angezeigtenummer = '" + anzeige + "'"
                             aktdb.db_schreib(sql)
                             fehler = 0
                             kontrollPunktTest = 1
                         Else
-                            kontrollPunkt = aktdb.Ergebnis.Tables(0).Rows(0).Item(0)
+                            kontrollPunkt = aktdb.Ergebnis.Tables(0).Rows(i).Item(0)
                             ' updaten der anzeigenr
                             sql = "update kontrollpunkte set chipnummer = '" + sqlText(chipNummer) + "' where angezeigtenummer = '" + anzeige + "'"
                             aktdb.db_schreib(sql)
@@ -1302,6 +1302,7 @@ Module Zuordnung
 
                             Else
                                 'nur einer da, also das Ende suchen wenn ereignisse auftauchen die da schonmal waren spong
+                                anzEnde = dsDaten.Tables(0).Rows.Count - 1
                                 For i = anzStart + 1 To dsDaten.Tables(0).Rows.Count - 1
                                     ' Only the start found: the range ends before the first later
                                     ' checkpoint outside the route. Blank checkpoints, such as SMA
@@ -1430,9 +1431,9 @@ Module Zuordnung
                     schreibFehler(dsDaten.Tables(0).Rows(xnr).Item(6), 73, ueberSetz.GetString("Reihenfolge"), dsDaten.Tables(0).Rows(xnr).Item(1), dsDaten.Tables(0).Rows(xnr).Item(0))
                 End If
             End If
-            ' Runs for every row, so a checkpoint seen several times in a segment is checked once
+            ' Runs for every row with a checkpoint, so a checkpoint seen several times in a segment is checked once
             ' per sighting. Rows before the first segment have no count to check (pruefAnzahl 0).
-            If Not (pruefAnzahl(dsDaten, anzStart, anzEnde, dsDaten.Tables(0).Rows(xnr).Item(3)) = 0) Then
+            If Trim(dsDaten.Tables(0).Rows(xnr).Item(3)) <> "" AndAlso Not (pruefAnzahl(dsDaten, anzStart, anzEnde, dsDaten.Tables(0).Rows(xnr).Item(3)) = 0) Then
 
                 Try
                     schreibFehler(dsDaten.Tables(0).Rows(anzStart).Item(6), 74, ueberSetz.GetString("AnzahlFehler"), dsDaten.Tables(0).Rows(xnr).Item(1), dsDaten.Tables(0).Rows(xnr).Item(0))
