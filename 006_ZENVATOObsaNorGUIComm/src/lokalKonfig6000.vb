@@ -177,9 +177,9 @@ Public Class lokalKonfig6000
                         Exit Sub
                     Else
                         Try
-                            ' The port must parse as an Integer of at least 1. No upper limit is
-                            ' checked here, and machHexPort uses the value as entered.
-                            If CType(Me.TBPort.Text, Integer) < 1 Then
+                            ' The port must parse as an Integer from 1 to 65535, and machHexPort
+                            ' uses the value as entered.
+                            If CType(Me.TBPort.Text, Integer) < 1 Or CType(Me.TBPort.Text, Integer) > 65535 Then
                                 MsgBox(globalComm.ueberSetz.GetString("PortFalsch"), vbCritical)
                                 Exit Sub
                             End If
@@ -570,8 +570,8 @@ Public Class lokalKonfig6000
 
         Do
             Try
-                ' The loop is left only after a successful write. Exceptions are swallowed and the
-                ' write is tried again. File number 1 is opened and closed on every call.
+                ' The loop is left after one attempt. Exceptions are swallowed and the line is
+                ' dropped. File number 1 is opened and closed on every call.
                 FileOpen(1, debugAnzeigeDatei, OpenMode.Append, OpenAccess.ReadWrite, OpenShare.Default)
                 PrintLine(1, Format(Now, "dd.MM.yyyy HH:mm:ss") & " lokalKonfig6000 " & inhalt)
                 FileClose(1)
@@ -580,7 +580,7 @@ Public Class lokalKonfig6000
                 Exit Do
             Catch ex As Exception
                 ' nix mir doch egal ob der Debug klemmt
-
+                Exit Do
             End Try
         Loop
     End Sub
@@ -677,11 +677,11 @@ Public Class lokalKonfig6000
         Dim laufi As Integer
 
         hexwert = Hex(CType(eingabe, Integer))
-        ' The hex string is padded to an even length so it splits into whole bytes. For example,
+        ' The hex string is padded to four digits so it splits into two whole bytes. For example,
         ' 256 gives "100", which becomes "0100" and is sent as 0x01 0x00.
-        If Len(hexwert) Mod 2 = 1 Then
+        Do While Len(hexwert) < 4
             hexwert = "0" + hexwert
-        End If
+        Loop
         machHexPort = ""
         For laufi = 1 To Len(hexwert) Step 2
             ' Each pair of hex digits becomes one character. machSendeBuffer turns it back into a
@@ -757,7 +757,7 @@ Public Class lokalKonfig6000
         Next laufi
 
         ' The port bytes start at byte 2. For example, 8080 arrives as "1F90" and is sent as 0x1F
-        ' 0x90, high byte first. A port below 256 yields one byte, so byte 3 stays 0.
+        ' 0x90, high byte first. A port below 256 yields 0x00 as its high byte.
         For laufi = 1 To Len(strVier)
             sendeBuffer(laufi + 1) = Asc(Mid(strVier, laufi, 1))
         Next laufi
