@@ -226,6 +226,12 @@ Public Class CustomizingTests
         ' MD5 von "pw", 32 Hex-Ziffern groß
         Assert.Equal("8FE4C11451281C094A6578E6DDBF5EED", Wert(db, "select passwort from benutzerverwaltung where anmeldung = 'meier'"))
         Assert.True(Teil(f, "GBDetail").Enabled)
+        ' geladen und unverändert gespeichert: das Passwort bleibt
+        DoppelKlick(f, "DGVBenutzer")
+        Using d As New Dialoge("Yes")
+            Klick(f, "PictureBox5")
+        End Using
+        Assert.Equal("8FE4C11451281C094A6578E6DDBF5EED", Wert(db, "select passwort from benutzerverwaltung where anmeldung = 'meier'"))
 
         Teil(f, "CBModule").Text = "Kunden"
         Klick(f, "Button1")

@@ -15,6 +15,7 @@ Public Class CustomizingBenutzerverwaltung
     Private dsModuln As DataSet
     Private geaendert As Boolean
     Private groesseAendern As CResizer
+    Private geladenesPasswort As String = ""
 
 
     Private WithEvents HotKey As CLsHotKey = New CLsHotKey(Me)
@@ -120,6 +121,7 @@ Public Class CustomizingBenutzerverwaltung
     Private Sub PictureBox6_Click(sender As Object, e As System.EventArgs) Handles PictureBox6.Click
         geaendert = True
         TBBenutzerGuid.Text = Guid.NewGuid.ToString
+        geladenesPasswort = ""
         TBAnmeldung.Focus()
     End Sub
 
@@ -137,16 +139,23 @@ Public Class CustomizingBenutzerverwaltung
             Exit Sub
         End If
 
+        If Trim(TBBenutzerGuid.Text) = "" Then
+            TBBenutzerGuid.Text = Guid.NewGuid.ToString
+            geladenesPasswort = ""
+        End If
+
         sqlBefehl = "delete from benutzerverwaltung where guid = '" & TBBenutzerGuid.Text & "'"
         aktDB.db_schreib(sqlBefehl)
 
         Dim inputForPasswordString As String
         Dim inputForPasswordArray() As Byte
         inputForPasswordString = TBPasswort.Text
-        inputForPasswordArray = System.Text.Encoding.ASCII.GetBytes(inputForPasswordString)
-        Dim passwortHash As New System.Security.Cryptography.MD5CryptoServiceProvider
-        inputForPasswordArray = passwortHash.ComputeHash(inputForPasswordArray)
-        inputForPasswordString = ByteArrayToString(inputForPasswordArray)
+        If geladenesPasswort = "" OrElse inputForPasswordString <> geladenesPasswort Then
+            inputForPasswordArray = System.Text.Encoding.ASCII.GetBytes(inputForPasswordString)
+            Dim passwortHash As New System.Security.Cryptography.MD5CryptoServiceProvider
+            inputForPasswordArray = passwortHash.ComputeHash(inputForPasswordArray)
+            inputForPasswordString = ByteArrayToString(inputForPasswordArray)
+        End If
 
         sqlBefehl = "insert into benutzerverwaltung (guid, anmeldung, passwort) values ('"
         sqlBefehl = sqlBefehl & TBBenutzerGuid.Text & "','"
@@ -154,6 +163,12 @@ Public Class CustomizingBenutzerverwaltung
         sqlBefehl = sqlBefehl & inputForPasswordString & "')"
 
         aktDB.db_schreib(sqlBefehl)
+        If aktDB.betroffeneSaetze < 1 Then
+            MsgBox(aktDB.Meldung, MsgBoxStyle.Critical)
+            aktHistorie.Eintrag("Fehler beim Schreiben des Benutzers : " & Chr(13) + Chr(10) & aktDB.Meldung)
+            benutzer_anzeigen()
+            Exit Sub
+        End If
         benutzer_anzeigen()
 
         If MsgBox(ueberSetz.GetString("DetailsBearbeiten"), MsgBoxStyle.YesNo Or MsgBoxStyle.Question) = MsgBoxResult.No Then
@@ -212,6 +227,7 @@ Public Class CustomizingBenutzerverwaltung
             TBBenutzerGuid.Text = DGVBenutzer.CurrentRow.Cells.Item(0).Value
             TBAnmeldung.Text = DGVBenutzer.CurrentRow.Cells.Item(1).Value
             TBPasswort.Text = DGVBenutzer.CurrentRow.Cells.Item(2).Value
+            geladenesPasswort = TBPasswort.Text
             GBDetail.Enabled = True
             benutzerRechteLesenAnzeigen()
         Catch ex As Exception
@@ -324,7 +340,12 @@ Public Class CustomizingBenutzerverwaltung
             End If
 
         Catch ex As Exception
-
+            TBModul.Text = ""
+            CBXgenerell.Checked = False
+            CBXNeu.Checked = False
+            CBXLoeschen.Checked = False
+            CBXEditieren.Checked = False
+            CBXDrucken.Checked = False
         End Try
 
     End Sub
