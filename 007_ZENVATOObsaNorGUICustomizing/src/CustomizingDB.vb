@@ -381,8 +381,8 @@ Public Class CustomizingDB
 
         For Each oRow As DataRow In oTable.Rows
             ' Column 0 is the server name and column 1 the instance name. For a default instance
-            ' the instance is empty, so the entry ends in a backslash, for example "HOST\".
-            Me.CBServer.Items.Add(oRow(0).ToString & "\" & oRow(1).ToString)
+            ' the instance is empty, so the entry is the server name alone, for example "HOST".
+            Me.CBServer.Items.Add(oRow(0).ToString & If(oRow(1).ToString = "", "", "\" & oRow(1).ToString))
         Next
         Me.Cursor = Cursor
     End Sub
@@ -518,6 +518,7 @@ Public Class CustomizingDB
             ' are doubled so that the name cannot end the quoted identifier, for example a`b
             ' becomes `a``b`.
             aktDB.db_schreib("create database `" & Replace(TBYDatenbank.Text, "`", "``") & "`")
+            aktDB.db_schliessen()
         Else
             Exit Sub
         End If
