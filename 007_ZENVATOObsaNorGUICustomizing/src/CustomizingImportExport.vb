@@ -218,6 +218,11 @@ Public Class CustomizingImportExport
             Exit Sub
         End If
 
+        If Not CBIDatenBank.Items.Contains(CBIDatenBank.Text) Then
+            MsgBox(ueberSetz.GetString("TabelleWaehlen"), MsgBoxStyle.Critical)
+            Exit Sub
+        End If
+
         ' Delete followed by insert on the same guid acts as an update of the schema row. The
         ' detail rows in importdaten keep that guid and survive the update.
         sql = "delete from importschema where guid = '" & sqlText(TBIGuid.Text) & "'"
@@ -385,8 +390,7 @@ Public Class CustomizingImportExport
             TBIDName.Text = ""
             TBIDName.ReadOnly = False
             NUPDI.Value = 1
-            ' Clearing the table text also empties the field list through TextChanged.
-            CBIDatenBank.Text = ""
+            ' The table text stays, so the field list remains available for the next detail row.
             CBIDatenFeld.Text = ""
 
         End If
@@ -536,6 +540,11 @@ Public Class CustomizingImportExport
             Exit Sub
         End If
 
+        If Not CBEDatenBank.Items.Contains(CBEDatenBank.Text) Then
+            MsgBox(ueberSetz.GetString("TabelleWaehlen"), MsgBoxStyle.Critical)
+            Exit Sub
+        End If
+
         sql = "delete from exportschema where guid = '" & sqlText(TBEGuid.Text) & "'"
         aktDB.db_schreib(sql)
 
@@ -648,7 +657,6 @@ Public Class CustomizingImportExport
             TBEName.Text = ""
             TBEName.ReadOnly = False
             NUPDE.Value = 1
-            CBEDatenBank.Text = ""
             CBEDatenFeld.Text = ""
 
         End If
