@@ -233,7 +233,7 @@ Public Class CustomizingModulverwaltung
                 Gdz_zeile.Item(1) = DGVfreigegeben.CurrentRow.Cells(1).Value
                 Gdz_zeile.Item(2) = DGVfreigegeben.CurrentRow.Cells(2).Value
                 Gdz_zeile.Item(3) = DGVfreigegeben.CurrentRow.Cells(3).Value
-                dsModuln.Tables("Bezeichnung").Rows.Add(Gdz_zeile)
+                If Not istVerfuegbar(Gdz_zeile.Item(0)) Then dsModuln.Tables("Bezeichnung").Rows.Add(Gdz_zeile)
                 dsFreiModul.Tables("Bezeichnung").Rows.Item(i).Delete()
                 Exit For
             End If
@@ -245,6 +245,13 @@ Public Class CustomizingModulverwaltung
         DGVfreigegeben.Columns(1).Visible = False
         dgvUeberSetz(DGVfreigegeben, "ZENVATO.ObsaNor.GUI.Customizing")
     End Sub
+
+    Private Function istVerfuegbar(ByVal schluessel As Object) As Boolean
+        For Each zeile As DataRow In dsModuln.Tables("Bezeichnung").Rows
+            If zeile.RowState <> DataRowState.Deleted AndAlso zeile.Item(0) = schluessel Then Return True
+        Next
+        Return False
+    End Function
 
     Private Sub PictureBox1_Click(sender As Object, e As System.EventArgs) Handles PictureBox1.Click
         aktXMLDatei = New CXMLHandling
@@ -303,7 +310,8 @@ Public Class CustomizingModulverwaltung
                 Try
                     ' The file opens in its associated program. A missing file or no association
                     ' only shows the error text.
-                    Dim Proc As System.Diagnostics.Process = System.Diagnostics.Process.Start(ProcInfo)
+                    Using Proc As System.Diagnostics.Process = System.Diagnostics.Process.Start(ProcInfo)
+                    End Using
                 Catch ex As Exception
                     MessageBox.Show(ex.Message)
                 End Try
