@@ -88,7 +88,7 @@ Public Class CustomizingPasswort
             Exit Sub
         End If
 
-        aktXMLDatei.Ergebnis.Tables("Einstellungen").Rows(0)("Aart") = TBPWDneu.Text
+        aktXMLDatei.Ergebnis.Tables("Einstellungen").Rows(0)("Aart") = Trim(TBPWDneu.Text)
 
         aktXMLDatei.schreiben()
         aktHistorie.Eintrag("Das Passwort für den Customizing - Bereich wurde geändert !")
