@@ -161,7 +161,7 @@ Public Class Form1
 
 
                 If aktXMLDatei.Ergebnis.Tables("Einstellungen").Rows(0).IsNull("DatenbankArt") _
-                        And aktXMLDatei.Ergebnis.Tables("Einstellungen").Rows(0).IsNull("ConnectionString") Then
+                        Or aktXMLDatei.Ergebnis.Tables("Einstellungen").Rows(0).IsNull("ConnectionString") Then
                     schonquestioniert = False
                 End If
 
@@ -208,6 +208,7 @@ Public Class Form1
 
         Dim modulVer As New CustomizingModulverwaltung
         modulVer.ShowDialog()
+        modulVer.Dispose()
         modulVer = Nothing
 
         Me.eintragenHotKey()
@@ -218,6 +219,7 @@ Public Class Form1
         Me.entfernenHotKey()
         Dim lizenz As New CustomizingLizenz
         lizenz.ShowDialog()
+        lizenz.Dispose()
         lizenz = Nothing
         Me.eintragenHotKey()
     End Sub
@@ -226,6 +228,7 @@ Public Class Form1
         Me.entfernenHotKey()
         Dim datenbank As New CustomizingDB
         datenbank.ShowDialog()
+        datenbank.Dispose()
         datenbank = Nothing
         Me.eintragenHotKey()
     End Sub
@@ -234,6 +237,7 @@ Public Class Form1
         Me.entfernenHotKey()
         Dim benutzerv As New CustomizingBenutzerverwaltung
         benutzerv.ShowDialog()
+        benutzerv.Dispose()
         benutzerv = Nothing
         Me.eintragenHotKey()
     End Sub
@@ -242,6 +246,7 @@ Public Class Form1
         Me.entfernenHotKey()
         Dim passwort As New CustomizingPasswort
         passwort.ShowDialog()
+        passwort.Dispose()
         passwort = Nothing
         Me.eintragenHotKey()
     End Sub
@@ -254,6 +259,7 @@ Public Class Form1
         Me.entfernenHotKey()
         Dim importExport As New CustomizingImportExport
         importExport.ShowDialog()
+        importExport.Dispose()
         importExport = Nothing
         Me.eintragenHotKey()
     End Sub
@@ -306,6 +312,7 @@ Public Class Form1
                     ' The PDF is opened through the shell. A missing file or missing viewer raises
                     ' an exception, which is shown to the user here instead of ending the program.
                     prozzz = System.Diagnostics.Process.Start(startInfo)
+                    If prozzz IsNot Nothing Then prozzz.Dispose()
                 Catch ex As Exception
                     MessageBox.Show(ex.Message)
                 End Try
