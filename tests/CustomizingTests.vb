@@ -184,7 +184,7 @@ Public Class CustomizingTests
     End Sub
 
     <Fact>
-    Public Sub Anmeldung_Passwort_oder_Tagesschluessel()
+    Public Sub Anmeldung_nur_mit_Passwort()
         NeueWurzel()
         Einstellungen("", "")
         BelSetzen("Aart", "geheim")
@@ -198,10 +198,16 @@ Public Class CustomizingTests
         Teil(f, "TBPasswort").Text = "geheim"
         Klick(f, "PictureBox1")
         Assert.False(f.Visible)
+        ' Ein aus dem Datum errechneter Schlüssel meldet nicht mehr an
         f = Zeigen(New anmeldung)
-        Teil(f, "TBPasswort").Text = CStr((Now.Year * 10000 + Now.Month * 100 + Now.Day) \ 966)
+        Using d As New Dialoge("OK")
+            Teil(f, "TBPasswort").Text = CStr((Now.Year * 10000 + Now.Month * 100 + Now.Day) \ 966)
+            Klick(f, "PictureBox1")
+            Assert.Equal({texte.GetString("FalschesPasswort")}, d.Texte)
+        End Using
+        Assert.True(f.Visible)
+        Teil(f, "TBPasswort").Text = "geheim"
         Klick(f, "PictureBox1")
-        Assert.False(f.Visible)
     End Sub
 
     <Fact>

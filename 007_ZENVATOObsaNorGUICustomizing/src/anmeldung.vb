@@ -49,23 +49,13 @@ Public Class anmeldung
     End Sub
 
     Private Sub anmeldung_bestaetigt()
-        Dim TagesSchluessel As Integer
-
-        TagesSchluessel = (Now.Year * 10000 + Now.Month * 100 + Now.Day) \ 966
-
-        ' interner Schlüssel (sollte regelmäßig gewechselt werden)
-        If Trim(TBPasswort.Text) = Format(TagesSchluessel) Then
+        aktXMLDatei = New CXMLHandling(0, "ZENVATO.ObsaNor.BEL.XML", False)
+        If Trim(TBPasswort.Text) = aktXMLDatei.Ergebnis.Tables("Einstellungen").Rows(0)("Aart") Then
             angemeldet = True
             Me.Close()
         Else
-            aktXMLDatei = New CXMLHandling(0, "ZENVATO.ObsaNor.BEL.XML", False)
-            If Trim(TBPasswort.Text) = aktXMLDatei.Ergebnis.Tables("Einstellungen").Rows(0)("Aart") Then
-                angemeldet = True
-                Me.Close()
-            Else
-                MsgBox(ueberSetz.GetString("FalschesPasswort"), MsgBoxStyle.Critical)
-                aktHistorie.Eintrag("Falsches Passwort bei Customizing !")
-            End If
+            MsgBox(ueberSetz.GetString("FalschesPasswort"), MsgBoxStyle.Critical)
+            aktHistorie.Eintrag("Falsches Passwort bei Customizing !")
         End If
 
     End Sub
