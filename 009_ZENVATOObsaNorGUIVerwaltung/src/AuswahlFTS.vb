@@ -90,9 +90,12 @@ Public Class AuswahlFTS
         VerwFTS = Nothing
         eintragenHotKey()
         anzeige()
-        ' anzeige has just put the first calendar's key here, but it is cleared, so choosing right
-        ' away stores an empty key until a row is clicked.
-        TBGuid.Text = ""
+        ' The key is taken from the current row so that it matches the readable name used when choosing.
+        If DGVFTS.CurrentRow Is Nothing Then
+            TBGuid.Text = ""
+        Else
+            TBGuid.Text = Convert.ToString(DGVFTS.CurrentRow.Cells(0).Value)
+        End If
 
     End Sub
 
@@ -100,8 +103,12 @@ Public Class AuswahlFTS
 
         'Auswählen
         globalFeiertagKalender.gewGuidKalender = TBGuid.Text
-        ' Needs a current row, shown as "(column 1) column 2".
-        globalFeiertagKalender.gewKalenderLesbar = "(" + DGVFTS.CurrentRow.Cells(1).Value + ") " + DGVFTS.CurrentRow.Cells(2).Value
+        ' Uses the current row, shown as "(column 1) column 2"; empty when there is no row.
+        If DGVFTS.CurrentRow Is Nothing Then
+            globalFeiertagKalender.gewKalenderLesbar = ""
+        Else
+            globalFeiertagKalender.gewKalenderLesbar = "(" & Convert.ToString(DGVFTS.CurrentRow.Cells(1).Value) & ") " & Convert.ToString(DGVFTS.CurrentRow.Cells(2).Value)
+        End If
         entfernenHotKey()
         Me.Close()
 
