@@ -225,8 +225,9 @@ Public Class VerwaltungErfassungsgeraet
             machLeer()
 
             ' neuAktiviert is set by any user change of the check box, including unchecking, and
-            ' cleared by New, Delete and a grid double-click.
+            ' cleared by New, Delete, a grid double-click and the release below.
             If neuAktiviert Then
+                neuAktiviert = False
                 ToolStripStatusLabel1.Text = ueberSetz.GetString("BuchungenFreigeben")
                 StatusStrip1.Update()
                 Application.DoEvents()
@@ -390,6 +391,7 @@ Public Class VerwaltungErfassungsgeraet
             .DefaultExt = ".wcf"
             .Filter = ueberSetz.GetString("PINDateien") & " (ZENVATO.ObsaNor.PIN.was.wcf)|ZENVATO.ObsaNor.PIN.was.wcf"
             .InitialDirectory = "\"
+            .RestoreDirectory = True
             If .ShowDialog = Windows.Forms.DialogResult.OK Then
                 ' Drops the four-character ".wcf" extension, e.g. "C:\ZENVATO.ObsaNor.PIN.was.wcf"
                 ' becomes "C:\ZENVATO.ObsaNor.PIN.was", which is the name that is decrypted, read
