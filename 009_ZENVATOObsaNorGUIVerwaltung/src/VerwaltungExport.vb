@@ -67,10 +67,11 @@ Public Class VerwaltungExport
                 Exit Sub
             Else
                 Try
-                    ' A failed delete is ignored; the export then appends its lines to the old
-                    ' content.
+                    ' If the old file cannot be deleted, the export stops with a message.
                     Kill(TBZielDatei.Text)
                 Catch ex As Exception
+                    MsgBox(ex.Message, MsgBoxStyle.Critical)
+                    Exit Sub
                 End Try
             End If
         End If
@@ -158,9 +159,12 @@ Public Class VerwaltungExport
 
         If hauptdatenquelle = "Buchungen" Or hauptdatenquelle = "BuchungenII" Then
             ' If both pickers still hold the 1900-01-01 default from the designer, no date filter
-            ' is applied. If only one was changed, the other bound stays at 1900-01-01.
+            ' is applied. If the end picker still holds the default, no upper bound is applied.
             If (DTPvon.Value <> CType("01.01.1900 00:00", Date)) Or (DTPbis.Value <> CType("01.01.1900 00:00", Date)) Then
-                schema = schema & " where datumuhrzeit >= " & machSQLDatum(DTPvon.Value, aktdb.Art) & " and datumuhrzeit <= " & machSQLDatum(DTPbis.Value, aktdb.Art)
+                schema = schema & " where datumuhrzeit >= " & machSQLDatum(DTPvon.Value, aktdb.Art)
+                If DTPbis.Value <> CType("01.01.1900 00:00", Date) Then
+                    schema = schema & " and datumuhrzeit <= " & machSQLDatum(DTPbis.Value, aktdb.Art)
+                End If
             End If
         End If
 
@@ -189,7 +193,8 @@ Public Class VerwaltungExport
                 ' Column 2 is the 1-based output position and column 3 the column index in the
                 ' source row. Positions without a mapping stay empty, and if two rows share a
                 ' position, the later one wins.
-                ergebnisGesamt(CInt(exportdatenfelder.Tables(0).Rows(feldzaehler)(2)) - 1) = ergebnis.Tables(0).Rows(zaehler)(CInt(exportdatenfelder.Tables(0).Rows(feldzaehler)(3)))
+                Dim feldwert As Object = ergebnis.Tables(0).Rows(zaehler)(CInt(exportdatenfelder.Tables(0).Rows(feldzaehler)(3)))
+                ergebnisGesamt(CInt(exportdatenfelder.Tables(0).Rows(feldzaehler)(2)) - 1) = If(IsDBNull(feldwert), "", feldwert)
             Next
 
             ausgabezeile = ""
@@ -221,7 +226,7 @@ Public Class VerwaltungExport
         aktdb.db_oeffnen()
 
         Select Case tabelle
-            Case "Kontrollpunkte"
+            Case "Kontrollpunkte", "KontrollPunkte"
                 For zzzaehler As Integer = 0 To dsDaten.Tables(0).Rows.Count - 1
                     If Trim(dsDaten.Tables(0).Rows(zzzaehler)(2)) <> "" Then
                         Dim SuchString As String
