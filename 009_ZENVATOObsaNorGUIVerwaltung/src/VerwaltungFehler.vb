@@ -450,6 +450,7 @@ Public Class VerwaltungFehler
 
         End Try
         machAktuellNull()
+        einlesenAnzeigen()
     End Sub
 
     Private Sub PictureBox6_Click(sender As Object, e As System.EventArgs) Handles PictureBox6.Click
