@@ -477,6 +477,12 @@ Datenbankgarnichtdurchgeführt:
 
     Private Sub DGVKunden_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles DGVKunden.DoubleClick
 
+        If globalVerwaltung.nurNeu = True Then
+            globalVerwaltung.nurNeu = False
+            LASpeichern.Visible = False 'Speichern
+            PBSpeichern.Visible = False 'Speichern
+        End If
+
         TBBezeichnung.Visible = True
         TBKundenNummer.Visible = True
 
