@@ -70,13 +70,23 @@ Public Class VerwaltungRestore
         End Try
 
         ' Sicherungsdatei T005 laden , ist wenn nicht geladen nicht lesbar
-        ganz_global.datei_entschluesseln(_f & "t005.was")
-        ds = New DataSet
-        ds.ReadXml(_f & "t005.was")
-        ganz_global.datei_verschluesseln(_f & "t005.was")
+        Dim versionPasst As Boolean
+        Try
+            ganz_global.datei_entschluesseln(_f & "t005.was")
+            ds = New DataSet
+            Try
+                ds.ReadXml(_f & "t005.was")
+            Finally
+                ganz_global.datei_verschluesseln(_f & "t005.was")
+            End Try
+            versionPasst = (ds.Tables(0).Rows(0).Item(0) = "2.1.6.6")
+        Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
+            Exit Sub
+        End Try
 
         ' Vergleichen ob Versionen kompatiebel sind
-        If ds.Tables(0).Rows(0).Item(0) <> "2.1.6.6" Then
+        If Not versionPasst Then
             MsgBox(ueberSetz.GetString("VersionPasstNicht"), MsgBoxStyle.Critical)
             ' Declining here leaves everything untouched. Accepting logs both versions and
             ' continues with the restore.
@@ -184,8 +194,11 @@ Public Class VerwaltungRestore
             ' name. The loop below runs over whatever length the array has once that call returns.
             Dim _varSQL(0) As String
             ds = New DataSet
-            ds.ReadXml(_f & "t001.was")
-            ganz_global.datei_verschluesseln(_f & "t001.was")
+            Try
+                ds.ReadXml(_f & "t001.was")
+            Finally
+                ganz_global.datei_verschluesseln(_f & "t001.was")
+            End Try
             ganz_global.machSQLBefehl(_varSQL, ds, "benutzerrechte")
 
 
@@ -200,7 +213,7 @@ Public Class VerwaltungRestore
                     ' statement. The loop goes on with the next statement either way, so one bad
                     ' row does not stop the rest of the table.
                     If aktdb.Meldung <> "" Then
-                        aktHistorie.Eintrag("Fehler beim Restore : " & vbNewLine & befehl & vbNewLine & aktdb.Meldung)
+                        aktHistorie.Eintrag("Fehler beim Restore : " & vbNewLine & _varSQL(i) & vbNewLine & aktdb.Meldung)
 
                         ' _fehlerVorhanden starts True, so the first failed statement shows the
                         ' error and then asks whether further errors should be shown. Answering No
@@ -235,8 +248,11 @@ Public Class VerwaltungRestore
 
             Dim _varSQL(0) As String
             ds = New DataSet
-            ds.ReadXml(_f & "t002.was")
-            ganz_global.datei_verschluesseln(_f & "t002.was")
+            Try
+                ds.ReadXml(_f & "t002.was")
+            Finally
+                ganz_global.datei_verschluesseln(_f & "t002.was")
+            End Try
             ganz_global.machSQLBefehl(_varSQL, ds, "benutzerverwaltung")
 
             For i = 0 To _varSQL.GetLength(0) - 1
@@ -244,7 +260,7 @@ Public Class VerwaltungRestore
                 If Trim(_varSQL(i)) <> "" Then
                     aktdb.db_schreib(_varSQL(i))
                     If aktdb.Meldung <> "" Then
-                        aktHistorie.Eintrag("Fehler beim Restore : " & vbNewLine & befehl & vbNewLine & aktdb.Meldung)
+                        aktHistorie.Eintrag("Fehler beim Restore : " & vbNewLine & _varSQL(i) & vbNewLine & aktdb.Meldung)
                         If _fehlerVorhanden = True Then
                             MsgBox(ueberSetz.GetString("FehlerSchreiben") & vbNewLine & aktdb.Meldung, MsgBoxStyle.Critical)
                             If MsgBox(ueberSetz.GetString("weitereFehler"), MsgBoxStyle.Question + MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
@@ -272,8 +288,11 @@ Public Class VerwaltungRestore
 
             Dim _varSQL(0) As String
             ds = New DataSet
-            ds.ReadXml(_f & "t003.was")
-            ganz_global.datei_verschluesseln(_f & "t003.was")
+            Try
+                ds.ReadXml(_f & "t003.was")
+            Finally
+                ganz_global.datei_verschluesseln(_f & "t003.was")
+            End Try
             ganz_global.machSQLBefehl(_varSQL, ds, "buchungen")
 
             For i = 0 To _varSQL.GetLength(0) - 1
@@ -281,7 +300,7 @@ Public Class VerwaltungRestore
                 If Trim(_varSQL(i)) <> "" Then
                     aktdb.db_schreib(_varSQL(i))
                     If aktdb.Meldung <> "" Then
-                        aktHistorie.Eintrag("Fehler beim Restore : " & vbNewLine & befehl & vbNewLine & aktdb.Meldung)
+                        aktHistorie.Eintrag("Fehler beim Restore : " & vbNewLine & _varSQL(i) & vbNewLine & aktdb.Meldung)
                         If _fehlerVorhanden = True Then
                             MsgBox(ueberSetz.GetString("FehlerSchreiben") & vbNewLine & aktdb.Meldung, MsgBoxStyle.Critical)
                             If MsgBox(ueberSetz.GetString("weitereFehler"), MsgBoxStyle.Question + MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
@@ -308,8 +327,11 @@ Public Class VerwaltungRestore
 
             Dim _varSQL(0) As String
             ds = New DataSet
-            ds.ReadXml(_f & "t004.was")
-            ganz_global.datei_verschluesseln(_f & "t004.was")
+            Try
+                ds.ReadXml(_f & "t004.was")
+            Finally
+                ganz_global.datei_verschluesseln(_f & "t004.was")
+            End Try
             ganz_global.machSQLBefehl(_varSQL, ds, "buchungenII")
 
             For i = 0 To _varSQL.GetLength(0) - 1
@@ -317,7 +339,7 @@ Public Class VerwaltungRestore
                 If Trim(_varSQL(i)) <> "" Then
                     aktdb.db_schreib(_varSQL(i))
                     If aktdb.Meldung <> "" Then
-                        aktHistorie.Eintrag("Fehler beim Restore : " & vbNewLine & befehl & vbNewLine & aktdb.Meldung)
+                        aktHistorie.Eintrag("Fehler beim Restore : " & vbNewLine & _varSQL(i) & vbNewLine & aktdb.Meldung)
                         If _fehlerVorhanden = True Then
                             MsgBox(ueberSetz.GetString("FehlerSchreiben") & vbNewLine & aktdb.Meldung, MsgBoxStyle.Critical)
                             If MsgBox(ueberSetz.GetString("weitereFehler"), MsgBoxStyle.Question + MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
@@ -346,8 +368,11 @@ Public Class VerwaltungRestore
 
             Dim _varSQL(0) As String
             ds = New DataSet
-            ds.ReadXml(_f & "t005.was")
-            ganz_global.datei_verschluesseln(_f & "t005.was")
+            Try
+                ds.ReadXml(_f & "t005.was")
+            Finally
+                ganz_global.datei_verschluesseln(_f & "t005.was")
+            End Try
             ganz_global.machSQLBefehl(_varSQL, ds, "einstellungen")
 
             For i = 0 To _varSQL.GetLength(0) - 1
@@ -355,7 +380,7 @@ Public Class VerwaltungRestore
                 If Trim(_varSQL(i)) <> "" Then
                     aktdb.db_schreib(_varSQL(i))
                     If aktdb.Meldung <> "" Then
-                        aktHistorie.Eintrag("Fehler beim Restore : " & vbNewLine & befehl & vbNewLine & aktdb.Meldung)
+                        aktHistorie.Eintrag("Fehler beim Restore : " & vbNewLine & _varSQL(i) & vbNewLine & aktdb.Meldung)
                         If _fehlerVorhanden = True Then
                             MsgBox(ueberSetz.GetString("FehlerSchreiben") & vbNewLine & aktdb.Meldung, MsgBoxStyle.Critical)
                             If MsgBox(ueberSetz.GetString("weitereFehler"), MsgBoxStyle.Question + MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
@@ -382,8 +407,11 @@ Public Class VerwaltungRestore
 
             Dim _varSQL(0) As String
             ds = New DataSet
-            ds.ReadXml(_f & "t006.was")
-            ganz_global.datei_verschluesseln(_f & "t006.was")
+            Try
+                ds.ReadXml(_f & "t006.was")
+            Finally
+                ganz_global.datei_verschluesseln(_f & "t006.was")
+            End Try
             ganz_global.machSQLBefehl(_varSQL, ds, "erfassungsgeraete")
 
             For i = 0 To _varSQL.GetLength(0) - 1
@@ -391,7 +419,7 @@ Public Class VerwaltungRestore
                 If Trim(_varSQL(i)) <> "" Then
                     aktdb.db_schreib(_varSQL(i))
                     If aktdb.Meldung <> "" Then
-                        aktHistorie.Eintrag("Fehler beim Restore : " & vbNewLine & befehl & vbNewLine & aktdb.Meldung)
+                        aktHistorie.Eintrag("Fehler beim Restore : " & vbNewLine & _varSQL(i) & vbNewLine & aktdb.Meldung)
                         If _fehlerVorhanden = True Then
                             MsgBox(ueberSetz.GetString("FehlerSchreiben") & vbNewLine & aktdb.Meldung, MsgBoxStyle.Critical)
                             If MsgBox(ueberSetz.GetString("weitereFehler"), MsgBoxStyle.Question + MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
@@ -418,8 +446,11 @@ Public Class VerwaltungRestore
 
             Dim _varSQL(0) As String
             ds = New DataSet
-            ds.ReadXml(_f & "t007.was")
-            ganz_global.datei_verschluesseln(_f & "t007.was")
+            Try
+                ds.ReadXml(_f & "t007.was")
+            Finally
+                ganz_global.datei_verschluesseln(_f & "t007.was")
+            End Try
             ganz_global.machSQLBefehl(_varSQL, ds, "exportdaten")
 
             For i = 0 To _varSQL.GetLength(0) - 1
@@ -427,7 +458,7 @@ Public Class VerwaltungRestore
                 If Trim(_varSQL(i)) <> "" Then
                     aktdb.db_schreib(_varSQL(i))
                     If aktdb.Meldung <> "" Then
-                        aktHistorie.Eintrag("Fehler beim Restore : " & vbNewLine & befehl & vbNewLine & aktdb.Meldung)
+                        aktHistorie.Eintrag("Fehler beim Restore : " & vbNewLine & _varSQL(i) & vbNewLine & aktdb.Meldung)
                         If _fehlerVorhanden = True Then
                             MsgBox(ueberSetz.GetString("FehlerSchreiben") & vbNewLine & aktdb.Meldung, MsgBoxStyle.Critical)
                             If MsgBox(ueberSetz.GetString("weitereFehler"), MsgBoxStyle.Question + MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
@@ -454,8 +485,11 @@ Public Class VerwaltungRestore
 
             Dim _varSQL(0) As String
             ds = New DataSet
-            ds.ReadXml(_f & "t008.was")
-            ganz_global.datei_verschluesseln(_f & "t008.was")
+            Try
+                ds.ReadXml(_f & "t008.was")
+            Finally
+                ganz_global.datei_verschluesseln(_f & "t008.was")
+            End Try
             ganz_global.machSQLBefehl(_varSQL, ds, "exportschema")
 
             For i = 0 To _varSQL.GetLength(0) - 1
@@ -463,7 +497,7 @@ Public Class VerwaltungRestore
                 If Trim(_varSQL(i)) <> "" Then
                     aktdb.db_schreib(_varSQL(i))
                     If aktdb.Meldung <> "" Then
-                        aktHistorie.Eintrag("Fehler beim Restore : " & vbNewLine & befehl & vbNewLine & aktdb.Meldung)
+                        aktHistorie.Eintrag("Fehler beim Restore : " & vbNewLine & _varSQL(i) & vbNewLine & aktdb.Meldung)
                         If _fehlerVorhanden = True Then
                             MsgBox(ueberSetz.GetString("FehlerSchreiben") & vbNewLine & aktdb.Meldung, MsgBoxStyle.Critical)
                             If MsgBox(ueberSetz.GetString("weitereFehler"), MsgBoxStyle.Question + MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
@@ -490,8 +524,11 @@ Public Class VerwaltungRestore
 
             Dim _varSQL(0) As String
             ds = New DataSet
-            ds.ReadXml(_f & "t009.was")
-            ganz_global.datei_verschluesseln(_f & "t009.was")
+            Try
+                ds.ReadXml(_f & "t009.was")
+            Finally
+                ganz_global.datei_verschluesseln(_f & "t009.was")
+            End Try
             ganz_global.machSQLBefehl(_varSQL, ds, "fehlerverwaltung")
 
             For i = 0 To _varSQL.GetLength(0) - 1
@@ -499,7 +536,7 @@ Public Class VerwaltungRestore
                 If Trim(_varSQL(i)) <> "" Then
                     aktdb.db_schreib(_varSQL(i))
                     If aktdb.Meldung <> "" Then
-                        aktHistorie.Eintrag("Fehler beim Restore : " & vbNewLine & befehl & vbNewLine & aktdb.Meldung)
+                        aktHistorie.Eintrag("Fehler beim Restore : " & vbNewLine & _varSQL(i) & vbNewLine & aktdb.Meldung)
                         If _fehlerVorhanden = True Then
                             MsgBox(ueberSetz.GetString("FehlerSchreiben") & vbNewLine & aktdb.Meldung, MsgBoxStyle.Critical)
                             If MsgBox(ueberSetz.GetString("weitereFehler"), MsgBoxStyle.Question + MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
@@ -526,8 +563,11 @@ Public Class VerwaltungRestore
 
             Dim _varSQL(0) As String
             ds = New DataSet
-            ds.ReadXml(_f & "t010.was")
-            ganz_global.datei_verschluesseln(_f & "t010.was")
+            Try
+                ds.ReadXml(_f & "t010.was")
+            Finally
+                ganz_global.datei_verschluesseln(_f & "t010.was")
+            End Try
             ganz_global.machSQLBefehl(_varSQL, ds, "importdaten")
 
             For i = 0 To _varSQL.GetLength(0) - 1
@@ -535,7 +575,7 @@ Public Class VerwaltungRestore
                 If Trim(_varSQL(i)) <> "" Then
                     aktdb.db_schreib(_varSQL(i))
                     If aktdb.Meldung <> "" Then
-                        aktHistorie.Eintrag("Fehler beim Restore : " & vbNewLine & befehl & vbNewLine & aktdb.Meldung)
+                        aktHistorie.Eintrag("Fehler beim Restore : " & vbNewLine & _varSQL(i) & vbNewLine & aktdb.Meldung)
                         If _fehlerVorhanden = True Then
                             MsgBox(ueberSetz.GetString("FehlerSchreiben") & vbNewLine & aktdb.Meldung, MsgBoxStyle.Critical)
                             If MsgBox(ueberSetz.GetString("weitereFehler"), MsgBoxStyle.Question + MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
@@ -562,8 +602,11 @@ Public Class VerwaltungRestore
 
             Dim _varSQL(0) As String
             ds = New DataSet
-            ds.ReadXml(_f & "t011.was")
-            ganz_global.datei_verschluesseln(_f & "t011.was")
+            Try
+                ds.ReadXml(_f & "t011.was")
+            Finally
+                ganz_global.datei_verschluesseln(_f & "t011.was")
+            End Try
             ganz_global.machSQLBefehl(_varSQL, ds, "importschema")
 
             For i = 0 To _varSQL.GetLength(0) - 1
@@ -571,7 +614,7 @@ Public Class VerwaltungRestore
                 If Trim(_varSQL(i)) <> "" Then
                     aktdb.db_schreib(_varSQL(i))
                     If aktdb.Meldung <> "" Then
-                        aktHistorie.Eintrag("Fehler beim Restore : " & vbNewLine & befehl & vbNewLine & aktdb.Meldung)
+                        aktHistorie.Eintrag("Fehler beim Restore : " & vbNewLine & _varSQL(i) & vbNewLine & aktdb.Meldung)
                         If _fehlerVorhanden = True Then
                             MsgBox(ueberSetz.GetString("FehlerSchreiben") & vbNewLine & aktdb.Meldung, MsgBoxStyle.Critical)
                             If MsgBox(ueberSetz.GetString("weitereFehler"), MsgBoxStyle.Question + MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
@@ -598,8 +641,11 @@ Public Class VerwaltungRestore
 
             Dim _varSQL(0) As String
             ds = New DataSet
-            ds.ReadXml(_f & "t012.was")
-            ganz_global.datei_verschluesseln(_f & "t012.was")
+            Try
+                ds.ReadXml(_f & "t012.was")
+            Finally
+                ganz_global.datei_verschluesseln(_f & "t012.was")
+            End Try
             ganz_global.machSQLBefehl(_varSQL, ds, "kommunikationsschema")
 
             For i = 0 To _varSQL.GetLength(0) - 1
@@ -607,7 +653,7 @@ Public Class VerwaltungRestore
                 If Trim(_varSQL(i)) <> "" Then
                     aktdb.db_schreib(_varSQL(i))
                     If aktdb.Meldung <> "" Then
-                        aktHistorie.Eintrag("Fehler beim Restore : " & vbNewLine & befehl & vbNewLine & aktdb.Meldung)
+                        aktHistorie.Eintrag("Fehler beim Restore : " & vbNewLine & _varSQL(i) & vbNewLine & aktdb.Meldung)
                         If _fehlerVorhanden = True Then
                             MsgBox(ueberSetz.GetString("FehlerSchreiben") & vbNewLine & aktdb.Meldung, MsgBoxStyle.Critical)
                             If MsgBox(ueberSetz.GetString("weitereFehler"), MsgBoxStyle.Question + MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
@@ -634,8 +680,11 @@ Public Class VerwaltungRestore
 
             Dim _varSQL(0) As String
             ds = New DataSet
-            ds.ReadXml(_f & "t013.was")
-            ganz_global.datei_verschluesseln(_f & "t013.was")
+            Try
+                ds.ReadXml(_f & "t013.was")
+            Finally
+                ganz_global.datei_verschluesseln(_f & "t013.was")
+            End Try
             ganz_global.machSQLBefehl(_varSQL, ds, "kontrollpunkte")
 
             For i = 0 To _varSQL.GetLength(0) - 1
@@ -643,7 +692,7 @@ Public Class VerwaltungRestore
                 If Trim(_varSQL(i)) <> "" Then
                     aktdb.db_schreib(_varSQL(i))
                     If aktdb.Meldung <> "" Then
-                        aktHistorie.Eintrag("Fehler beim Restore : " & vbNewLine & befehl & vbNewLine & aktdb.Meldung)
+                        aktHistorie.Eintrag("Fehler beim Restore : " & vbNewLine & _varSQL(i) & vbNewLine & aktdb.Meldung)
                         If _fehlerVorhanden = True Then
                             MsgBox(ueberSetz.GetString("FehlerSchreiben") & vbNewLine & aktdb.Meldung, MsgBoxStyle.Critical)
                             If MsgBox(ueberSetz.GetString("weitereFehler"), MsgBoxStyle.Question + MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
@@ -671,8 +720,11 @@ Public Class VerwaltungRestore
 
             Dim _varSQL(0) As String
             ds = New DataSet
-            ds.ReadXml(_f & "t014.was")
-            ganz_global.datei_verschluesseln(_f & "t014.was")
+            Try
+                ds.ReadXml(_f & "t014.was")
+            Finally
+                ganz_global.datei_verschluesseln(_f & "t014.was")
+            End Try
             ganz_global.machSQLBefehl(_varSQL, ds, "kunden")
 
             For i = 0 To _varSQL.GetLength(0) - 1
@@ -680,7 +732,7 @@ Public Class VerwaltungRestore
                 If Trim(_varSQL(i)) <> "" Then
                     aktdb.db_schreib(_varSQL(i))
                     If aktdb.Meldung <> "" Then
-                        aktHistorie.Eintrag("Fehler beim Restore : " & vbNewLine & befehl & vbNewLine & aktdb.Meldung)
+                        aktHistorie.Eintrag("Fehler beim Restore : " & vbNewLine & _varSQL(i) & vbNewLine & aktdb.Meldung)
                         If _fehlerVorhanden = True Then
                             MsgBox(ueberSetz.GetString("FehlerSchreiben") & vbNewLine & aktdb.Meldung, MsgBoxStyle.Critical)
                             If MsgBox(ueberSetz.GetString("weitereFehler"), MsgBoxStyle.Question + MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
@@ -707,8 +759,11 @@ Public Class VerwaltungRestore
 
             Dim _varSQL(0) As String
             ds = New DataSet
-            ds.ReadXml(_f & "t015.was")
-            ganz_global.datei_verschluesseln(_f & "t015.was")
+            Try
+                ds.ReadXml(_f & "t015.was")
+            Finally
+                ganz_global.datei_verschluesseln(_f & "t015.was")
+            End Try
             ganz_global.machSQLBefehl(_varSQL, ds, "routendetails")
 
             For i = 0 To _varSQL.GetLength(0) - 1
@@ -716,7 +771,7 @@ Public Class VerwaltungRestore
                 If Trim(_varSQL(i)) <> "" Then
                     aktdb.db_schreib(_varSQL(i))
                     If aktdb.Meldung <> "" Then
-                        aktHistorie.Eintrag("Fehler beim Restore : " & vbNewLine & befehl & vbNewLine & aktdb.Meldung)
+                        aktHistorie.Eintrag("Fehler beim Restore : " & vbNewLine & _varSQL(i) & vbNewLine & aktdb.Meldung)
                         If _fehlerVorhanden = True Then
                             MsgBox(ueberSetz.GetString("FehlerSchreiben") & vbNewLine & aktdb.Meldung, MsgBoxStyle.Critical)
                             If MsgBox(ueberSetz.GetString("weitereFehler"), MsgBoxStyle.Question + MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
@@ -744,8 +799,11 @@ Public Class VerwaltungRestore
 
             Dim _varSQL(0) As String
             ds = New DataSet
-            ds.ReadXml(_f & "t016.was")
-            ganz_global.datei_verschluesseln(_f & "t016.was")
+            Try
+                ds.ReadXml(_f & "t016.was")
+            Finally
+                ganz_global.datei_verschluesseln(_f & "t016.was")
+            End Try
             ganz_global.machSQLBefehl(_varSQL, ds, "routenkopf")
 
             For i = 0 To _varSQL.GetLength(0) - 1
@@ -754,7 +812,7 @@ Public Class VerwaltungRestore
                     Application.DoEvents()
                     aktdb.db_schreib(_varSQL(i))
                     If aktdb.Meldung <> "" Then
-                        aktHistorie.Eintrag("Fehler beim Restore : " & vbNewLine & befehl & vbNewLine & aktdb.Meldung)
+                        aktHistorie.Eintrag("Fehler beim Restore : " & vbNewLine & _varSQL(i) & vbNewLine & aktdb.Meldung)
                         If _fehlerVorhanden = True Then
                             MsgBox(ueberSetz.GetString("FehlerSchreiben") & vbNewLine & aktdb.Meldung, MsgBoxStyle.Critical)
                             If MsgBox(ueberSetz.GetString("weitereFehler"), MsgBoxStyle.Question + MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
@@ -781,8 +839,11 @@ Public Class VerwaltungRestore
 
             Dim _varSQL(0) As String
             ds = New DataSet
-            ds.ReadXml(_f & "t017.was")
-            ganz_global.datei_verschluesseln(_f & "t017.was")
+            Try
+                ds.ReadXml(_f & "t017.was")
+            Finally
+                ganz_global.datei_verschluesseln(_f & "t017.was")
+            End Try
             ganz_global.machSQLBefehl(_varSQL, ds, "sma")
 
             For i = 0 To _varSQL.GetLength(0) - 1
@@ -790,7 +851,7 @@ Public Class VerwaltungRestore
                 If Trim(_varSQL(i)) <> "" Then
                     aktdb.db_schreib(_varSQL(i))
                     If aktdb.Meldung <> "" Then
-                        aktHistorie.Eintrag("Fehler beim Restore : " & vbNewLine & befehl & vbNewLine & aktdb.Meldung)
+                        aktHistorie.Eintrag("Fehler beim Restore : " & vbNewLine & _varSQL(i) & vbNewLine & aktdb.Meldung)
                         If _fehlerVorhanden = True Then
                             MsgBox(ueberSetz.GetString("FehlerSchreiben") & vbNewLine & aktdb.Meldung, MsgBoxStyle.Critical)
                             If MsgBox(ueberSetz.GetString("weitereFehler"), MsgBoxStyle.Question + MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
@@ -817,8 +878,11 @@ Public Class VerwaltungRestore
 
             Dim _varSQL(0) As String
             ds = New DataSet
-            ds.ReadXml(_f & "t018.was")
-            ganz_global.datei_verschluesseln(_f & "t018.was")
+            Try
+                ds.ReadXml(_f & "t018.was")
+            Finally
+                ganz_global.datei_verschluesseln(_f & "t018.was")
+            End Try
             ganz_global.machSQLBefehl(_varSQL, ds, "ereignisse")
 
             For i = 0 To _varSQL.GetLength(0) - 1
@@ -826,7 +890,7 @@ Public Class VerwaltungRestore
                 If Trim(_varSQL(i)) <> "" Then
                     aktdb.db_schreib(_varSQL(i))
                     If aktdb.Meldung <> "" Then
-                        aktHistorie.Eintrag("Fehler beim Restore : " & vbNewLine & befehl & vbNewLine & aktdb.Meldung)
+                        aktHistorie.Eintrag("Fehler beim Restore : " & vbNewLine & _varSQL(i) & vbNewLine & aktdb.Meldung)
                         If _fehlerVorhanden = True Then
                             MsgBox(ueberSetz.GetString("FehlerSchreiben") & vbNewLine & aktdb.Meldung, MsgBoxStyle.Critical)
                             If MsgBox(ueberSetz.GetString("weitereFehler"), MsgBoxStyle.Question + MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
@@ -853,8 +917,11 @@ Public Class VerwaltungRestore
 
             Dim _varSQL(0) As String
             ds = New DataSet
-            ds.ReadXml(_f & "t019.was")
-            ganz_global.datei_verschluesseln(_f & "t019.was")
+            Try
+                ds.ReadXml(_f & "t019.was")
+            Finally
+                ganz_global.datei_verschluesseln(_f & "t019.was")
+            End Try
             ganz_global.machSQLBefehl(_varSQL, ds, "routenanweisung")
 
             For i = 0 To _varSQL.GetLength(0) - 1
@@ -862,7 +929,7 @@ Public Class VerwaltungRestore
                 If Trim(_varSQL(i)) <> "" Then
                     aktdb.db_schreib(_varSQL(i))
                     If aktdb.Meldung <> "" Then
-                        aktHistorie.Eintrag("Fehler beim Restore : " & vbNewLine & befehl & vbNewLine & aktdb.Meldung)
+                        aktHistorie.Eintrag("Fehler beim Restore : " & vbNewLine & _varSQL(i) & vbNewLine & aktdb.Meldung)
                         If _fehlerVorhanden = True Then
                             MsgBox(ueberSetz.GetString("FehlerSchreiben") & vbNewLine & aktdb.Meldung, MsgBoxStyle.Critical)
                             If MsgBox(ueberSetz.GetString("weitereFehler"), MsgBoxStyle.Question + MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
@@ -889,8 +956,11 @@ Public Class VerwaltungRestore
 
             Dim _varSQL(0) As String
             ds = New DataSet
-            ds.ReadXml(_f & "t020.was")
-            ganz_global.datei_verschluesseln(_f & "t020.was")
+            Try
+                ds.ReadXml(_f & "t020.was")
+            Finally
+                ganz_global.datei_verschluesseln(_f & "t020.was")
+            End Try
             ganz_global.machSQLBefehl(_varSQL, ds, "fts")
 
             For i = 0 To _varSQL.GetLength(0) - 1
@@ -898,7 +968,7 @@ Public Class VerwaltungRestore
                 If Trim(_varSQL(i)) <> "" Then
                     aktdb.db_schreib(_varSQL(i))
                     If aktdb.Meldung <> "" Then
-                        aktHistorie.Eintrag("Fehler beim Restore : " & vbNewLine & befehl & vbNewLine & aktdb.Meldung)
+                        aktHistorie.Eintrag("Fehler beim Restore : " & vbNewLine & _varSQL(i) & vbNewLine & aktdb.Meldung)
                         If _fehlerVorhanden = True Then
                             MsgBox(ueberSetz.GetString("FehlerSchreiben") & vbNewLine & aktdb.Meldung, MsgBoxStyle.Critical)
                             If MsgBox(ueberSetz.GetString("weitereFehler"), MsgBoxStyle.Question + MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
@@ -925,8 +995,11 @@ Public Class VerwaltungRestore
 
             Dim _varSQL(0) As String
             ds = New DataSet
-            ds.ReadXml(_f & "t021.was")
-            ganz_global.datei_verschluesseln(_f & "t021.was")
+            Try
+                ds.ReadXml(_f & "t021.was")
+            Finally
+                ganz_global.datei_verschluesseln(_f & "t021.was")
+            End Try
             ganz_global.machSQLBefehl(_varSQL, ds, "ftsdetails")
 
             For i = 0 To _varSQL.GetLength(0) - 1
@@ -934,7 +1007,7 @@ Public Class VerwaltungRestore
                 If Trim(_varSQL(i)) <> "" Then
                     aktdb.db_schreib(_varSQL(i))
                     If aktdb.Meldung <> "" Then
-                        aktHistorie.Eintrag("Fehler beim Restore : " & vbNewLine & befehl & vbNewLine & aktdb.Meldung)
+                        aktHistorie.Eintrag("Fehler beim Restore : " & vbNewLine & _varSQL(i) & vbNewLine & aktdb.Meldung)
                         If _fehlerVorhanden = True Then
                             MsgBox(ueberSetz.GetString("FehlerSchreiben") & vbNewLine & aktdb.Meldung, MsgBoxStyle.Critical)
                             If MsgBox(ueberSetz.GetString("weitereFehler"), MsgBoxStyle.Question + MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
@@ -961,8 +1034,11 @@ Public Class VerwaltungRestore
 
             Dim _varSQL(0) As String
             ds = New DataSet
-            ds.ReadXml(_f & "t022.was")
-            ganz_global.datei_verschluesseln(_f & "t022.was")
+            Try
+                ds.ReadXml(_f & "t022.was")
+            Finally
+                ganz_global.datei_verschluesseln(_f & "t022.was")
+            End Try
             ganz_global.machSQLBefehl(_varSQL, ds, "sollkontrolle")
 
             For i = 0 To _varSQL.GetLength(0) - 1
@@ -970,7 +1046,7 @@ Public Class VerwaltungRestore
                 If Trim(_varSQL(i)) <> "" Then
                     aktdb.db_schreib(_varSQL(i))
                     If aktdb.Meldung <> "" Then
-                        aktHistorie.Eintrag("Fehler beim Restore : " & vbNewLine & befehl & vbNewLine & aktdb.Meldung)
+                        aktHistorie.Eintrag("Fehler beim Restore : " & vbNewLine & _varSQL(i) & vbNewLine & aktdb.Meldung)
                         If _fehlerVorhanden = True Then
                             MsgBox(ueberSetz.GetString("FehlerSchreiben") & vbNewLine & aktdb.Meldung, MsgBoxStyle.Critical)
                             If MsgBox(ueberSetz.GetString("weitereFehler"), MsgBoxStyle.Question + MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
@@ -997,8 +1073,11 @@ Public Class VerwaltungRestore
 
             Dim _varSQL(0) As String
             ds = New DataSet
-            ds.ReadXml(_f & "t023.was")
-            ganz_global.datei_verschluesseln(_f & "t023.was")
+            Try
+                ds.ReadXml(_f & "t023.was")
+            Finally
+                ganz_global.datei_verschluesseln(_f & "t023.was")
+            End Try
             ganz_global.machSQLBefehl(_varSQL, ds, "sollkontrolledetails")
 
             For i = 0 To _varSQL.GetLength(0) - 1
@@ -1006,7 +1085,7 @@ Public Class VerwaltungRestore
                 If Trim(_varSQL(i)) <> "" Then
                     aktdb.db_schreib(_varSQL(i))
                     If aktdb.Meldung <> "" Then
-                        aktHistorie.Eintrag("Fehler beim Restore : " & vbNewLine & befehl & vbNewLine & aktdb.Meldung)
+                        aktHistorie.Eintrag("Fehler beim Restore : " & vbNewLine & _varSQL(i) & vbNewLine & aktdb.Meldung)
                         If _fehlerVorhanden = True Then
                             MsgBox(ueberSetz.GetString("FehlerSchreiben") & vbNewLine & aktdb.Meldung, MsgBoxStyle.Critical)
                             If MsgBox(ueberSetz.GetString("weitereFehler"), MsgBoxStyle.Question + MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
