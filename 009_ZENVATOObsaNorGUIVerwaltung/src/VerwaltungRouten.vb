@@ -158,25 +158,41 @@ Public Class VerwaltungRouten
             EP1.SetError(DTPbis, String.Empty)
         End If
         aktdb.db_oeffnen()
-        ' Saving is a replace: any routenkopf row with this guid is deleted and a new one
+        ' An existing routenkopf row with this guid is updated in place, otherwise a new one is
         ' inserted, so one handler serves both new and edited routes.
-        tStr = "delete from routenkopf where guid = '" & TBGuid.Text.Replace("'", "''") & "'"
-        aktdb.db_schreib(tStr)
-        tStr = "insert into routenkopf (guid, nummer, bezeichnung, startchip, endchip, reihenfolge, gueltigvon, gueltigbis) values ('"
-        ' Single quotes are doubled so the text stays inside the SQL string literal.
-        tStr = tStr & TBGuid.Text.Replace("'", "''") & "','"
-        tStr = tStr & TBNummer.Text.Replace("'", "''") & "','"
-        tStr = tStr & TBBezeichnung.Text.Replace("'", "''") & "','"
-        tStr = tStr & TBStartGuid.Text.Replace("'", "''") & "','"
-        tStr = tStr & TBEndGuid.Text.Replace("'", "''") & "',"
-        ' The order flag is stored as 1 or 0.
-        If CBXReihenfolge.Checked Then
-            tStr = tStr & "1,"
+        tStr = "select guid from routenkopf where guid = '" & TBGuid.Text.Replace("'", "''") & "'"
+        aktdb.int_einlesen(tStr, False)
+        If aktdb.Ergebnis.Tables(0).Rows.Count > 0 Then
+            tStr = "update routenkopf set nummer = '"
+            tStr = tStr & TBNummer.Text.Replace("'", "''") & "', bezeichnung = '"
+            tStr = tStr & TBBezeichnung.Text.Replace("'", "''") & "', startchip = '"
+            tStr = tStr & TBStartGuid.Text.Replace("'", "''") & "', endchip = '"
+            tStr = tStr & TBEndGuid.Text.Replace("'", "''") & "', reihenfolge = "
+            If CBXReihenfolge.Checked Then
+                tStr = tStr & "1, gueltigvon = "
+            Else
+                tStr = tStr & "0, gueltigvon = "
+            End If
+            tStr = tStr & ganz_global.machSQLDatum(DTPvon.Value, aktdb.Art) & ", gueltigbis = "
+            tStr = tStr & ganz_global.machSQLDatum(DTPbis.Value, aktdb.Art)
+            tStr = tStr & " where guid = '" & TBGuid.Text.Replace("'", "''") & "'"
         Else
-            tStr = tStr & "0,"
+            tStr = "insert into routenkopf (guid, nummer, bezeichnung, startchip, endchip, reihenfolge, gueltigvon, gueltigbis) values ('"
+            ' Single quotes are doubled so the text stays inside the SQL string literal.
+            tStr = tStr & TBGuid.Text.Replace("'", "''") & "','"
+            tStr = tStr & TBNummer.Text.Replace("'", "''") & "','"
+            tStr = tStr & TBBezeichnung.Text.Replace("'", "''") & "','"
+            tStr = tStr & TBStartGuid.Text.Replace("'", "''") & "','"
+            tStr = tStr & TBEndGuid.Text.Replace("'", "''") & "',"
+            ' The order flag is stored as 1 or 0.
+            If CBXReihenfolge.Checked Then
+                tStr = tStr & "1,"
+            Else
+                tStr = tStr & "0,"
+            End If
+            tStr = tStr & ganz_global.machSQLDatum(DTPvon.Value, aktdb.Art) & ","
+            tStr = tStr & ganz_global.machSQLDatum(DTPbis.Value, aktdb.Art) & ")"
         End If
-        tStr = tStr & ganz_global.machSQLDatum(DTPvon.Value, aktdb.Art) & ","
-        tStr = tStr & ganz_global.machSQLDatum(DTPbis.Value, aktdb.Art) & ")"
         aktdb.db_schreib(tStr)
         If Trim(aktdb.Meldung) <> "" Then
             aktHistorie.Eintrag("Fehler beim Schreiben der Routen:" & vbNewLine & aktdb.Meldung)
@@ -253,6 +269,7 @@ Public Class VerwaltungRouten
         entfernenHotKey()
         Dim R As New VerwaltungRoutenDetails
         R.ShowDialog()
+        R.Dispose()
         R = Nothing
         eintragenHotKey()
     End Sub
@@ -281,6 +298,10 @@ Public Class VerwaltungRouten
         CBXReihenfolge.Checked = DGVRoute.CurrentRow.Cells(5).Value
         DTPvon.Value = DGVRoute.CurrentRow.Cells(6).Value
         DTPbis.Value = DGVRoute.CurrentRow.Cells(7).Value
+        If nurNeu Then
+            PBSpeichern.Visible = False
+            LASpeichern.Visible = False
+        End If
     End Sub
     ''' <summary>
     ''' Returns an empty string for an unknown guid. The combo box then shows empty text, and its
@@ -303,8 +324,9 @@ Public Class VerwaltungRouten
             Exit Sub
         End If
         ' Splits the "(number) name" text at the first ") ". Example: "(12) Tor Nord" finds i0 =
-        ' 4, giving number "12" and name "Tor Nord". If no checkpoint matches, TBStartGuid keeps
-        ' its previous value.
+        ' 4, giving number "12" and name "Tor Nord". If no checkpoint matches, TBStartGuid is
+        ' cleared.
+        TBStartGuid.Text = ""
         For i0 As Integer = 1 To Len(CBStartChip.Text) - 1
             If Mid(CBStartChip.Text, i0, 2) = ") " Then
                 tNummer = Mid(CBStartChip.Text, 2, i0 - 2)
@@ -328,8 +350,8 @@ Public Class VerwaltungRouten
             TBEndGuid.Text = ""
             Exit Sub
         End If
-        ' Same split as for the start checkpoint. Text matching no checkpoint leaves TBEndGuid
-        ' unchanged.
+        ' Same split as for the start checkpoint. Text matching no checkpoint clears TBEndGuid.
+        TBEndGuid.Text = ""
         For i0 As Integer = 1 To Len(CBEndChip.Text) - 1
             If Mid(CBEndChip.Text, i0, 2) = ") " Then
                 tNummer = Mid(CBEndChip.Text, 2, i0 - 2)
@@ -385,6 +407,7 @@ Public Class VerwaltungRouten
         aktRoute = TBGuid.Text
         Dim R As New VerwaltungRoutenAnweisung
         R.ShowDialog()
+        R.Dispose()
         R = Nothing
         eintragenHotKey()
     End Sub
