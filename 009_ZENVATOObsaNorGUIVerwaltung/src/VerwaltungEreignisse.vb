@@ -146,6 +146,10 @@ Public Class VerwaltungEreignisse
 
     Private Sub DGVEreignisse_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles DGVEreignisse.DoubleClick
         zumEditieren()
+        If nurNeu Then
+            PBSpeichern.Visible = False
+            LASpeichern.Visible = False
+        End If
     End Sub
 
     ''' <summary>

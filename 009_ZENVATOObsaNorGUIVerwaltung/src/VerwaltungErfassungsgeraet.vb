@@ -379,6 +379,10 @@ Public Class VerwaltungErfassungsgeraet
         ' Column 1 holds the active flag and is assigned directly to Checked.
         CBXaktiviert.Checked = DGVErfassungsgeraet.CurrentRow.Cells(1).Value
         jetztNicht = False
+        If nurNeu Then
+            PBSpeichern.Visible = False
+            LASpeichern.Visible = False
+        End If
     End Sub
 
     Private Sub PictureBox2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PictureBox2.Click

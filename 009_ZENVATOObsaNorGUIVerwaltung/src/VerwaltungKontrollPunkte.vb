@@ -162,6 +162,10 @@ Public Class VerwaltungKontrollPunkte
 
     Private Sub DGVKontrollPunkte_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles DGVKontrollPunkte.DoubleClick
         zumEditieren()
+        If nurNeu Then
+            PBSpeichern.Visible = False
+            LASpeichern.Visible = False
+        End If
     End Sub
 
     ''' <summary>

@@ -142,6 +142,10 @@ Public Class VerwaltungSMA
 
     Private Sub DGVSMA_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles DGVSMA.DoubleClick
         zumEditieren()
+        If nurNeu Then
+            PBSpeichern.Visible = False
+            LASpeichern.Visible = False
+        End If
     End Sub
 
     ''' <summary>
