@@ -189,12 +189,12 @@ Public Class BuchungsListe
             If Me.RBCollector.Checked Then
                 Rr = Me.RBCollector.Text
                 ' Serial numbers are compared as text, with quotes doubled for the SQL literal.
-                SQL = SQL + " where erfassungsgeraet >= '" + Replace(Me.CBVon.Text, "'", "''") + "' and erfassungsgeraet <= '" + Replace(Me.CBBis.Text, "'", "''") + "'"
+                SQL = SQL + " where erfassungsgeraet >= '" + Replace(Me.CBVon.Text, "'", "''") + "'" + IIf(Trim(Me.CBBis.Text) = "", "", " and erfassungsgeraet <= '" + Replace(Me.CBBis.Text, "'", "''") + "'")
                 Erst = True
             ElseIf Me.RBKunde.Checked Then
                 Rr = Me.RBKunde.Text
 
-                Dim SQL2 As String = "select guid from kunden where kundennummer >= '" + Replace(fummelRaus(Me.CBVon.Text, "", "("), "'", "''") + "' and kundennummer <= '" + Replace(fummelRaus(Me.CBBis.Text, "", "("), "'", "''") + "'"
+                Dim SQL2 As String = "select guid from kunden where kundennummer >= '" + Replace(fummelRaus(Me.CBVon.Text, "", "("), "'", "''") + "'" + IIf(Trim(Me.CBBis.Text) = "", "", " and kundennummer <= '" + Replace(fummelRaus(Me.CBBis.Text, "", "("), "'", "''") + "'")
                 Call globalVerwaltung.aktdb.db_oeffnen()
                 Call globalVerwaltung.aktdb.int_einlesen(SQL2, False)
 
@@ -231,7 +231,7 @@ Public Class BuchungsListe
 
             ElseIf Me.RBKontrollPunkt.Checked Then
                 Rr = Me.RBKontrollPunkt.Text
-                Dim SQL2 As String = "select guid from kontrollpunkte where angezeigtenummer >= '" + Replace(fummelRaus(Me.CBVon.Text, "", "("), "'", "''") + "' and angezeigtenummer <= '" + Replace(fummelRaus(Me.CBBis.Text, "", "("), "'", "''") + "'"
+                Dim SQL2 As String = "select guid from kontrollpunkte where angezeigtenummer >= '" + Replace(fummelRaus(Me.CBVon.Text, "", "("), "'", "''") + "'" + IIf(Trim(Me.CBBis.Text) = "", "", " and angezeigtenummer <= '" + Replace(fummelRaus(Me.CBBis.Text, "", "("), "'", "''") + "'")
                 Call globalVerwaltung.aktdb.int_einlesen(SQL2, False)
 
                 If globalVerwaltung.aktdb.Ergebnis.Tables(0).Rows.Count <> 0 Then
@@ -279,7 +279,7 @@ Public Class BuchungsListe
 
             ElseIf Me.RBEreignis.Checked Then
                 Rr = Me.RBEreignis.Text
-                Dim SQL2 As String = "select guid from ereignisse where angezeigtenr >= '" + Replace(fummelRaus(Me.CBVon.Text, "", "("), "'", "''") + "' and angezeigtenr <= '" + Replace(fummelRaus(Me.CBBis.Text, "", "("), "'", "''") + "'"
+                Dim SQL2 As String = "select guid from ereignisse where angezeigtenr >= '" + Replace(fummelRaus(Me.CBVon.Text, "", "("), "'", "''") + "'" + IIf(Trim(Me.CBBis.Text) = "", "", " and angezeigtenr <= '" + Replace(fummelRaus(Me.CBBis.Text, "", "("), "'", "''") + "'")
                 Call globalVerwaltung.aktdb.int_einlesen(SQL2, False)
 
                 If globalVerwaltung.aktdb.Ergebnis.Tables(0).Rows.Count <> 0 Then
@@ -295,7 +295,7 @@ Public Class BuchungsListe
                 Rr = Me.RBRoute.Text
                 ' Route numbers go into the SQL without quotes; an entry that does not parse gives
                 ' NULL, and a comparison with NULL matches no row.
-                Dim SQL2 As String = "select guid from routenkopf where nummer >= " + routenNummer(Me.CBVon.Text) + " and nummer <= " + routenNummer(Me.CBBis.Text)
+                Dim SQL2 As String = "select guid from routenkopf where nummer >= " + routenNummer(Me.CBVon.Text) + IIf(Trim(Me.CBBis.Text) = "", "", " and nummer <= " + routenNummer(Me.CBBis.Text))
                 Call globalVerwaltung.aktdb.int_einlesen(SQL2, False)
 
                 If globalVerwaltung.aktdb.Ergebnis.Tables(0).Rows.Count <> 0 Then

@@ -50,8 +50,12 @@ Public Class FehlerListe
         Dim sql As String = "select * from fehlerverwaltung where datumuhrzeit >= ? and datumuhrzeit <= ?"
         Dim werte As New List(Of Object) From {DTPvonDatum.Value, DTPbisDatum.Value}
         If RBArt.Checked And (Trim(CBVon.Text) <> "" Or Trim(CBBis.Text) <> "") Then
-            sql = sql + " and fehlerart >= ? and fehlerart <= ?"
-            werte.AddRange({CInt(Val(fummelRaus(CBVon.Text, "", "("))), CInt(Val(fummelRaus(CBBis.Text, "", "(")))})
+            sql = sql + " and fehlerart >= ?"
+            werte.Add(CInt(Val(fummelRaus(CBVon.Text, "", "("))))
+            If Trim(CBBis.Text) <> "" Then
+                sql = sql + " and fehlerart <= ?"
+                werte.Add(CInt(Val(fummelRaus(CBBis.Text, "", "("))))
+            End If
             auswahlText = RBArt.Text
         End If
         sql = sql + " order by datumuhrzeit"

@@ -75,12 +75,14 @@ Public Class KontrollPunktListe
                 bis = fummelRaus(CBBis.Text, "", "(")
             End If
             If spalte = "kundenzuordnung" Then
-                sql = sql + " where kundenzuordnung in (select guid from kunden where kundennummer >= ? and kundennummer <= ?)"
-                werte.AddRange({von, bis})
+                sql = sql + " where kundenzuordnung in (select guid from kunden where kundennummer >= ?" + IIf(Trim(bis) = "", "", " and kundennummer <= ?") + ")"
+                werte.Add(von)
+                If Trim(bis) <> "" Then werte.Add(bis)
                 mitWhere = True
             ElseIf spalte <> "" Then
-                sql = sql + " where " + spalte + " >= ? and " + spalte + " <= ?"
-                werte.AddRange({von, bis})
+                sql = sql + " where " + spalte + " >= ?" + IIf(Trim(bis) = "", "", " and " + spalte + " <= ?")
+                werte.Add(von)
+                If Trim(bis) <> "" Then werte.Add(bis)
                 mitWhere = True
             End If
         End If

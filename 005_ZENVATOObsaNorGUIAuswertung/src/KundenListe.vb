@@ -47,10 +47,10 @@ Public Class KundenListe
         Dim sql As String = "select * from kunden"
         If Trim(CBVon.Text) <> "" Or Trim(CBBis.Text) <> "" Then
             If RBNummer.Checked Then
-                sql = sql + " where kundennummer >= ? and kundennummer <= ?"
+                sql = sql + " where kundennummer >= ?" + IIf(Trim(CBBis.Text) = "", "", " and kundennummer <= ?")
                 auswahlText = RBNummer.Text
             ElseIf RBBezeichnung.Checked Then
-                sql = sql + " where bezeichnung >= ? and bezeichnung <= ?"
+                sql = sql + " where bezeichnung >= ?" + IIf(Trim(CBBis.Text) = "", "", " and bezeichnung <= ?")
                 auswahlText = RBBezeichnung.Text
             End If
         End If
@@ -61,7 +61,7 @@ Public Class KundenListe
                 sql = sql + " order by bezeichnung"
         End Select
         aktdb.db_oeffnen()
-        If sql.Contains("?") Then aktdb.int_einlesen(sql, False, CBVon.Text, CBBis.Text) Else aktdb.int_einlesen(sql, False)
+        If sql.Contains("?") Then aktdb.int_einlesen(sql, False, If(Trim(CBBis.Text) = "", New Object() {CBVon.Text}, New Object() {CBVon.Text, CBBis.Text})) Else aktdb.int_einlesen(sql, False)
         kunden = aktdb.Ergebnis.Copy
         If kunden.Tables(0).Rows.Count < 1 Then
             MsgBox(ueberSetz.GetString("keineDaten"), MsgBoxStyle.Information)
