@@ -225,8 +225,9 @@ Public Class VerwaltungErfassungsgeraet
             machLeer()
 
             ' neuAktiviert is set by any user change of the check box, including unchecking, and
-            ' cleared by New, Delete and a grid double-click.
+            ' cleared by New, Delete, a grid double-click and the release below.
             If neuAktiviert Then
+                neuAktiviert = False
                 ToolStripStatusLabel1.Text = ueberSetz.GetString("BuchungenFreigeben")
                 StatusStrip1.Update()
                 Application.DoEvents()
@@ -378,6 +379,10 @@ Public Class VerwaltungErfassungsgeraet
         ' Column 1 holds the active flag and is assigned directly to Checked.
         CBXaktiviert.Checked = DGVErfassungsgeraet.CurrentRow.Cells(1).Value
         jetztNicht = False
+        If nurNeu Then
+            PBSpeichern.Visible = False
+            LASpeichern.Visible = False
+        End If
     End Sub
 
     Private Sub PictureBox2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PictureBox2.Click
@@ -390,6 +395,7 @@ Public Class VerwaltungErfassungsgeraet
             .DefaultExt = ".wcf"
             .Filter = ueberSetz.GetString("PINDateien") & " (ZENVATO.ObsaNor.PIN.was.wcf)|ZENVATO.ObsaNor.PIN.was.wcf"
             .InitialDirectory = "\"
+            .RestoreDirectory = True
             If .ShowDialog = Windows.Forms.DialogResult.OK Then
                 ' Drops the four-character ".wcf" extension, e.g. "C:\ZENVATO.ObsaNor.PIN.was.wcf"
                 ' becomes "C:\ZENVATO.ObsaNor.PIN.was", which is the name that is decrypted, read
