@@ -17,7 +17,7 @@ Partial Public Class CPDFDruck
                                   ByVal kontrollPunktAuch As Boolean, ByVal kurz As Boolean)
         Dim iZ, iB As Integer
         Dim i As Integer
-        Dim xxx As Integer
+        Dim ueberschrift_Pos As Integer
         Dim sZeile(0) As String
         Dim yAlt As Integer
         Dim zeilenMax As Integer
@@ -30,7 +30,7 @@ Partial Public Class CPDFDruck
         _seite = _gesamt.AddPage
         _schreibbereich = XGraphics.FromPdfPage(_seite)
         ' Überschrift erste Seite 
-        xxx = ((CInt(_seite.Width) / 2) - (Len(ueberschrift) / 2 * 9))
+        ueberschrift_Pos = ((CInt(_seite.Width) / 2) - (Len(ueberschrift) / 2 * 9))
         LizenzAusgeben()
 
         'Rechteck 
@@ -40,7 +40,7 @@ Partial Public Class CPDFDruck
         _schreibbereich.DrawRectangle(_stift, 10, 10, CInt(_seite.Width) - 20, 75)
 
         _yPos = 25
-        _schreibbereich.DrawString(ueberschrift, _font_ueberschrift, XBrushes.Black, xxx, _yPos)
+        _schreibbereich.DrawString(ueberschrift, _font_ueberschrift, XBrushes.Black, ueberschrift_Pos, _yPos)
 
         _yPos = 25
         ' Now is read again for every page, so if the format shows time, pages can carry different
@@ -93,7 +93,7 @@ Partial Public Class CPDFDruck
                 _schreibbereich.DrawRectangle(_stift, 10, 10, CInt(_seite.Width) - 20, 75)
 
                 _yPos = 25
-                _schreibbereich.DrawString(ueberschrift, _font_ueberschrift, XBrushes.Black, xxx, _yPos)
+                _schreibbereich.DrawString(ueberschrift, _font_ueberschrift, XBrushes.Black, ueberschrift_Pos, _yPos)
 
                 _yPos = 25
                 _schreibbereich.DrawString(Format(Now, ueberSetz.GetString("DatumsFormatLang")), _font_normal, XBrushes.Black, 500, _yPos)
@@ -158,7 +158,7 @@ Partial Public Class CPDFDruck
                     _schreibbereich.DrawRectangle(_stift, 10, 10, CInt(_seite.Width) - 20, 75)
 
                     _yPos = 25
-                    _schreibbereich.DrawString(ueberschrift, _font_ueberschrift, XBrushes.Black, xxx, _yPos)
+                    _schreibbereich.DrawString(ueberschrift, _font_ueberschrift, XBrushes.Black, ueberschrift_Pos, _yPos)
 
                     _yPos = 25
                     _schreibbereich.DrawString(Format(Now, ueberSetz.GetString("DatumsFormatLang")), _font_normal, XBrushes.Black, 500, _yPos)
@@ -220,7 +220,7 @@ Partial Public Class CPDFDruck
                         _schreibbereich.DrawRectangle(_stift, 10, 10, CInt(_seite.Width) - 20, 75)
 
                         _yPos = 25
-                        _schreibbereich.DrawString(ueberschrift, _font_ueberschrift, XBrushes.Black, xxx, _yPos)
+                        _schreibbereich.DrawString(ueberschrift, _font_ueberschrift, XBrushes.Black, ueberschrift_Pos, _yPos)
 
                         _yPos = 25
                         _schreibbereich.DrawString(Format(Now, ueberSetz.GetString("DatumsFormatLang")), _font_normal, XBrushes.Black, 500, _yPos)
@@ -277,7 +277,7 @@ Partial Public Class CPDFDruck
                         _schreibbereich.DrawRectangle(_stift, 10, 10, CInt(_seite.Width) - 20, 75)
 
                         _yPos = 25
-                        _schreibbereich.DrawString(ueberschrift, _font_ueberschrift, XBrushes.Black, xxx, _yPos)
+                        _schreibbereich.DrawString(ueberschrift, _font_ueberschrift, XBrushes.Black, ueberschrift_Pos, _yPos)
 
                         _yPos = 25
                         _schreibbereich.DrawString(Format(Now, ueberSetz.GetString("DatumsFormatLang")), _font_normal, XBrushes.Black, 500, _yPos)
@@ -332,7 +332,7 @@ Partial Public Class CPDFDruck
                         _schreibbereich.DrawRectangle(_stift, 10, 10, CInt(_seite.Width) - 20, 75)
 
                         _yPos = 25
-                        _schreibbereich.DrawString(ueberschrift, _font_ueberschrift, XBrushes.Black, xxx, _yPos)
+                        _schreibbereich.DrawString(ueberschrift, _font_ueberschrift, XBrushes.Black, ueberschrift_Pos, _yPos)
 
                         _yPos = 25
                         _schreibbereich.DrawString(Format(Now, ueberSetz.GetString("DatumsFormatLang")), _font_normal, XBrushes.Black, 500, _yPos)
@@ -388,7 +388,7 @@ Partial Public Class CPDFDruck
                         _schreibbereich.DrawRectangle(_stift, 10, 10, CInt(_seite.Width) - 20, 75)
 
                         _yPos = 25
-                        _schreibbereich.DrawString(ueberschrift, _font_ueberschrift, XBrushes.Black, xxx, _yPos)
+                        _schreibbereich.DrawString(ueberschrift, _font_ueberschrift, XBrushes.Black, ueberschrift_Pos, _yPos)
 
                         _yPos = 25
                         _schreibbereich.DrawString(Format(Now, ueberSetz.GetString("DatumsFormatLang")), _font_normal, XBrushes.Black, 500, _yPos)
@@ -444,7 +444,7 @@ Partial Public Class CPDFDruck
                         _schreibbereich.DrawRectangle(_stift, 10, 10, CInt(_seite.Width) - 20, 75)
 
                         _yPos = 25
-                        _schreibbereich.DrawString(ueberschrift, _font_ueberschrift, XBrushes.Black, xxx, _yPos)
+                        _schreibbereich.DrawString(ueberschrift, _font_ueberschrift, XBrushes.Black, ueberschrift_Pos, _yPos)
 
                         _yPos = 25
                         _schreibbereich.DrawString(Format(Now, ueberSetz.GetString("DatumsFormatLang")), _font_normal, XBrushes.Black, 500, _yPos)
@@ -498,7 +498,7 @@ Partial Public Class CPDFDruck
                         _schreibbereich.DrawRectangle(_stift, 10, 10, CInt(_seite.Width) - 20, 75)
 
                         _yPos = 25
-                        _schreibbereich.DrawString(ueberschrift, _font_ueberschrift, XBrushes.Black, xxx, _yPos)
+                        _schreibbereich.DrawString(ueberschrift, _font_ueberschrift, XBrushes.Black, ueberschrift_Pos, _yPos)
 
                         _yPos = 25
                         _schreibbereich.DrawString(Format(Now, ueberSetz.GetString("DatumsFormatLang")), _font_normal, XBrushes.Black, 500, _yPos)
@@ -553,7 +553,7 @@ Partial Public Class CPDFDruck
                         _schreibbereich.DrawRectangle(_stift, 10, 10, CInt(_seite.Width) - 20, 75)
 
                         _yPos = 25
-                        _schreibbereich.DrawString(ueberschrift, _font_ueberschrift, XBrushes.Black, xxx, _yPos)
+                        _schreibbereich.DrawString(ueberschrift, _font_ueberschrift, XBrushes.Black, ueberschrift_Pos, _yPos)
 
                         _yPos = 25
                         _schreibbereich.DrawString(Format(Now, ueberSetz.GetString("DatumsFormatLang")), _font_normal, XBrushes.Black, 500, _yPos)
@@ -627,7 +627,7 @@ Partial Public Class CPDFDruck
                                 _schreibbereich.DrawRectangle(_stift, 10, 10, CInt(_seite.Width) - 20, 75)
 
                                 _yPos = 25
-                                _schreibbereich.DrawString(ueberschrift, _font_ueberschrift, XBrushes.Black, xxx, _yPos)
+                                _schreibbereich.DrawString(ueberschrift, _font_ueberschrift, XBrushes.Black, ueberschrift_Pos, _yPos)
 
                                 _yPos = 25
                                 _schreibbereich.DrawString(Format(Now, ueberSetz.GetString("DatumsFormatLang")), _font_normal, XBrushes.Black, 500, _yPos)

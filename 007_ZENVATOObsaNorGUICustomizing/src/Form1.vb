@@ -306,13 +306,13 @@ Public Class Form1
                 Dim prozssName As String = CurDir() & "\doc\" & My.Application.UICulture.ToString & "Customizing.pdf"
 
                 Dim startInfo As New System.Diagnostics.ProcessStartInfo(prozssName)
-                Dim prozzz As System.Diagnostics.Process
+                Dim prozess As System.Diagnostics.Process
 
                 Try
                     ' The PDF is opened through the shell. A missing file or missing viewer raises
                     ' an exception, which is shown to the user here instead of ending the program.
-                    prozzz = System.Diagnostics.Process.Start(startInfo)
-                    If prozzz IsNot Nothing Then prozzz.Dispose()
+                    prozess = System.Diagnostics.Process.Start(startInfo)
+                    If prozess IsNot Nothing Then prozess.Dispose()
                 Catch ex As Exception
                     MessageBox.Show(ex.Message)
                 End Try
