@@ -147,6 +147,14 @@ Public Class VerwaltungKundenTests
         Feld(f, "TBBezeichnung").Text = "Rathaus"
         Klick(Feld(f, "PBSpeichern"))
         Assert.Equal("Rathaus", Wert(db, "select bezeichnung from kunden where kundennummer = '100'"))
+        ' eine Postleitzahl länger als ihre Spalte: der Fehler wird gemeldet, der Kunde bleibt
+        Doppelklick(dgv, 0)
+        Feld(f, "TBPLZ").Text = "12345678901"
+        Using d As New Dialoge("OK")
+            Klick(Feld(f, "PBSpeichern"))
+            Assert.StartsWith(V.globalVerwaltung.ueberSetz.GetString("FehlerSpeichern"), d.Texte.Single)
+        End Using
+        Assert.Equal("Rathaus", Wert(db, "select bezeichnung from kunden where kundennummer = '100'"))
         Dim kunde As String = Wert(db, "select guid from kunden")
         db.db_schreib("insert into kontrollpunkte (guid, bezeichnung, kundenzuordnung, chipnummer) values ('kp1', 'Tor', '" & kunde & "', 'C1')")
         db.db_schreib("insert into buchungen (guid, datumuhrzeit, kontrollpunkt) values ('b1', '2026-01-01 10:00', 'kp1')")
@@ -485,6 +493,14 @@ Public Class VerwaltungStammdatenTests
         Assert.Equal(V.globalVerwaltung.ueberSetz.GetString("FehlerChip"), CType(f.GetType.GetField("_EP1", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f), ErrorProvider).GetError(Feld(f, "TBChipNummer")))
         Feld(f, "TBChipNummer").Text = "S-Meier"
         Klick(Feld(f, "PBSpeichern"))
+        Assert.Equal("Eva", Wert(db, "select vorname from sma where name = 'Meier'"))
+        ' eine Nummer länger als ihre Spalte: der Fehler wird gemeldet, der Mitarbeiter bleibt
+        Doppelklick(dgv, Array.FindIndex(Zeilen(dgv), Function(z) CStr(z.Cells(1).Value) = "Meier"))
+        Feld(f, "TBAngezeigteNummer").Text = New String("9"c, 21)
+        Using d As New Dialoge("OK")
+            Klick(Feld(f, "PBSpeichern"))
+            Assert.StartsWith(V.globalVerwaltung.ueberSetz.GetString("FehlerSchreiben"), d.Texte.Single)
+        End Using
         Assert.Equal("Eva", Wert(db, "select vorname from sma where name = 'Meier'"))
         Doppelklick(dgv, Array.FindIndex(Zeilen(dgv), Function(z) CStr(z.Cells(1).Value) = "Schulz"))
         Using d As New Dialoge("Yes")

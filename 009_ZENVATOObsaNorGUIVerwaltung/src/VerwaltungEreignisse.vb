@@ -114,8 +114,13 @@ Public Class VerwaltungEreignisse
         End If
         EP1.SetError(TBChipNummer, String.Empty)
         aktdb.db_oeffnen()
-        aktdb.db_schreib("delete from ereignisse where guid = ?", TBGuid.Text)
-        aktdb.db_schreib("insert into ereignisse (guid, bezeichnung, angezeigtenr, chipnummer, gueltigvon, gueltigbis) values (?, ?, ?, ?, ?, ?)", TBGuid.Text, TBBezeichnung.Text, TBAngezeigteNummer.Text, TBChipNummer.Text, DTPvon.Value, DTPbis.Value)
+        ' Ändern statt löschen und neu schreiben, damit ein Schreibfehler den Satz nicht verliert.
+        aktdb.int_einlesen("select guid from ereignisse where guid = ?", False, TBGuid.Text)
+        If aktdb.Ergebnis.Tables(0).Rows.Count > 0 Then
+            aktdb.db_schreib("update ereignisse set bezeichnung = ?, angezeigtenr = ?, chipnummer = ?, gueltigvon = ?, gueltigbis = ? where guid = ?", TBBezeichnung.Text, TBAngezeigteNummer.Text, TBChipNummer.Text, DTPvon.Value, DTPbis.Value, TBGuid.Text)
+        Else
+            aktdb.db_schreib("insert into ereignisse (guid, bezeichnung, angezeigtenr, chipnummer, gueltigvon, gueltigbis) values (?, ?, ?, ?, ?, ?)", TBGuid.Text, TBBezeichnung.Text, TBAngezeigteNummer.Text, TBChipNummer.Text, DTPvon.Value, DTPbis.Value)
+        End If
         If Trim(aktdb.Meldung) <> "" Then
             aktHistorie.Eintrag("Fehler beim Schreiben der Ereignisse:" & vbNewLine & aktdb.Meldung)
             MsgBox(ueberSetz.GetString("FehlerSchreiben") & vbNewLine & aktdb.Meldung, MsgBoxStyle.Critical)

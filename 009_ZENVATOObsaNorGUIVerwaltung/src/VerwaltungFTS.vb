@@ -94,8 +94,13 @@ Public Class VerwaltungFTS
         If TBGuid.Text = "" Then TBGuid.Text = Guid.NewGuid.ToString
         If Not pruefen() Then Exit Sub
         aktdb.db_oeffnen()
-        aktdb.db_schreib("delete from fts where guid = ?", TBGuid.Text)
-        aktdb.db_schreib("insert into fts (guid, nummer, bezeichnung, jahr) values (?, ?, ?, ?)", TBGuid.Text, CInt(TBNummer.Text), TBBezeichnung.Text, CInt(TBJahr.Text))
+        ' Ändern statt löschen und neu schreiben, damit ein Schreibfehler den Satz nicht verliert.
+        aktdb.int_einlesen("select guid from fts where guid = ?", False, TBGuid.Text)
+        If aktdb.Ergebnis.Tables(0).Rows.Count > 0 Then
+            aktdb.db_schreib("update fts set nummer = ?, bezeichnung = ?, jahr = ? where guid = ?", CInt(TBNummer.Text), TBBezeichnung.Text, CInt(TBJahr.Text), TBGuid.Text)
+        Else
+            aktdb.db_schreib("insert into fts (guid, nummer, bezeichnung, jahr) values (?, ?, ?, ?)", TBGuid.Text, CInt(TBNummer.Text), TBBezeichnung.Text, CInt(TBJahr.Text))
+        End If
         If Trim(aktdb.Meldung) <> "" Then
             MsgBox(ueberSetz.GetString("FehlerSchreiben") & vbNewLine & aktdb.Meldung, MsgBoxStyle.Critical)
             Exit Sub

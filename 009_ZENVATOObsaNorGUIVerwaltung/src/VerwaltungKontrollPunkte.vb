@@ -130,8 +130,13 @@ Public Class VerwaltungKontrollPunkte
         End If
         EP1.SetError(TBChipNummer, String.Empty)
         aktdb.db_oeffnen()
-        aktdb.db_schreib("delete from kontrollpunkte where guid = ?", TBGuid.Text)
-        aktdb.db_schreib("insert into kontrollpunkte (guid, bezeichnung, kundenzuordnung, chipnummer, angezeigtenummer, gueltigvon, gueltigbis) values (?, ?, ?, ?, ?, ?, ?)", TBGuid.Text, TBBezeichnung.Text, dsKunden.Tables(0).Rows(CBKunde.SelectedIndex).Item(0), TBChipNummer.Text, TBAngezeigteNummer.Text, DTPvon.Value, DTPbis.Value)
+        ' Ändern statt löschen und neu schreiben, damit ein Schreibfehler den Satz nicht verliert.
+        aktdb.int_einlesen("select guid from kontrollpunkte where guid = ?", False, TBGuid.Text)
+        If aktdb.Ergebnis.Tables(0).Rows.Count > 0 Then
+            aktdb.db_schreib("update kontrollpunkte set bezeichnung = ?, kundenzuordnung = ?, chipnummer = ?, angezeigtenummer = ?, gueltigvon = ?, gueltigbis = ? where guid = ?", TBBezeichnung.Text, dsKunden.Tables(0).Rows(CBKunde.SelectedIndex).Item(0), TBChipNummer.Text, TBAngezeigteNummer.Text, DTPvon.Value, DTPbis.Value, TBGuid.Text)
+        Else
+            aktdb.db_schreib("insert into kontrollpunkte (guid, bezeichnung, kundenzuordnung, chipnummer, angezeigtenummer, gueltigvon, gueltigbis) values (?, ?, ?, ?, ?, ?, ?)", TBGuid.Text, TBBezeichnung.Text, dsKunden.Tables(0).Rows(CBKunde.SelectedIndex).Item(0), TBChipNummer.Text, TBAngezeigteNummer.Text, DTPvon.Value, DTPbis.Value)
+        End If
         If Trim(aktdb.Meldung) <> "" Then
             aktHistorie.Eintrag("Fehler beim Schreiben der Kontrollpunkte:" & vbNewLine & aktdb.Meldung)
             MsgBox(ueberSetz.GetString("FehlerSchreiben") & vbNewLine & aktdb.Meldung, MsgBoxStyle.Critical)

@@ -289,30 +289,32 @@ Public Class VerwaltungKunden
             PBSpeichern.Visible = False 'Speichern
         End If
 
-        ' Alte Guid löschen:
-        StrSQL = "delete from kunden where guid ='" & TBGuid.Text.Replace("'", "''") & "'"
-
+        ' Ein vorhandener Kunde wird geändert statt gelöscht und neu geschrieben, damit ein
+        ' Fehler beim Schreiben ihn nicht verliert.
         globalVerwaltung.aktdb.db_oeffnen()
-        globalVerwaltung.aktdb.db_schreib(StrSQL)
+        globalVerwaltung.aktdb.int_einlesen("select guid from kunden where guid = ?", False, TBGuid.Text)
+        If globalVerwaltung.aktdb.Ergebnis.Tables(0).Rows.Count > 0 Then
+            globalVerwaltung.aktdb.db_schreib("update kunden set kundennummer = ?, bezeichnung = ?, firma = ?, ansprechpartner = ?, strasse = ?, plz = ?, ort = ?, telefon = ?, fax = ?, email = ? where guid = ?",
+                TBKundenNummer.Text, TBBezeichnung.Text, TBFirma.Text, TBAnsprechspartner.Text, TBStrasse.Text, TBPLZ.Text, TBOrt.Text, TBTelefon.Text, TBFax.Text, TBEmail.Text, TBGuid.Text)
+        Else
+            ' Dann alles neu reinschreiben:
+            StrSQL = "insert into kunden (guid, kundennummer, bezeichnung, firma, ansprechpartner, strasse, plz, ort, telefon, fax, email) values ('"
+            ' Doubling single quotes keeps a value like it's valid inside the quoted SQL literal, as
+            ' it''s.
+            StrSQL = StrSQL & TBGuid.Text.Replace("'", "''") & "','" _
+                      & TBKundenNummer.Text.Replace("'", "''") & "','" _
+                      & TBBezeichnung.Text.Replace("'", "''") & "','" _
+                      & TBFirma.Text.Replace("'", "''") & "','" _
+                      & TBAnsprechspartner.Text.Replace("'", "''") & "','" _
+                      & TBStrasse.Text.Replace("'", "''") & "','" _
+                      & TBPLZ.Text.Replace("'", "''") & "','" _
+                      & TBOrt.Text.Replace("'", "''") & "','" _
+                      & TBTelefon.Text.Replace("'", "''") & "','" _
+                      & TBFax.Text.Replace("'", "''") & "','" _
+                      & TBEmail.Text.Replace("'", "''") & "')"
 
-
-        ' Dann alles neu reinschreiben:
-        StrSQL = "insert into kunden (guid, kundennummer, bezeichnung, firma, ansprechpartner, strasse, plz, ort, telefon, fax, email) values ('"
-        ' Doubling single quotes keeps a value like it's valid inside the quoted SQL literal, as
-        ' it''s.
-        StrSQL = StrSQL & TBGuid.Text.Replace("'", "''") & "','" _
-                  & TBKundenNummer.Text.Replace("'", "''") & "','" _
-                  & TBBezeichnung.Text.Replace("'", "''") & "','" _
-                  & TBFirma.Text.Replace("'", "''") & "','" _
-                  & TBAnsprechspartner.Text.Replace("'", "''") & "','" _
-                  & TBStrasse.Text.Replace("'", "''") & "','" _
-                  & TBPLZ.Text.Replace("'", "''") & "','" _
-                  & TBOrt.Text.Replace("'", "''") & "','" _
-                  & TBTelefon.Text.Replace("'", "''") & "','" _
-                  & TBFax.Text.Replace("'", "''") & "','" _
-                  & TBEmail.Text.Replace("'", "''") & "')"
-
-        globalVerwaltung.aktdb.db_schreib(StrSQL)
+            globalVerwaltung.aktdb.db_schreib(StrSQL)
+        End If
 
         ' auf Fehler testen:
 

@@ -110,8 +110,13 @@ Public Class VerwaltungSMA
         End If
         EP1.SetError(TBChipNummer, String.Empty)
         aktdb.db_oeffnen()
-        aktdb.db_schreib("delete from sma where guid = ?", TBGuid.Text)
-        aktdb.db_schreib("insert into sma (guid, name, vorname, angezeigtenummer, chipnummer, gueltigvon, gueltigbis) values (?, ?, ?, ?, ?, ?, ?)", TBGuid.Text, TBName.Text, TBVorname.Text, TBAngezeigteNummer.Text, TBChipNummer.Text, DTPvon.Value, DTPbis.Value)
+        ' Ändern statt löschen und neu schreiben, damit ein Schreibfehler den Satz nicht verliert.
+        aktdb.int_einlesen("select guid from sma where guid = ?", False, TBGuid.Text)
+        If aktdb.Ergebnis.Tables(0).Rows.Count > 0 Then
+            aktdb.db_schreib("update sma set name = ?, vorname = ?, angezeigtenummer = ?, chipnummer = ?, gueltigvon = ?, gueltigbis = ? where guid = ?", TBName.Text, TBVorname.Text, TBAngezeigteNummer.Text, TBChipNummer.Text, DTPvon.Value, DTPbis.Value, TBGuid.Text)
+        Else
+            aktdb.db_schreib("insert into sma (guid, name, vorname, angezeigtenummer, chipnummer, gueltigvon, gueltigbis) values (?, ?, ?, ?, ?, ?, ?)", TBGuid.Text, TBName.Text, TBVorname.Text, TBAngezeigteNummer.Text, TBChipNummer.Text, DTPvon.Value, DTPbis.Value)
+        End If
         If Trim(aktdb.Meldung) <> "" Then
             aktHistorie.Eintrag("Fehler beim Schreiben der SMA:" & vbNewLine & aktdb.Meldung)
             MsgBox(ueberSetz.GetString("FehlerSchreiben") & vbNewLine & aktdb.Meldung, MsgBoxStyle.Critical)
