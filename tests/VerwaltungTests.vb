@@ -775,6 +775,16 @@ Public Class VerwaltungDatenTests
         Assert.Equal("7|1|2026-03-01 10:30|NULL", Wert(db, "select concat(nummer, '|', reihenfolge = 1, '|', date_format(gueltigvon, '%Y-%m-%d %H:%i'), '|', coalesce(gueltigbis, 'NULL')) from routenkopf"))
         Assert.Equal("2020-01-01|2050-01-01", Wert(db, "select concat(date(gueltigvon), '|', date(gueltigbis)) from kontrollpunkte"))
         Assert.True(File.Exists(Wurzel & "DATA/ZENVATO.ObsaNor.BEL.XML"))
+        ' fehlt die Datei der Kunden, behält die Tabelle ihre Zeilen und der Fehler wird gemeldet
+        File.Delete(Path.Combine(ordner, "t014.was"))
+        r = Zeige(New V.VerwaltungRestore)
+        Feld(r, "TBSicherungsPfad").Text = ordner & "/"
+        CType(Feld(r, "CBXKlar"), CheckBox).Checked = True
+        Using d As New Dialoge("OK")
+            Klick(Feld(r, "PBAktion"))
+            Assert.StartsWith(V.globalVerwaltung.ueberSetz.GetString("FehlerLesen"), d.Texte.Single)
+        End Using
+        Assert.Equal("Museum", Wert(db, "select bezeichnung from kunden"))
     End Sub
 End Class
 

@@ -36,6 +36,8 @@ Public Class VerwaltungRestore
         Dim befehl As String
         ' _fehlerVorhanden starts True so that the first write error is reported in a dialog.
         Dim laenge As Integer, _fehlerVorhanden As Boolean = True
+        ' Sammelt die Gründe, aus denen eine Tabellendatei nicht gelesen werden konnte.
+        Dim restoreFehler As String = ""
 
         ' Prüfen ob Pfad eingetragen
         If Trim(TBSicherungsPfad.Text) = "" Then
@@ -179,13 +181,12 @@ Public Class VerwaltungRestore
         'Alle Tabellen leeren
         aktdb.db_oeffnen()
 
-        ' Each of the 23 blocks from here on follows the same pattern. The table is emptied first,
-        ' outside the Try, and only then is its backup file decrypted, read and replayed. If the
-        ' file is missing or cannot be read, the empty Catch moves on to the next block and this
-        ' table stays empty. Tables are handled one after another from T001 to T023, and each
+        ' Each of the 23 blocks from here on follows the same pattern. The backup file is
+        ' decrypted and read first, and only then is the table emptied and replayed. If the file
+        ' is missing or cannot be read, the table keeps its rows, the Catch notes the reason and
+        ' the next block follows. Tables are handled one after another from T001 to T023, and each
         ' delete comes right before its own refill.
         befehl = "delete from benutzerrechte"
-        aktdb.db_schreib(befehl)
         Try
             ' T001 benutzerrechte
             ganz_global.datei_entschluesseln(_f & "t001.was")
@@ -200,6 +201,7 @@ Public Class VerwaltungRestore
                 ganz_global.datei_verschluesseln(_f & "t001.was")
             End Try
             ganz_global.machSQLBefehl(_varSQL, ds, "benutzerrechte")
+            aktdb.db_schreib(befehl)
 
 
             ' The upper bound GetLength(0) - 1 covers every entry; for a one-element array the
@@ -234,14 +236,13 @@ Public Class VerwaltungRestore
                 End If
             Next
         Catch ex As Exception
-
+            restoreFehler = restoreFehler & vbNewLine & ex.Message
         End Try
         Me.Update()
         System.Windows.Forms.Application.DoEvents()
 
         ' T002 benutzerverwaltung
         befehl = "delete from benutzerverwaltung"
-        aktdb.db_schreib(befehl)
 
         Try
             ganz_global.datei_entschluesseln(_f & "t002.was")
@@ -254,6 +255,7 @@ Public Class VerwaltungRestore
                 ganz_global.datei_verschluesseln(_f & "t002.was")
             End Try
             ganz_global.machSQLBefehl(_varSQL, ds, "benutzerverwaltung")
+            aktdb.db_schreib(befehl)
 
             For i = 0 To _varSQL.GetLength(0) - 1
                 Application.DoEvents()
@@ -273,7 +275,7 @@ Public Class VerwaltungRestore
                 End If
             Next
         Catch ex As Exception
-
+            restoreFehler = restoreFehler & vbNewLine & ex.Message
         End Try
         Me.Update()
         System.Windows.Forms.Application.DoEvents()
@@ -281,7 +283,6 @@ Public Class VerwaltungRestore
 
         ' T003 buchungen
         befehl = "delete from buchungen"
-        aktdb.db_schreib(befehl)
 
         Try
             ganz_global.datei_entschluesseln(_f & "t003.was")
@@ -294,6 +295,7 @@ Public Class VerwaltungRestore
                 ganz_global.datei_verschluesseln(_f & "t003.was")
             End Try
             ganz_global.machSQLBefehl(_varSQL, ds, "buchungen")
+            aktdb.db_schreib(befehl)
 
             For i = 0 To _varSQL.GetLength(0) - 1
                 Application.DoEvents()
@@ -313,14 +315,13 @@ Public Class VerwaltungRestore
                 End If
             Next
         Catch ex As Exception
-
+            restoreFehler = restoreFehler & vbNewLine & ex.Message
         End Try
         Me.Update()
         System.Windows.Forms.Application.DoEvents()
 
         ' T004 buchungenII
         befehl = "delete from buchungenII"
-        aktdb.db_schreib(befehl)
 
         Try
             ganz_global.datei_entschluesseln(_f & "t004.was")
@@ -333,6 +334,7 @@ Public Class VerwaltungRestore
                 ganz_global.datei_verschluesseln(_f & "t004.was")
             End Try
             ganz_global.machSQLBefehl(_varSQL, ds, "buchungenII")
+            aktdb.db_schreib(befehl)
 
             For i = 0 To _varSQL.GetLength(0) - 1
                 Application.DoEvents()
@@ -352,14 +354,13 @@ Public Class VerwaltungRestore
                 End If
             Next
         Catch ex As Exception
-
+            restoreFehler = restoreFehler & vbNewLine & ex.Message
         End Try
         Me.Update()
         System.Windows.Forms.Application.DoEvents()
 
         ' T005 einstellungen
         befehl = "delete from einstellungen"
-        aktdb.db_schreib(befehl)
 
         Try
             ' t005.was was encrypted again right after the version check, so it has to be
@@ -374,6 +375,7 @@ Public Class VerwaltungRestore
                 ganz_global.datei_verschluesseln(_f & "t005.was")
             End Try
             ganz_global.machSQLBefehl(_varSQL, ds, "einstellungen")
+            aktdb.db_schreib(befehl)
 
             For i = 0 To _varSQL.GetLength(0) - 1
                 Application.DoEvents()
@@ -393,14 +395,13 @@ Public Class VerwaltungRestore
                 End If
             Next
         Catch ex As Exception
-
+            restoreFehler = restoreFehler & vbNewLine & ex.Message
         End Try
         Me.Update()
         System.Windows.Forms.Application.DoEvents()
 
         ' T006 erfassungsgeraete
         befehl = "delete from erfassungsgeraete"
-        aktdb.db_schreib(befehl)
 
         Try
             ganz_global.datei_entschluesseln(_f & "t006.was")
@@ -413,6 +414,7 @@ Public Class VerwaltungRestore
                 ganz_global.datei_verschluesseln(_f & "t006.was")
             End Try
             ganz_global.machSQLBefehl(_varSQL, ds, "erfassungsgeraete")
+            aktdb.db_schreib(befehl)
 
             For i = 0 To _varSQL.GetLength(0) - 1
                 Application.DoEvents()
@@ -432,14 +434,13 @@ Public Class VerwaltungRestore
                 End If
             Next
         Catch ex As Exception
-
+            restoreFehler = restoreFehler & vbNewLine & ex.Message
         End Try
         Me.Update()
         System.Windows.Forms.Application.DoEvents()
 
         ' T007 exportdaten
         befehl = "delete from exportdaten"
-        aktdb.db_schreib(befehl)
 
         Try
             ganz_global.datei_entschluesseln(_f & "t007.was")
@@ -452,6 +453,7 @@ Public Class VerwaltungRestore
                 ganz_global.datei_verschluesseln(_f & "t007.was")
             End Try
             ganz_global.machSQLBefehl(_varSQL, ds, "exportdaten")
+            aktdb.db_schreib(befehl)
 
             For i = 0 To _varSQL.GetLength(0) - 1
                 Application.DoEvents()
@@ -471,14 +473,13 @@ Public Class VerwaltungRestore
                 End If
             Next
         Catch ex As Exception
-
+            restoreFehler = restoreFehler & vbNewLine & ex.Message
         End Try
         Me.Update()
         System.Windows.Forms.Application.DoEvents()
 
         ' T008 exportschema
         befehl = "delete from exportschema"
-        aktdb.db_schreib(befehl)
 
         Try
             ganz_global.datei_entschluesseln(_f & "t008.was")
@@ -491,6 +492,7 @@ Public Class VerwaltungRestore
                 ganz_global.datei_verschluesseln(_f & "t008.was")
             End Try
             ganz_global.machSQLBefehl(_varSQL, ds, "exportschema")
+            aktdb.db_schreib(befehl)
 
             For i = 0 To _varSQL.GetLength(0) - 1
                 Application.DoEvents()
@@ -510,14 +512,13 @@ Public Class VerwaltungRestore
                 End If
             Next
         Catch ex As Exception
-
+            restoreFehler = restoreFehler & vbNewLine & ex.Message
         End Try
         Me.Update()
         System.Windows.Forms.Application.DoEvents()
 
         ' T009 fehlerverwaltung
         befehl = "delete from fehlerverwaltung"
-        aktdb.db_schreib(befehl)
 
         Try
             ganz_global.datei_entschluesseln(_f & "t009.was")
@@ -530,6 +531,7 @@ Public Class VerwaltungRestore
                 ganz_global.datei_verschluesseln(_f & "t009.was")
             End Try
             ganz_global.machSQLBefehl(_varSQL, ds, "fehlerverwaltung")
+            aktdb.db_schreib(befehl)
 
             For i = 0 To _varSQL.GetLength(0) - 1
                 Application.DoEvents()
@@ -549,14 +551,13 @@ Public Class VerwaltungRestore
                 End If
             Next
         Catch ex As Exception
-
+            restoreFehler = restoreFehler & vbNewLine & ex.Message
         End Try
         Me.Update()
         System.Windows.Forms.Application.DoEvents()
 
         ' T010 importdaten
         befehl = "delete from importdaten"
-        aktdb.db_schreib(befehl)
 
         Try
             ganz_global.datei_entschluesseln(_f & "t010.was")
@@ -569,6 +570,7 @@ Public Class VerwaltungRestore
                 ganz_global.datei_verschluesseln(_f & "t010.was")
             End Try
             ganz_global.machSQLBefehl(_varSQL, ds, "importdaten")
+            aktdb.db_schreib(befehl)
 
             For i = 0 To _varSQL.GetLength(0) - 1
                 Application.DoEvents()
@@ -588,14 +590,13 @@ Public Class VerwaltungRestore
                 End If
             Next
         Catch ex As Exception
-
+            restoreFehler = restoreFehler & vbNewLine & ex.Message
         End Try
         Me.Update()
         System.Windows.Forms.Application.DoEvents()
 
         ' T011 importschema
         befehl = "delete from importschema"
-        aktdb.db_schreib(befehl)
 
         Try
             ganz_global.datei_entschluesseln(_f & "t011.was")
@@ -608,6 +609,7 @@ Public Class VerwaltungRestore
                 ganz_global.datei_verschluesseln(_f & "t011.was")
             End Try
             ganz_global.machSQLBefehl(_varSQL, ds, "importschema")
+            aktdb.db_schreib(befehl)
 
             For i = 0 To _varSQL.GetLength(0) - 1
                 Application.DoEvents()
@@ -627,14 +629,13 @@ Public Class VerwaltungRestore
                 End If
             Next
         Catch ex As Exception
-
+            restoreFehler = restoreFehler & vbNewLine & ex.Message
         End Try
         Me.Update()
         System.Windows.Forms.Application.DoEvents()
 
         ' T012 kommunikationsschema
         befehl = "delete from kommunikationsschema"
-        aktdb.db_schreib(befehl)
 
         Try
             ganz_global.datei_entschluesseln(_f & "t012.was")
@@ -647,6 +648,7 @@ Public Class VerwaltungRestore
                 ganz_global.datei_verschluesseln(_f & "t012.was")
             End Try
             ganz_global.machSQLBefehl(_varSQL, ds, "kommunikationsschema")
+            aktdb.db_schreib(befehl)
 
             For i = 0 To _varSQL.GetLength(0) - 1
                 Application.DoEvents()
@@ -666,14 +668,13 @@ Public Class VerwaltungRestore
                 End If
             Next
         Catch ex As Exception
-
+            restoreFehler = restoreFehler & vbNewLine & ex.Message
         End Try
         Me.Update()
         System.Windows.Forms.Application.DoEvents()
 
         ' T013 kontrollpunkte
         befehl = "delete from kontrollpunkte"
-        aktdb.db_schreib(befehl)
 
         Try
             ganz_global.datei_entschluesseln(_f & "t013.was")
@@ -686,6 +687,7 @@ Public Class VerwaltungRestore
                 ganz_global.datei_verschluesseln(_f & "t013.was")
             End Try
             ganz_global.machSQLBefehl(_varSQL, ds, "kontrollpunkte")
+            aktdb.db_schreib(befehl)
 
             For i = 0 To _varSQL.GetLength(0) - 1
                 Application.DoEvents()
@@ -705,7 +707,7 @@ Public Class VerwaltungRestore
                 End If
             Next
         Catch ex As Exception
-
+            restoreFehler = restoreFehler & vbNewLine & ex.Message
         End Try
         Me.Update()
         System.Windows.Forms.Application.DoEvents()
@@ -713,7 +715,6 @@ Public Class VerwaltungRestore
 
         ' T014 kunden
         befehl = "delete from kunden"
-        aktdb.db_schreib(befehl)
 
         Try
             ganz_global.datei_entschluesseln(_f & "t014.was")
@@ -726,6 +727,7 @@ Public Class VerwaltungRestore
                 ganz_global.datei_verschluesseln(_f & "t014.was")
             End Try
             ganz_global.machSQLBefehl(_varSQL, ds, "kunden")
+            aktdb.db_schreib(befehl)
 
             For i = 0 To _varSQL.GetLength(0) - 1
                 Application.DoEvents()
@@ -745,14 +747,13 @@ Public Class VerwaltungRestore
                 End If
             Next
         Catch ex As Exception
-
+            restoreFehler = restoreFehler & vbNewLine & ex.Message
         End Try
         Me.Update()
         System.Windows.Forms.Application.DoEvents()
 
         ' T015 routendetails
         befehl = "delete from routendetails"
-        aktdb.db_schreib(befehl)
 
         Try
             ganz_global.datei_entschluesseln(_f & "t015.was")
@@ -765,6 +766,7 @@ Public Class VerwaltungRestore
                 ganz_global.datei_verschluesseln(_f & "t015.was")
             End Try
             ganz_global.machSQLBefehl(_varSQL, ds, "routendetails")
+            aktdb.db_schreib(befehl)
 
             For i = 0 To _varSQL.GetLength(0) - 1
                 Application.DoEvents()
@@ -784,7 +786,7 @@ Public Class VerwaltungRestore
                 End If
             Next
         Catch ex As Exception
-
+            restoreFehler = restoreFehler & vbNewLine & ex.Message
         End Try
 
         Me.Update()
@@ -792,7 +794,6 @@ Public Class VerwaltungRestore
 
         ' T016 routenkopf
         befehl = "delete from routenkopf"
-        aktdb.db_schreib(befehl)
 
         Try
             ganz_global.datei_entschluesseln(_f & "t016.was")
@@ -805,6 +806,7 @@ Public Class VerwaltungRestore
                 ganz_global.datei_verschluesseln(_f & "t016.was")
             End Try
             ganz_global.machSQLBefehl(_varSQL, ds, "routenkopf")
+            aktdb.db_schreib(befehl)
 
             For i = 0 To _varSQL.GetLength(0) - 1
                 If Trim(_varSQL(i)) <> "" Then
@@ -825,14 +827,13 @@ Public Class VerwaltungRestore
                 End If
             Next
         Catch ex As Exception
-
+            restoreFehler = restoreFehler & vbNewLine & ex.Message
         End Try
         Me.Update()
         System.Windows.Forms.Application.DoEvents()
 
         ' T017 sma
         befehl = "delete from sma"
-        aktdb.db_schreib(befehl)
 
         Try
             ganz_global.datei_entschluesseln(_f & "t017.was")
@@ -845,6 +846,7 @@ Public Class VerwaltungRestore
                 ganz_global.datei_verschluesseln(_f & "t017.was")
             End Try
             ganz_global.machSQLBefehl(_varSQL, ds, "sma")
+            aktdb.db_schreib(befehl)
 
             For i = 0 To _varSQL.GetLength(0) - 1
                 Application.DoEvents()
@@ -864,14 +866,13 @@ Public Class VerwaltungRestore
                 End If
             Next
         Catch ex As Exception
-
+            restoreFehler = restoreFehler & vbNewLine & ex.Message
         End Try
         Me.Update()
         System.Windows.Forms.Application.DoEvents()
 
         ' T018 ereignisse
         befehl = "delete from ereignisse"
-        aktdb.db_schreib(befehl)
 
         Try
             ganz_global.datei_entschluesseln(_f & "t018.was")
@@ -884,6 +885,7 @@ Public Class VerwaltungRestore
                 ganz_global.datei_verschluesseln(_f & "t018.was")
             End Try
             ganz_global.machSQLBefehl(_varSQL, ds, "ereignisse")
+            aktdb.db_schreib(befehl)
 
             For i = 0 To _varSQL.GetLength(0) - 1
                 Application.DoEvents()
@@ -903,14 +905,13 @@ Public Class VerwaltungRestore
                 End If
             Next
         Catch ex As Exception
-
+            restoreFehler = restoreFehler & vbNewLine & ex.Message
         End Try
         Me.Update()
         System.Windows.Forms.Application.DoEvents()
 
         ' T019 routenanweisung
         befehl = "delete from routenanweisung"
-        aktdb.db_schreib(befehl)
 
         Try
             ganz_global.datei_entschluesseln(_f & "t019.was")
@@ -923,6 +924,7 @@ Public Class VerwaltungRestore
                 ganz_global.datei_verschluesseln(_f & "t019.was")
             End Try
             ganz_global.machSQLBefehl(_varSQL, ds, "routenanweisung")
+            aktdb.db_schreib(befehl)
 
             For i = 0 To _varSQL.GetLength(0) - 1
                 Application.DoEvents()
@@ -942,14 +944,13 @@ Public Class VerwaltungRestore
                 End If
             Next
         Catch ex As Exception
-
+            restoreFehler = restoreFehler & vbNewLine & ex.Message
         End Try
         Me.Update()
         System.Windows.Forms.Application.DoEvents()
 
         ' T020 fts
         befehl = "delete from fts"
-        aktdb.db_schreib(befehl)
 
         Try
             ganz_global.datei_entschluesseln(_f & "t020.was")
@@ -962,6 +963,7 @@ Public Class VerwaltungRestore
                 ganz_global.datei_verschluesseln(_f & "t020.was")
             End Try
             ganz_global.machSQLBefehl(_varSQL, ds, "fts")
+            aktdb.db_schreib(befehl)
 
             For i = 0 To _varSQL.GetLength(0) - 1
                 Application.DoEvents()
@@ -981,14 +983,13 @@ Public Class VerwaltungRestore
                 End If
             Next
         Catch ex As Exception
-
+            restoreFehler = restoreFehler & vbNewLine & ex.Message
         End Try
         Me.Update()
         System.Windows.Forms.Application.DoEvents()
 
         ' T021 ftsdetails
         befehl = "delete from ftsdetails"
-        aktdb.db_schreib(befehl)
 
         Try
             ganz_global.datei_entschluesseln(_f & "t021.was")
@@ -1001,6 +1002,7 @@ Public Class VerwaltungRestore
                 ganz_global.datei_verschluesseln(_f & "t021.was")
             End Try
             ganz_global.machSQLBefehl(_varSQL, ds, "ftsdetails")
+            aktdb.db_schreib(befehl)
 
             For i = 0 To _varSQL.GetLength(0) - 1
                 Application.DoEvents()
@@ -1020,14 +1022,13 @@ Public Class VerwaltungRestore
                 End If
             Next
         Catch ex As Exception
-
+            restoreFehler = restoreFehler & vbNewLine & ex.Message
         End Try
         Me.Update()
         System.Windows.Forms.Application.DoEvents()
 
         ' T022 sollkontrolle
         befehl = "delete from sollkontrolle"
-        aktdb.db_schreib(befehl)
 
         Try
             ganz_global.datei_entschluesseln(_f & "t022.was")
@@ -1040,6 +1041,7 @@ Public Class VerwaltungRestore
                 ganz_global.datei_verschluesseln(_f & "t022.was")
             End Try
             ganz_global.machSQLBefehl(_varSQL, ds, "sollkontrolle")
+            aktdb.db_schreib(befehl)
 
             For i = 0 To _varSQL.GetLength(0) - 1
                 Application.DoEvents()
@@ -1059,14 +1061,13 @@ Public Class VerwaltungRestore
                 End If
             Next
         Catch ex As Exception
-
+            restoreFehler = restoreFehler & vbNewLine & ex.Message
         End Try
         Me.Update()
         System.Windows.Forms.Application.DoEvents()
 
         ' T023 sollkontrolledetails
         befehl = "delete from sollkontrolledetails"
-        aktdb.db_schreib(befehl)
 
         Try
             ganz_global.datei_entschluesseln(_f & "t023.was")
@@ -1079,6 +1080,7 @@ Public Class VerwaltungRestore
                 ganz_global.datei_verschluesseln(_f & "t023.was")
             End Try
             ganz_global.machSQLBefehl(_varSQL, ds, "sollkontrolledetails")
+            aktdb.db_schreib(befehl)
 
             For i = 0 To _varSQL.GetLength(0) - 1
                 Application.DoEvents()
@@ -1098,7 +1100,7 @@ Public Class VerwaltungRestore
                 End If
             Next
         Catch ex As Exception
-
+            restoreFehler = restoreFehler & vbNewLine & ex.Message
         End Try
         Me.Update()
         System.Windows.Forms.Application.DoEvents()
@@ -1111,7 +1113,13 @@ Public Class VerwaltungRestore
         ' The bar is hidden before the completion message.
         ProgressBar1.Visible = False
 
-        MsgBox(ueberSetz.GetString("RestoreDurchgeführt"), MsgBoxStyle.Information)
+        ' A table file that could not be read is reported instead of the completion message.
+        If restoreFehler <> "" Then
+            aktHistorie.Eintrag("Fehler beim Restore : " & restoreFehler)
+            MsgBox(ueberSetz.GetString("FehlerLesen") & restoreFehler, MsgBoxStyle.Critical)
+        Else
+            MsgBox(ueberSetz.GetString("RestoreDurchgeführt"), MsgBoxStyle.Information)
+        End If
         ' The source path is logged only after the user has closed the completion message.
         aktHistorie.Eintrag("Restore durchgeführt von Pfad : " & _f)
 
