@@ -427,6 +427,15 @@ Public Class CommProgrammTests
                 Assert.Empty(Application.OpenForms.OfType(Of ZENVATO.ObsaNor.GUI.Comm.anmeldung))
                 f.Close()
             End Sub))
+        ' ohne gespeicherte Sprache zeigt der Start die Sprachauswahl
+        Dim bel As New DLL.All.CXMLHandling(0, "ZENVATO.ObsaNor.BEL.XML", True)
+        bel.Ergebnis.Tables("Einstellungen").Rows(0)("Sprache") = DBNull.Value
+        bel.schreiben()
+        Bedienen(AddressOf Starten, Schritt(Of ZENVATO.ObsaNor.GUI.Comm.vorSchaltUni)(
+            Sub(f)
+                Assert.NotEmpty(Feld(Of ComboBox)(f, "CBSprachAuswahl").Items)
+                f.Close()
+            End Sub))
     End Sub
 
     ''' <summary>legt ein Schema an, startet es und wartet, bis sein Fenster Kommunikation zu ist</summary>

@@ -195,9 +195,9 @@ Public Class vorSchaltUni
                 End If
             End If
 
-            ' A blank stored language, or a request for a new language, shows the list; otherwise
-            ' the stored language is applied and the main window opens from within Load.
-            If Trim(dsBenutzerEinstellungen.Tables("Einstellungen").Rows(0)("Sprache")) = "" Then
+            ' A blank or missing stored language, or a request for a new language, shows the list;
+            ' otherwise the stored language is applied and the main window opens from within Load.
+            If Trim(dsBenutzerEinstellungen.Tables("Einstellungen").Rows(0)("Sprache").ToString) = "" Then
                 aufGT = True
             Else
                 If ganz_global.neueSprache = True Then

@@ -179,7 +179,7 @@ Public Class vorSchaltUni
                 End If
             End If
 
-            If Trim(dsBenutzerEinstellungen.Tables("Einstellungen").Rows(0).Item("Sprache")) = "" Then
+            If Trim(dsBenutzerEinstellungen.Tables("Einstellungen").Rows(0).Item("Sprache").ToString) = "" Then
                 iniSprache = True
             Else
                 ' When neueSprache is set, the stored language is ignored and the list is shown
