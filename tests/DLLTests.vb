@@ -100,6 +100,36 @@ Public Class BerichtTests
         Assert.Single(pdf)
         Assert.StartsWith("%PDF", File.ReadAllText(pdf(0)).Substring(0, 4))
     End Sub
+
+    ''' <summary>
+    ''' Umbruch: eine einzeilige Zeile bei 790 bleibt ganz auf ihrer Seite, ein umbrochener Name schiebt
+    ''' die folgenden Zeilen nach unten, ein neuer Schlüssel der Kundenauswertung beginnt eine Seite.
+    ''' </summary>
+    <Fact>
+    Public Sub Listen_umbrechen_Zeilen_und_Seiten()
+        NeueWurzel()
+        Dim lang As New String("x"c, 50)
+        Assert.Equal(1, Seiten(Sub(d) d.ausgabeSMAListe(Liste(68, Function(i) {"", "Muster", "Max", "7", "C", " ", " "}), "", "", "", True)))
+        Assert.Equal(1, Seiten(Sub(d) d.ausgabeEreignisListe(Liste(68, Function(i) {"", "Brand", "7", "C", " ", " "}), "", "", "", True)))
+        Assert.Equal(2, Seiten(Sub(d) d.ausgabeSMAListe(Liste(40, Function(i) {"", lang, "Max", "7", "C", " ", " "}), "", "", "", True)))
+        Assert.Equal(2, Seiten(Sub(d) d.ausgabeEreignisListe(Liste(40, Function(i) {"", lang, "7", "C", " ", " "}), "", "", "", True)))
+        Assert.Equal(2, Seiten(Sub(d) d.ausgabeKundenAuswertung(Liste(23, Function(i) {"", "2026-01-01", "", "Weg", "", "Ort", "", "", "", "", If(i < 22, "A", "B")}), "", "", "", Today, Today, False, False, 0)))
+    End Sub
+
+    Private Shared Function Liste(zeilen As Integer, zeile As Func(Of Integer, String())) As DataSet
+        Dim ds As New DataSet
+        ds.Tables.Add()
+        For Each spalte As String In zeile(0) : ds.Tables(0).Columns.Add() : Next
+        For i As Integer = 0 To zeilen - 1 : ds.Tables(0).Rows.Add(zeile(i)) : Next
+        Return ds
+    End Function
+
+    ''' <summary>Seitenzahl der PDF, die drucken mit einem neuen CPDFDruck in den Berichtsordner schreibt</summary>
+    Private Shared Function Seiten(drucken As Action(Of CPDFDruck)) As Integer
+        For Each alt As String In Directory.GetFiles(Wurzel & "Report", "*.pdf") : File.Delete(alt) : Next
+        drucken(New CPDFDruck("", "tester"))
+        Return Text.RegularExpressions.Regex.Matches(File.ReadAllText(Directory.GetFiles(Wurzel & "Report", "*.pdf").Single), "/Type\s*/Page\b(?!s)").Count
+    End Function
 End Class
 
 <Collection("Datenwurzel")>

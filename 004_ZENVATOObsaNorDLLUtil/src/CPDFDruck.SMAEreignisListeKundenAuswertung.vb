@@ -22,6 +22,7 @@ Partial Public Class CPDFDruck
         Dim lineBack(0) As String
         Dim lineNachYPos As Integer
         Dim lineNachLen As Integer
+        Dim lineEndeYPos As Integer
 
         ' Must run before the first AddPage. The document, font, pen and resource manager fields
         ' are first used after this call.
@@ -133,9 +134,10 @@ Partial Public Class CPDFDruck
             For zeilenZaehlerUnterUm = 0 To lineNachLen - 1
                 _schreibbereich.DrawString(lineBack(zeilenZaehlerUnterUm), _font_klein, XBrushes.Black, _xPos, _yPos)
                 _yPos = _yPos + 10
-                ' Checked after each wrapped line, so a long name can continue on the next page
-                ' under a fresh header.
-                If _yPos >= 800 Then
+                ' Checked after each wrapped line that has another one after it, so a long name
+                ' can continue on the next page under a fresh header, and a row whose last line
+                ' ends at 800 stays whole on its page.
+                If _yPos >= 800 AndAlso zeilenZaehlerUnterUm < lineNachLen - 1 Then
                     seitenZaehler = seitenZaehler + 1
                     _seite = _gesamt.AddPage
                     _schreibbereich = XGraphics.FromPdfPage(_seite)
@@ -181,7 +183,8 @@ Partial Public Class CPDFDruck
 
             Next
             ' Return to the row's first line so the chip number and validity sit beside the first
-            ' name line, not below the last one.
+            ' name line, not below the last one; the next row starts below the last name line.
+            lineEndeYPos = _yPos
             _yPos = lineNachYPos
             _xPos = 310
             _schreibbereich.DrawString(dsDaten.Tables(0).Rows(zeilenZaehler)(4), _font_klein, XBrushes.Black, _xPos, _yPos)
@@ -196,7 +199,7 @@ Partial Public Class CPDFDruck
                                                   ueberSetz.GetString("DatumsFormatLang")), _
                                            _font_klein, XBrushes.Black, _xPos, _yPos)
             End If
-            _yPos = _yPos + 10
+            _yPos = lineEndeYPos
 
         Next
 
@@ -222,6 +225,7 @@ Partial Public Class CPDFDruck
         Dim lineBack(0) As String
         Dim lineNachYPos As Integer
         Dim lineNachLen As Integer
+        Dim lineEndeYPos As Integer
 
         initialisierung()
 
@@ -319,7 +323,7 @@ Partial Public Class CPDFDruck
             For zeilenZaehlerUnterUm = 0 To lineNachLen - 1
                 _schreibbereich.DrawString(lineBack(zeilenZaehlerUnterUm), _font_klein, XBrushes.Black, _xPos, _yPos)
                 _yPos = _yPos + 10
-                If _yPos >= 800 Then
+                If _yPos >= 800 AndAlso zeilenZaehlerUnterUm < lineNachLen - 1 Then
                     seitenZaehler = seitenZaehler + 1
                     _seite = _gesamt.AddPage
                     _schreibbereich = XGraphics.FromPdfPage(_seite)
@@ -362,6 +366,7 @@ Partial Public Class CPDFDruck
 
             Next
 
+            lineEndeYPos = _yPos
             _yPos = lineNachYPos
             _xPos = 260
             _schreibbereich.DrawString(dsDaten.Tables(0).Rows(zeilenZaehler)(3), _font_klein, XBrushes.Black, _xPos, _yPos)
@@ -369,7 +374,7 @@ Partial Public Class CPDFDruck
             If Not Trim(CType(dsDaten.Tables(0).Rows(zeilenZaehler)(4), String)) = "" And Not Trim(CType(dsDaten.Tables(0).Rows(zeilenZaehler)(5), String)) = "" Then
                 _schreibbereich.DrawString(Format(CType(dsDaten.Tables(0).Rows(zeilenZaehler)(4), Date), ueberSetz.GetString("DatumsFormatLang")) + " - " + Format(CType(dsDaten.Tables(0).Rows(zeilenZaehler)(5), Date), ueberSetz.GetString("DatumsFormatLang")), _font_klein, XBrushes.Black, _xPos, _yPos)
             End If
-            _yPos = _yPos + 10
+            _yPos = lineEndeYPos
 
         Next
 
@@ -435,11 +440,10 @@ Partial Public Class CPDFDruck
                 End If
                 vorname = dsDaten.Tables(0).Rows(zeilenZaehler)(hoehe)
             End If
-            ' When column one is full, continue in column two at 140 and cancel any page break
-            ' requested by a key change in this same row. When column two is full, force a new
-            ' page.
+            ' When column one is full, continue in column two at 140, unless a key change in this
+            ' same row asks for a new page. When column two is full, force a new page.
             If _yPos >= 800 Then
-                If spaltenZaehler = 1 Then
+                If spaltenZaehler = 1 And Not neueSeite Then
                     spaltenZaehler = 2
                     neueSeite = False
                     _yPos = 140
