@@ -380,6 +380,23 @@ Public Class VerwaltungRoutenTests
         Assert.Equal("hinter dem Lager|Tür prüfen|wache.png", Wert(db, "select concat(lagebeschreibung, '|', anweisung, '|', bild) from routenanweisung, routendetails where routendetails.guid = routenanweisung.position and routendetails.position = 1"))
         Assert.True(File.Exists(Wurzel & "Pic/wache.png"))
         Assert.Equal("2", Wert(db, "select count(*) from routenanweisung"))
+        ' dasselbe Bild noch einmal aus dem Bildordner gewählt: es bleibt, ohne Fehler
+        Dim fehler As Exception = Nothing
+        Using s As New Schliesser(Of V.VerwaltungRoutenAnweisung)(
+            Sub(a)
+                Using w As New Dateiwahl(Wurzel & "Pic/wache.png")
+                    Try
+                        CType(Feld(a, "Button1"), Button).PerformClick()
+                    Catch ex As Exception
+                        fehler = ex
+                    End Try
+                End Using
+            End Sub)
+            Klick(Feld(f, "PBAnweisung"))
+            Assert.NotNull(s.Gesehen)
+        End Using
+        Assert.Null(fehler)
+        Assert.True(New FileInfo(Wurzel & "Pic/wache.png").Length > 0)
         Using d As New Dialoge("Yes")
             Klick(Feld(f, "PBLoeschen"))
         End Using
