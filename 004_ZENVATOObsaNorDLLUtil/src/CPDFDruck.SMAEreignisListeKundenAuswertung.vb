@@ -443,9 +443,8 @@ Partial Public Class CPDFDruck
             ' When column one is full, continue in column two at 140, unless a key change in this
             ' same row asks for a new page. When column two is full, force a new page.
             If _yPos >= 800 Then
-                If spaltenZaehler = 1 And Not neueSeite Then
+                If spaltenZaehler = 1 Then
                     spaltenZaehler = 2
-                    neueSeite = False
                     _yPos = 140
                 Else
                     spaltenZaehler = 1

@@ -274,8 +274,9 @@ Public Class VerwaltungRoutenAnweisung
         End Try
         ' With overwrite set, a picture of the same name from another folder replaces the stored
         ' one; the stored picture itself, chosen again, is not copied onto itself.
-        If IO.Path.GetFullPath(TBBild.Text) <> IO.Path.GetFullPath((System.Environment.GetFolderPath(Environment.SpecialFolder.CommonDocuments) & "\ZENVATO.ObsaNor\Pic\" & DateiTeil).Replace("\", IO.Path.DirectorySeparatorChar)) Then
-            IO.File.Copy(TBBild.Text, System.Environment.GetFolderPath(Environment.SpecialFolder.CommonDocuments) & "\ZENVATO.ObsaNor\Pic\" & DateiTeil, True)
+        Dim ziel As String = System.Environment.GetFolderPath(Environment.SpecialFolder.CommonDocuments) & "\ZENVATO.ObsaNor\Pic\" & DateiTeil
+        If IO.Path.GetFullPath(TBBild.Text) <> IO.Path.GetFullPath(ziel.Replace("\", IO.Path.DirectorySeparatorChar)) Then
+            IO.File.Copy(TBBild.Text, ziel, True)
         End If
 
         TBBild.Text = DateiTeil
